@@ -1,0 +1,35 @@
+Option Strict On
+Partial Class SubTextForm
+    Inherits System.Windows.Forms.Form
+
+    'Windows 窗体重写 dispose 以清理组件列表。
+    Protected Overloads Overrides Sub Dispose( ByVal disposing As Boolean )
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows 窗体设计器所必需的
+    Private components As System.ComponentModel.IContainer
+
+    '注意: 以下过程是 Windows 窗体设计器所必需的
+    '可以使用 Windows 窗体设计器修改它。
+    '不要使用代码编辑器修改它。
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        '
+        'SubTextForm
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(6, 14)
+        Me.ClientSize = New System.Drawing.Size(648, 390)
+        Me.HelpButton = True
+        Me.Name = "SubTextForm"
+        Me.ShowInTaskbar = False
+        Me.Text = "主程序"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+
+    End Sub
+
+End Class

@@ -1,0 +1,166 @@
+Option Explicit On 
+Option Strict On
+
+Imports System
+Imports System.ComponentModel
+Imports System.Windows.Forms
+Imports System.Data
+Imports System.Text
+
+Public Class SymbolTableForm
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+        ' DataGridInit needs DataGrid1, so it must run after InitializeComponent.
+        DataGridInit()
+        'Add any initialization after the InitializeComponent() call
+
+    End Sub
+
+    Public SymbolTable As New System.Data.DataTable("StatusTable")
+
+    Private Sub DataGridInit()
+        Dim job As DataColumn
+        Me.DataGrid1.PreferredColumnWidth = 180
+        job = New DataColumn
+        job.DataType = System.Type.GetType("System.String")
+        job.ColumnName = "地址"
+        job.ReadOnly = False
+        ' Address is unique and defaults to "", so two rows left with a blank address, or two
+        ' equal addresses, raise a ConstraintException.
+        job.Unique = True
+        job.DefaultValue = ""
+        job.AllowDBNull = False
+        SymbolTable.Columns.Add(job)
+
+        'NAME
+        job = New DataColumn
+        job.DataType = System.Type.GetType("System.String")
+        job.ColumnName = "名称"
+        job.AutoIncrement = False
+        job.ReadOnly = False
+        job.Unique = False
+        job.DefaultValue = ""
+        SymbolTable.Columns.Add(job)
+
+        job = New DataColumn
+        job.DataType = System.Type.GetType("System.String")
+        job.ColumnName = "备注"
+        job.AutoIncrement = False
+        job.ReadOnly = False
+        job.Unique = False
+        job.DefaultValue = ""
+        SymbolTable.Columns.Add(job)
+
+        Me.DataGrid1.DataSource = SymbolTable
+        Me.MyCombo.Name = "MyComBo"
+        Me.MyCombo.Visible = False
+        Me.MyCombo.Items.Clear()
+        Me.DataGrid1.Controls.Add(MyCombo)
+        Me.DataGrid1.AllowSorting = True
+
+    End Sub
+
+    ''' <summary>
+    ''' Name match is exact and case-sensitive. The first matching row wins, and "" means no match.
+    ''' </summary>
+    Public Function SearchForAddr(ByVal NameStr As String) As String
+        Dim xrow As DataRow
+        For Each xrow In SymbolTable.Rows
+            If CStr(xrow(1)) = NameStr Then
+                Return CStr(xrow(0))
+            End If
+        Next
+        Return ""
+    End Function
+
+
+    Public MyCombo As New System.Windows.Forms.ComboBox
+
+    Public Function SearchForName(ByVal AddrStr As String) As String
+        Dim xrow As DataRow
+        ' Addresses are stored trimmed and in upper case, so the input is normalised the same way
+        ' before comparing.
+        AddrStr = AddrStr.Trim.ToUpper
+        For Each xrow In SymbolTable.Rows
+            If CStr(xrow(0)) = AddrStr Then
+                Return CStr(xrow(1))
+            End If
+        Next
+        Return ""
+    End Function
+
+    Private cellold, cellnow As DataGridCell
+    Private Sub DataGrid1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.CurrentCellChanged
+        cellold = cellnow
+        cellnow = DataGrid1.CurrentCell
+
+        ' cellold is the cell just left. Its address is normalised once the user moves off it.
+        Dim LastCol As Integer = cellold.ColumnNumber
+
+        Try
+            Dim RowSelected As DataRow
+            ' A row number equal to Rows.Count is the grid's empty new-row line, which has no
+            ' DataRow.
+            If cellold.RowNumber < SymbolTable.Rows.Count Then
+                RowSelected = SymbolTable.Rows(cellold.RowNumber)
+            Else
+                Exit Sub
+            End If
+            RowSelected.Item(0) = CStr(RowSelected(0)).Trim.ToUpper
+        Catch ex As Exception
+            Exit Sub
+        End Try
+
+
+        cellold = DataGrid1.CurrentCell
+    End Sub
+
+
+    Private Sub SymbolTableForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        'this frame can't close by clicking button
+        e.Cancel = True
+        Me.Hide()
+    End Sub
+
+
+    Public Function GetInfoStr() As String
+        Dim TempSen As ClassSentence
+        Dim Builder As New System.Text.StringBuilder(500)
+        Dim row As DataRow
+        For Each row In SymbolTable.Rows
+            TempSen = New ClassSentence(CmdCC.CM("REMBLOCK"), CStr(row(0)), CStr(row(1)), CStr(row(2)), "")
+            Builder.Append(TempSen.SentenceString)
+            Builder.Append(ControlChars.CrLf)
+        Next
+        Return Builder.ToString
+    End Function
+
+    Public Function SetInfo(ByVal InfoPool As Microsoft.VisualBasic.Collection) As Boolean
+        'get info from strings
+        SymbolTable.BeginLoadData()
+        Dim flag As Boolean = True
+        SymbolTable.Clear()
+        ' Takes REMBLOCK items from the front of the pool and removes them. It stops at the first
+        ' other command and leaves the rest for the caller.
+        While InfoPool.Count > 0 AndAlso flag <> False
+            Dim tmpsen As ClassSentence = CType(InfoPool.Item(1), ClassSentence)
+            If tmpsen.CMD.KeyString = "REMBLOCK" Then
+                Dim tmpRow As DataRow = SymbolTable.NewRow()
+                tmpRow.Item(0) = tmpsen(0)
+                tmpRow.Item(1) = tmpsen(1)
+                tmpRow.Item(2) = tmpsen(2)
+                SymbolTable.Rows.Add(tmpRow)
+                InfoPool.Remove(1)
+            Else
+                flag = False
+            End If
+        End While
+        ' Duplicate addresses are only detected here, where a ConstraintException is raised.
+        SymbolTable.EndLoadData()
+        Return True
+    End Function
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class xMainForm
+    Inherits System.Windows.Forms.Form
+
+End Class
