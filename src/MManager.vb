@@ -10,6 +10,7 @@ Public Module MManager
     Public Const RefSymbol As String = ":"
 
     Public mmverifysuccess As Boolean
+    Public FileManager As New CFGFileManager
     Public Enum CPUKind
         A3C1001
         A3C1401

@@ -64,7 +64,7 @@ Public Class ArrayNetwork
         AddHandler Network.ReportError, AddressOf NetworkReportError
     End Sub
 
-    Default Public ReadOnly Property Networks(ByVal Index As Integer) As ControlNetwork
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As ControlNetwork
         Get
             While Index >= Count OrElse Index < 0
                 Index = Count
@@ -88,7 +88,7 @@ Public Class ArrayNetwork
 
     Public Sub Remove(ByVal RmIndex As Integer)
         If Count > RmIndex Then
-            HostForm.Controls.Remove(Networks(RmIndex))
+            HostForm.Controls.Remove(Item(RmIndex))
             List.RemoveAt(RmIndex)
         End If
     End Sub

@@ -629,7 +629,7 @@ Partial Public Class StatusGridForm
     ''' False every row is included, and an empty 写入值 parses as 错误类型值, so its value bytes are zeros
     ''' of the row's width.
     ''' </summary>
-    Default Public Property CommuInfo(ByVal ForWrite As Boolean) As Byte()
+    Default Public Property Item(ByVal ForWrite As Boolean) As Byte()
         Get
             Dim RB() As Byte = {}
             Dim i As Integer

@@ -347,7 +347,7 @@ Partial Public Class xMainForm
         ' SUBRT sentence first; its Item(0) names the next subroutine form.
         While InfoPool.Count > 0
             ' AddForm returns Nothing on a duplicate name, which ends the rebuild with False.
-            Dim xTextForm As SubTextForm = AddForm((CType(InfoPool.Item(1), ClassSentence)).Item(0), MManager.EditMode.TextMode)
+            Dim xTextForm As SubTextForm = AddForm((CType(InfoPool.Item(1), ClassSentence)).Para(0), MManager.EditMode.TextMode)
             If Not (xTextForm Is Nothing) Then
                 InfoPool.Remove(1)
                 xTextForm.SetInfo(InfoPool)
@@ -369,7 +369,7 @@ Partial Public Class xMainForm
         If MainLadForm.SetInfo(InfoPool) = False Then Return False
 
         While InfoPool.Count > 0
-            Dim xLadForm As SubLADForm = AddForm((CType(InfoPool.Item(1), ClassSentence)).Item(0), MManager.EditMode.LadMode)
+            Dim xLadForm As SubLADForm = AddForm((CType(InfoPool.Item(1), ClassSentence)).Para(0), MManager.EditMode.LadMode)
             If Not (xLadForm Is Nothing) Then
                 InfoPool.Remove(1)
                 If xLadForm.SetInfo(InfoPool) = False Then Return False

@@ -12,7 +12,6 @@ Partial Public Class xMainForm
     '
     '        连续读取选项
 
-    Private WithEvents WorkingForm As Form
     ''' <summary>
     ''' Runs twice per close. The first pass asks about saving, closes the children, then calls
     ''' Close again with the Static flag cleared. The nested pass skips the prompt and does not call
