@@ -42,7 +42,6 @@ Public Class SubTextForm
     ''' </summary>
     Public Function SetInfo(ByVal InfoPool As Collection) As Boolean
         Dim itemS As ClassSentence
-        ' Upper bound Count gives Count+1 elements, one more than there are sentences.
         Dim tStrings(InfoPool.Count) As String    '动态数组，只对声明时只有上标的数组使用，否则使用redim
         Dim iint As Integer
         iint = 1
@@ -50,6 +49,7 @@ Public Class SubTextForm
             itemS = CType(InfoPool.Item(1), ClassSentence)
             ' "Is" compares references, so only the object returned by CmdCC.CM matches.
             If itemS.CMD Is CmdCC.CM("SUBRT") Then
+                ReDim Preserve tStrings(iint - 2)
                 LText.Lines = tStrings
                 Return True
             End If
@@ -57,6 +57,7 @@ Public Class SubTextForm
             iint = iint + 1
             InfoPool.Remove(1)
         Loop
+        ReDim Preserve tStrings(iint - 2)
         LText.Lines = tStrings
         Return True
     End Function

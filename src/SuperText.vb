@@ -26,12 +26,10 @@ Public Class SuperText
 
     Private Sub LockPaint()
         ' The caret is saved as line plus column rather than a raw index, because scanning
-        ' rewrites line text and shifts absolute positions. WM_SETREDRAW 0 stops repainting until
-        ' UnLockPaint.
+        ' rewrites line text and shifts absolute positions.
         SaveSelLine = Me.GetLineFromCharIndex(Me.SelectionStart)
         SaveSelCol = Me.SelectionStart - Me.FirstCIndexByLine(SaveSelLine)
         PaintLock = True
-        SendMessage(Me.Handle, WM_SETREDRAW, 0, System.IntPtr.Zero)
     End Sub
 
     Private Sub UnLockPaint()
@@ -40,8 +38,6 @@ Public Class SuperText
         Me.SelectionStart = SK.MinOf(Me.FirstCIndexByLine(SaveSelLine) + SaveSelCol, Me.TextLength)
         Me.SelectionLength = 0
         PaintLock = False
-        SendMessage(Me.Handle, WM_SETREDRAW, 1, System.IntPtr.Zero)
-        ' Redraw was off while locked, so nothing was painted until this refresh.
         Me.Refresh()
     End Sub
 
