@@ -212,7 +212,8 @@ Partial Public Class xMainForm
         ' loop.
         Dim tNum As Integer = InfoPool.Count
         Dim InNet As Integer = 1
-        ' True right after a NETWORK line, so an existing NETWORK is not doubled.
+        ' True right after a NETWORK line and the comment or blank lines after it, so an existing
+        ' NETWORK is not doubled.
         Dim NetFirstLine As Boolean = False
         While tNum > 0
 
@@ -222,12 +223,12 @@ Partial Public Class xMainForm
                     FSP = FSP + 1
                     ' LPS saves the open block count; LRD restores it, and LPP restores it and
                     ' pops.
-                    InAStk(FSP) = ox
                     LeFlag = False
                     If (FSP > 8) Then
                         ErrorManagerHandler("堆栈指令超出最大允许级数", False)
                         Return 0
                     End If
+                    InAStk(FSP) = ox
 
                 Case MManager.CompileKind.LRD
                     ox = InAStk(FSP)
@@ -286,7 +287,7 @@ Partial Public Class xMainForm
 
             If PS.CMD.KeyString = "NETWORK" Then
                 NetFirstLine = True
-            Else
+            ElseIf PS.CMD.KeyString <> "NULL" Then
                 NetFirstLine = False
             End If
             InNet = InNet + 1
