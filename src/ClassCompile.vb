@@ -256,8 +256,8 @@ Public Class ClassCompile
     End Property
     ''' <summary>
     ''' Returns which memory kind (0 to 8) holds the address. iRAddr holds each kind's 16-bit start
-    ''' address, low byte first, at offset kind*2, and the kind's length comes from mManager. An
-    ''' address in no range falls through and yields kind 0.
+    ''' address, low byte first, at offset kind*2, and the kind's last byte index comes from
+    ''' mManager. An address in no range falls through and yields kind 0.
     ''' </summary>
     Private ReadOnly Property RK(ByVal sRAddr As Int16) As Byte
         Get
@@ -270,10 +270,10 @@ Public Class ClassCompile
                            mManager.MemoByteLength( _
                                   mManager.CBinKind(i) _
                                   )
-                ' Ranges are half-open. A kind starting at &H100 with length &H80 covers &H100 to
-                ' &H17F.
+                ' MemoByteLength is the last byte index, so the range includes lastaddr. A kind
+                ' starting at &H100 with last index &H7F covers &H100 to &H17F.
                 If sRAddr >= startaddr AndAlso _
-                   sRAddr < lastaddr Then
+                   sRAddr <= lastaddr Then
                     Return i
                 End If
                 i += 1

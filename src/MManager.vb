@@ -143,7 +143,7 @@ Public Module MManager
             Case BinKind.SM
                 Return 200 - 1
             Case BinKind.TB
-                Return 8
+                Return 8 - 1
             Case BinKind.CB
                 Return 4
             Case BinKind.D
@@ -577,7 +577,7 @@ Public Module MManager
 
         T_From = 0
         T_To = 63
-        Tbit_BTo = 8
+        Tbit_BTo = 8 - 1
         C_From = 0
         C_To = 32
         Cbit_BTo = 4
