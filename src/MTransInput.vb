@@ -157,10 +157,10 @@ Module MTransInput
 
         Dim Buf As Byte()
 
-        ' The low 5 bits of the kind byte select the area. Example: kind byte 160 And 31 = 0, so
-        ' input area I. Codes not listed leave Para empty, and the pointer still moves on by
-        ' three.
-        Select Case BS(IndexPointer + 2) And 31
+        ' For a bit operand the low 5 bits of the kind byte select the area. Example: kind byte
+        ' 160 And 31 = 0, so input area I. Other operands use the whole byte, as &T is 35. Codes
+        ' not listed leave Para empty, and the pointer still moves on by three.
+        Select Case BS(IndexPointer + 2) And If(Type = MManager.NumType.TBOOL, 31, 255)
             Case 0
                 ' Little-endian 16-bit number. Example: bytes 10 and 1 give 10 + 1 * 256 = 266.
                 Para = "I" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
@@ -249,6 +249,8 @@ Module MTransInput
                 Para = "&VB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 28
                 Para = "&SB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
+            Case 29
+                Para = "&SMB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 35
                 Para = "&T" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 36
@@ -809,8 +811,7 @@ Module MTransInput
                                 '正数
                             ElseIf Holosys.Chars(0) = "1"c Then
                                 '负数,禁止输入1#1这样的负数
-                                NewValue = NewValue * -1
-                                NewValue = NewValue + 1
+                                NewValue = NewValue - (1L << (Holosys.Length - 1))
                             End If
 
                         Else
@@ -880,27 +881,27 @@ NumLabel:
             ' through to the decimal-point check below.
             Select Case Type
                 Case MManager.NumType.TBOOL
-                    If CInt(s) >= 0 And CInt(s) <= 1 Then
+                    If Val(s) >= 0 And Val(s) <= 1 Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TBYTE
-                    If CInt(s) >= 0 And CInt(s) <= 255 Then
+                    If Val(s) >= 0 And Val(s) <= 255 Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TWORD
-                    If CInt(s) >= 0 And CInt(s) <= 65535 Then
+                    If Val(s) >= 0 And Val(s) <= 65535 Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TDWORD
-                    If CLng(s) >= 0 And CLng(s) <= 4294967295L Then
+                    If Val(s) >= 0 And Val(s) <= 4294967295L Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TINT
-                    If CInt(s) >= -32768 And CInt(s) <= 32767 Then
+                    If Val(s) >= -32768 And Val(s) <= 32767 Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TDINT
-                    If CInt(s) >= Int32.MinValue And CInt(s) <= Int32.MaxValue Then
+                    If Val(s) >= Int32.MinValue And Val(s) <= Int32.MaxValue Then
                         Return New CheckResult(True, s)
                     End If
 
