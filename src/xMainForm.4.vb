@@ -669,13 +669,13 @@ Partial Public Class xMainForm
     End Sub
 
     ''' <summary>
-    ''' Asks which programs to print. Returns True only when at least one is checked, so printing
-    ''' and preview never start with an empty selection.
+    ''' Asks which programs to print. Returns True only when OK is pressed with at least one
+    ''' checked, so printing and preview never start on 取消 or with an empty selection.
     ''' </summary>
     Private Function PrintInit() As Boolean
         Dim TempForm As New 打印程序选择窗体
         TempForm.LoadTree(ManageView)
-        TempForm.ShowDialog(Me)
+        If TempForm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Return False
         FormCollforPrint = TempForm.CheckedItem
         If FormCollforPrint.Count > 0 Then
             Return True

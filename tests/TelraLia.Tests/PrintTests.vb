@@ -1,0 +1,60 @@
+''' <summary>
+''' 打印 through the menu as a user does it: both programs ticked in 打印程序选择窗体, then the print
+''' dialog. The PDF printer (cups-pdf, made the default by .ci/run) writes the job to ~/PDF.
+''' </summary>
+Public Class PrintTests
+    ''' <summary>Runs Action with Answering, ticking every program in the selection dialog first.</summary>
+    Private Sub TickingAll(ByVal Action As Action, Optional ByVal Answers As DialogResult() = Nothing)
+        Dim Tick As New Timer With {.Interval = 10}
+        AddHandler Tick.Tick, Sub()
+                                  For Each Sel As 打印程序选择窗体 In Application.OpenForms.OfType(Of 打印程序选择窗体)()
+                                      For i As Integer = 0 To Sel.SubListBox.Items.Count - 1
+                                          Sel.SubListBox.SetItemChecked(i, True)
+                                      Next
+                                  Next
+                              End Sub
+        Tick.Start()
+        Try
+            Answering(Action, Answers)
+        Finally
+            Tick.Stop()
+        End Try
+    End Sub
+
+    Private Function PdfPages(ByVal File As String) As Integer
+        Dim Info As New Diagnostics.ProcessStartInfo("pdfinfo", """" & File & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim Out As String = Diagnostics.Process.Start(Info).StandardOutput.ReadToEnd()
+        Dim M = Text.RegularExpressions.Regex.Match(Out, "Pages:\s+(\d+)")
+        Return If(M.Success, CInt(M.Groups(1).Value), 0)
+    End Function
+
+    <Fact>
+    Public Sub PrintingMainAndSubroutineWritesPdfWithTheirPages()
+        Dim Dir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        IO.Directory.CreateDirectory(Dir)
+        Dim Before As String() = IO.Directory.GetFiles(Dir, "*.pdf")
+        Dim Main As xMainForm = StartMain(Data("sample.bap"))
+        Dim Seen As Integer = Messages.Count
+        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
+        Assert.Equal(2, Messages.Count - Seen) ' the selection dialog, then the print dialog
+        Dim Pages As Integer = 0
+        For i As Integer = 1 To 600
+            Dim Pdf As String = IO.Directory.GetFiles(Dir, "*.pdf").Except(Before).FirstOrDefault
+            If Pdf IsNot Nothing Then Pages = PdfPages(Pdf)
+            If Pages > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        ' Each program starts on a page of its own, so two programs give two pages at least.
+        Assert.True(Pages >= 2, "pages: " & Pages)
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CancelInSelectionDialogPrintsNothing()
+        Dim Main As xMainForm = StartMain(Data("sample.bap"))
+        Dim Seen As Integer = Messages.Count
+        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick(), {DialogResult.Cancel, DialogResult.Cancel})
+        Assert.Equal(1, Messages.Count - Seen) ' no print dialog after 取消
+        Main.Dispose()
+    End Sub
+End Class
