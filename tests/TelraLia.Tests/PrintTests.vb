@@ -22,7 +22,7 @@ Public Class PrintTests
     End Sub
 
     Private Function PdfPages(ByVal File As String) As Integer
-        Dim Info As New Diagnostics.ProcessStartInfo("pdfinfo", """" & File & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim Info As New Diagnostics.ProcessStartInfo("pdfinfo", """" & File & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Dim Out As String = Diagnostics.Process.Start(Info).StandardOutput.ReadToEnd()
         Dim M = Text.RegularExpressions.Regex.Match(Out, "Pages:\s+(\d+)")
         Return If(M.Success, CInt(M.Groups(1).Value), 0)
