@@ -3,8 +3,8 @@ Module start
     Private theMainform As xMainForm
     Private EC As Boolean
     Private xNewWindow As Boolean = False
-    Public Function NewWindows() As Boolean
-        xNewWindow = True
+    Public Function NewWindows(Optional ByVal Want As Boolean = True) As Boolean
+        xNewWindow = Want
     End Function
 
     Public Sub main()

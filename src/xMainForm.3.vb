@@ -377,7 +377,7 @@ Partial Public Class xMainForm
                 Return False
             End If
         End While
-        ManageViewRefresh(TextFormCollection)
+        ManageViewRefresh(LadFormCollection)
         Return True
     End Function
 

@@ -579,10 +579,13 @@ Partial Public Class xMainForm
                 If Emode = EditMode.LadMode Then
                     ' If the program cannot be drawn as a ladder, the user may switch to text
                     ' mode. The tree refresh at the end then uses the text collection, because
-                    ' Emode has changed.
+                    ' Emode has changed. LadSetInfo has used up part of TempCollection, so it is
+                    ' read again from the file text.
                     If Not LadSetInfo(TempCollection) Then
                         If MsgBox("语句过于复杂，不能用梯形图表示，是否先转化为指令编辑模式再打开文件？", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                             Emode = EditMode.TextMode
+                            TempCollection = New Collection
+                            If SaveTextBox.GetInfo(TempCollection) Then SymbolForm.SetInfo(TempCollection)
                             If Not TextSetInfo(TempCollection) Then
                                 MsgBox("分段失败，请重新打开文件")
                             End If

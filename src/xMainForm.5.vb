@@ -27,8 +27,9 @@ Partial Public Class xMainForm
                 Case MsgBoxResult.No
                 Case MsgBoxResult.Cancel
                     ' Cancel leaves every child form open and the flag set, so the next close asks
-                    ' again.
+                    ' again. A new window asked for by 新建 is called off.
                     e.Cancel = True
+                    start.NewWindows(False)
                     Exit Sub
             End Select
         End If
@@ -586,7 +587,7 @@ Partial Public Class xMainForm
         WorkingForm.Refresh()
     End Sub
 
-    Private Sub Reg_Reg_Handler()
+    Private Sub Reg_Reg_Handler() Handles 注册用户ToolStripMenuItem.Click
         ' Does nothing when already registered.
         If SNManager.HasReg Then
         Else
