@@ -118,6 +118,8 @@ Partial Public Class xMainForm
         SaveTextBox.Height = 0
         SaveTextBox.Width = 0
         SaveTextBox.Hide()
+        ' The symbol table is Shared, so a new window would otherwise show the last project's.
+        SymbolForm.SymbolTable.Clear()
         OpenTheFile(FileName)
     End Sub
     Private Sub GetBoxCommandFormInit()     '功能AND等的操作控件窗口的初始化

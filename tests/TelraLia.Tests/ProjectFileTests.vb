@@ -1,0 +1,169 @@
+''' <summary>
+''' Project files and the main window (issue 3): new, open, save / save as, exit prompt,
+''' subroutines, view and window menus, About and 注册用户.
+''' </summary>
+Public Class ProjectFileTests
+    Private Shared Function Run(ByVal Target As Object, ByVal Name As String, ParamArray Args As Object()) As Object
+        Return Target.GetType.GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, Args)
+    End Function
+
+    Private Shared Function Temp(ByVal Name As String) As String
+        Return IO.Path.Combine(IO.Path.GetTempPath, "project-" & Name & ".bap")
+    End Function
+
+    ''' <summary>
+    ''' Runs Action; each modal dialog that comes up is answered with the next answer (OK when none
+    ''' is left; OK presses the dialog's accept button, as a file dialog needs). Returns the texts of
+    ''' the message boxes (or the titles of other dialogs), joined by "|".
+    ''' </summary>
+    Private Shared Function Said(ByVal Action As Action, ParamArray Answers As DialogResult()) As String
+        Dim Texts As New List(Of String), Seen As New List(Of Form)
+        Dim Queue As New Queue(Of DialogResult)(Answers)
+        Dim Tmr As New Timer With {.Interval = 100}
+        AddHandler Tmr.Tick, Sub()
+                                 For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray
+                                     If F.Modal AndAlso F.Visible AndAlso Not Seen.Contains(F) Then
+                                         Seen.Add(F)
+                                         Dim Fld = F.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                         Texts.Add(If(Fld Is Nothing, F.Text, CStr(Fld?.GetValue(F))))
+                                         Dim Answer As DialogResult = If(Queue.Count > 0, Queue.Dequeue, DialogResult.OK)
+                                         If Answer = DialogResult.OK AndAlso F.AcceptButton IsNot Nothing Then F.BeginInvoke(New Action(AddressOf F.AcceptButton.PerformClick)) Else F.DialogResult = Answer
+                                     End If
+                                 Next
+                             End Sub
+        Tmr.Start()
+        Try
+            Action()
+        Finally
+            Tmr.Stop()
+        End Try
+        Return String.Join("|", Texts)
+    End Function
+
+    Private Shared Function Names(ByVal Main As xMainForm) As String
+        Return String.Join(",", Main.ManageView.Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
+    End Function
+
+    <Fact>
+    Public Sub NewAsksToSaveThenComesUpEmptyAndCancelCallsItOff()
+        Dim Flag = GetType(xMainForm).Assembly.GetType("TelraLia.start").GetField("xNewWindow", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        Dim Main As xMainForm = StartMain(Data("project-two.bap"))
+        Assert.Equal("是否保存工程？", Said(Sub() Main.新建ToolStripMenuItem.PerformClick(), DialogResult.Cancel))
+        Assert.True(Main.Visible)
+        Assert.False(CBool(Flag.GetValue(Nothing)))
+        Said(Sub() Main.新建ToolStripMenuItem.PerformClick(), DialogResult.No)
+        Assert.True(CBool(Flag.GetValue(Nothing)))
+        Assert.True(Main.IsDisposed)
+        Flag.SetValue(Nothing, False)
+        Main = StartMain()
+        Assert.Equal("主程序", Names(Main))
+        Assert.Equal(0, xMainForm.SymbolForm.SymbolTable.Rows.Count)
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SaveReopenSaveGivesTheSameFileInBothModesAndSaveAsCopiesIt()
+        Dim Main As xMainForm = StartMain(Data("project-two.bap"))
+        Main.SaveFileDialog1.FileName = Temp("a")
+        IO.File.Delete(Temp("a"))
+        IO.File.Delete(Temp("t"))
+        Said(Sub() Main.SaveAsToolStripMenuItem.PerformClick())
+        Dim A As String = IO.File.ReadAllText(Temp("a"))
+        Assert.StartsWith("REMBLOCK  I0.0,启动,按钮" & vbCrLf & "REMBLOCK  Q0.0,灯,输出", A)
+        Main.Dispose()
+        Main = StartMain(Temp("a"))
+        Assert.Equal("主程序,子程序1", Names(Main))
+        Said(Sub() Main.SaveToolStripMenuItem.PerformClick())
+        Assert.Equal(A, IO.File.ReadAllText(Temp("a")))
+        Main.语句模式TToolStripMenuItem.PerformClick()
+        Main.SaveFileDialog1.FileName = Temp("t")
+        Said(Sub() Main.SaveAsToolStripMenuItem.PerformClick())
+        Dim T As String = IO.File.ReadAllText(Temp("t"))
+        Main.Dispose()
+        Main = StartMain()
+        Main.语句模式TToolStripMenuItem.PerformClick()
+        Main.OpenFileDialog1.FileName = Temp("t")
+        Said(Sub() Main.OpenToolStripButton.PerformClick(), DialogResult.No, DialogResult.OK)
+        Assert.Equal("主程序,子程序1", Names(Main))
+        Said(Sub() Main.SaveToolStripMenuItem.PerformClick())
+        Assert.Equal(T, IO.File.ReadAllText(Temp("t")))
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub OpenRefusesABadLineAndKeepsTheProject()
+        Dim Main As xMainForm = StartMain(Data("sample.bap"))
+        Main.OpenFileDialog1.FileName = Data("project-bad.bap")
+        Assert.Equal("是否保存现有工程？|Open|语句存在错误，无法使用梯形图模式打开文件，请尝试使用指令编辑模式打开文件",
+                     Said(Sub() Main.OpenToolStripMenuItem.PerformClick(), DialogResult.No, DialogResult.OK))
+        Assert.Equal("主程序,子程序1", Names(Main))
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ExitPromptYesSavesNoDropsCancelKeeps()
+        IO.File.Copy(Data("sample.bap"), Temp("exit"), True)
+        Dim Before As String = IO.File.ReadAllText(Temp("exit"))
+        Dim Main As xMainForm = StartMain(Temp("exit"))
+        Said(Sub() Main.ExitToolStripMenuItem.PerformClick(), DialogResult.Cancel)
+        Assert.False(Main.IsDisposed)
+        Said(Sub() Main.ExitToolStripMenuItem.PerformClick(), DialogResult.No)
+        Assert.True(Main.IsDisposed)
+        Assert.Equal(Before, IO.File.ReadAllText(Temp("exit")))
+        Main = StartMain(Temp("exit"))
+        Said(Sub() Main.ExitToolStripMenuItem.PerformClick(), DialogResult.Yes)
+        Assert.True(Main.IsDisposed)
+        Assert.StartsWith("NETWORK   0", IO.File.ReadAllText(Temp("exit")))
+    End Sub
+
+    <Fact>
+    Public Sub SubroutineIsAddedOnceAndDeletedButNeverTheMainProgram()
+        Dim Main As xMainForm = StartMain()
+        Said(Sub() Main.NewToolStripMenuItem.PerformClick())
+        Assert.Equal("主程序,子程序0", Names(Main))
+        Assert.Equal("程序名冲突", Said(Sub() Run(Main, "AddForm", "0", MManager.EditMode.LadMode)))
+        Main.ManageView.SelectedNode = Main.ManageView.Nodes(1)
+        Said(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete)))
+        Assert.Equal("主程序", Names(Main))
+        Main.ManageView.SelectedNode = Main.ManageView.Nodes(0)
+        Assert.Equal("是否删除主程序？|不能删除主程序", Said(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete))))
+        Assert.Equal(1, Main.LadFormCollection.Count)
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ViewAndWindowMenusAboutAndRegister()
+        Dim Main As xMainForm = StartMain(Data("sample.bap"))
+        Main.ToolBarToolStripMenuItem.PerformClick()
+        Main.StatusBarToolStripMenuItem.PerformClick()
+        Assert.False(Main.ToolStrip.Visible)
+        Assert.False(Main.StatusStrip.Visible)
+        Main.TileVerticalToolStripMenuItem.PerformClick()
+        Assert.True(Main.MainLadForm.Left <> Main.LadFormCollection("子程序1").Left)
+        Main.CloseAllToolStripMenuItem.PerformClick()
+        Assert.False(Main.MainLadForm.Visible)
+        Assert.StartsWith("关于 ", Said(Sub() Main.AboutToolStripMenuItem.PerformClick()))
+        Assert.Equal("", Said(Sub() Main.注册用户ToolStripMenuItem.PerformClick()))
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LadSetInfoListsTheLadderForms()
+        Dim Main As xMainForm = StartMain()
+        Dim C As New Collection
+        Main.SaveTextBox.LoadFile(Data("sample.bap"), RichTextBoxStreamType.PlainText)
+        Main.SaveTextBox.GetInfo(C)
+        Assert.True(Main.LadSetInfo(C))
+        Assert.Equal("主程序,子程序1", Names(Main))
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub FileTooComplexForLadderOpensWholeInStatementListMode()
+        Dim Main As xMainForm = StartMain(Data("project-3net.bap"), {DialogResult.Yes})
+        Assert.Equal(MManager.EditMode.TextMode, Main.Emode)
+        Assert.Contains("LD        I0.0", Main.MainTextForm.LText.Text)
+        Assert.Contains("LD        I0.3", Main.MainTextForm.LText.Text)
+        Main.Dispose()
+    End Sub
+End Class
