@@ -143,6 +143,9 @@ Public Class ProjectFileTests
         Main.CloseAllToolStripMenuItem.PerformClick()
         Assert.False(Main.MainLadForm.Visible)
         Assert.StartsWith("关于 ", Said(Sub() Main.AboutToolStripMenuItem.PerformClick()))
+        Dim Key = GetType(ToolStripItem).GetField("ClickEvent", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim Events = CType(GetType(ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Main.注册用户ToolStripMenuItem), ComponentModel.EventHandlerList)
+        Assert.NotNull(Events(Key))
         Assert.Equal("", Said(Sub() Main.注册用户ToolStripMenuItem.PerformClick()))
         Main.Dispose()
     End Sub
