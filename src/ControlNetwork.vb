@@ -47,7 +47,7 @@ Public Class ControlNetwork
 
     End Sub
     ''' <summary>
-    ''' Copies both managers, the comment and the height. NetName, selection, cursor and host are
+    ''' Copies both managers, the comment, the height and the row count. NetName, selection, cursor and host are
     ''' not copied.
     ''' </summary>
     Public Function Clone() As ControlNetwork
@@ -56,6 +56,7 @@ Public Class ControlNetwork
         theNetwork.theLinkManager = Me.theLinkManager.clone(theNetwork)
         theNetwork.NetWorkLabel.Text = Me.NetWorkLabel.Text
         theNetwork.Height = Me.Height
+        theNetwork.MaxRowIndex = Me.MaxRowIndex
         Return theNetwork
     End Function
 

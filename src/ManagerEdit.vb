@@ -5,10 +5,14 @@ Public Class ManagerEdit
         Dim temp As New ManagerEdit(host)
         For Each t As ControlEdit In theArray
             Dim t2 As ControlEdit = t.clone
-            ' Each copy becomes its own master, so block links from the source are not carried
-            ' over.
+            ' Each copy starts as its own master; the block links are copied in the next loop.
             t2.MasterEdit = t2
             temp.theArray.Add(t2, "#" & Str(t2.yIndex) & "#" & Str(t2.xIndex))
+        Next
+        For Each t As ControlEdit In theArray
+            Dim t2 As ControlEdit = temp.theArray(t.Keystring)
+            t2.MasterEdit = temp.theArray(t.MasterEdit.Keystring)
+            If t2.MasterEdit IsNot t2 Then t2.MasterEdit.SlaveEdits.Add(t2)
         Next
         Return temp
     End Function
@@ -33,8 +37,8 @@ Public Class ManagerEdit
             t.xIndex += 1
         Next
         For Each t As ControlEdit In tempCol
-            ' Elements pushed past column 32 are dropped for good.
-            If t.xIndex <= 32 Then
+            ' Elements pushed past the last column (31) are dropped for good.
+            If t.xIndex <= 31 Then
                 theArray.Add(t, t.Keystring)
             End If
         Next

@@ -1,7 +1,7 @@
 Option Strict On
 ''' <summary>
 ''' A RichTextBox that rescans the edited line on each change, marks errors by colour and bold, and
-''' keeps its own undo/redo of RTF snapshots.
+''' keeps its own undo/redo of text snapshots.
 ''' </summary>
 Public Class SuperText
 
@@ -50,11 +50,12 @@ Public Class SuperText
 
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
         Me.AcceptsTab = True
         Me.WordWrap = False
         ' This seeds the saved state, so the first edit pushes the initial text onto the undo
         ' stack.
-        Savedo(Me.Rtf)
+        Savedo(Me.Text)
     End Sub
 
     Private Sub SuperText_SelectionChanged( ByVal sender As System.Object, ByVal e As System.EventArgs ) Handles MyBase.SelectionChanged
@@ -84,8 +85,8 @@ Public Class SuperText
         FastScan(GetLineFromCharIndex(NowSelIndex))   '只扫描NowSelIndex所在的行，NowSelIndex保证指向此时因代码或用户原因改动的文字的位置
         ' Only a change made outside Undo/Redo discards the redo stack.
         If NotSaveFlag <= 0 Then ClearRedo()
-        ' The snapshot is taken after scanning, so the stored RTF includes the colouring.
-        Savedo(Me.Rtf)
+        ' The snapshot is the plain text, so Undo/Redo give back the exact earlier text.
+        Savedo(Me.Text)
         RefUndoRedo()
         UnLockPaint()
     End Sub
@@ -304,8 +305,6 @@ Public Class SuperText
         Me.SelectionStart = StartIndex
         Me.SelectionLength = TextLength
         Me.SelectionColor = C
-        ' The font is reset as well, so colouring a line also clears any bold error marking.
-        Me.SelectionFont = New System.Drawing.Font("宋体", 12, System.Drawing.FontStyle.Regular)
     End Function
 
     ''' <summary>
@@ -387,22 +386,26 @@ Public Class SuperText
 
     Public Sub Undo()
         If CanUndo Then
-            ' This stops the text change caused by restoring Rtf from being pushed as a new undo
-            ' entry or from clearing the redo stack.
-            NotSaveFlag = 2
-            RedoLIFO.Add(Me.Rtf)
+            ' Locked, so restoring the text is not pushed as a new undo entry and does not
+            ' clear the redo stack.
+            LockPaint()
+            RedoLIFO.Add(Me.Text)
             ' Collection is 1-based, so item Count is the top of the stack.
-            Me.Rtf = CType(UndoLIFO.Item(UndoLIFO.Count), String)
+            Me.Text = CType(UndoLIFO.Item(UndoLIFO.Count), String)
             UndoLIFO.Remove(UndoLIFO.Count)
+            SaveData = Me.Text
+            UnLockPaint()
         End If
     End Sub
 
     Public Sub Redo()
         If CanRedo Then
-            NotSaveFlag = 2
-            UndoLIFO.Add(Me.Rtf)
-            Me.Rtf = CType(RedoLIFO.Item(RedoLIFO.Count), String)
+            LockPaint()
+            UndoLIFO.Add(Me.Text)
+            Me.Text = CType(RedoLIFO.Item(RedoLIFO.Count), String)
             RedoLIFO.Remove(RedoLIFO.Count)
+            SaveData = Me.Text
+            UnLockPaint()
         End If
     End Sub
 
@@ -411,8 +414,8 @@ Public Class SuperText
     ''' pushes the state before it. The oldest entry (item 1) is dropped beyond 100, so after 101
     ''' edits the first snapshot is gone.
     ''' </summary>
+    Private SaveData As String = ""
     Private Sub Savedo(ByVal SaveString As String)
-        Static SaveData As String = ""
         If NotSaveFlag <= 0 Then
             NotSaveFlag = 0
             UndoLIFO.Add(SaveData)

@@ -339,10 +339,10 @@ Partial Public Class xMainForm
     End Sub
     Public Sub Draw_Box_Handler()
         If Emode = EditMode.LadMode Then
-            '结果在函数返回值中，若没有输入，null引用
+            '结果在函数返回值中，若没有输入，为NULL命令
             Dim Cmd As ClassCMD = GetBoxCommandForm.GetCommand()
-            ' Cmd may be Nothing when no box was chosen. It is passed on unchanged.
-            CType(WorkingForm, SubLADForm).SetCommand(Cmd)
+            ' Cmd is NULL when no box was chosen (Cancel); then nothing is changed.
+            If Cmd IsNot CmdCC.CM("NULL") Then CType(WorkingForm, SubLADForm).SetCommand(Cmd)
         End If
     End Sub
     Public Sub Draw_RDL_Handler()
