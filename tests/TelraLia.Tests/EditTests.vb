@@ -55,4 +55,123 @@ Public Class EditTests
         Assert.Equal("//程序段注释|NETWORK 0|//|LD I0.0|AN I0.2|TON T37,100|NETWORK 1|//|LD I0.3|= Q0.0", Stl(M))
         M.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub RowColumnAndNetworkAreInsertedAndColumn32IsDropped()
+        Dim M As xMainForm = StartMain(Data("edit-or.bap"))
+        Dim L As SubLADForm = M.MainLadForm
+        Dim Count As Integer = L.theNetworkArray.Count
+        L.theNetworkArray(0).OperControl(0, 0)
+        M.Draw_Insert_Network_Handler()
+        Assert.Equal(Count + 1, L.theNetworkArray.Count)
+        M.Draw_DeleteNetwork_Handler()
+        Assert.Equal(Count, L.theNetworkArray.Count)
+        Dim N As ControlNetwork = L.theNetworkArray(0)
+        N.OperControl(0, 31)
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.5")
+        N.OperControl(0, 0)
+        M.Draw_Insert_Col_Handler()
+        M.Draw_Ver_Handler()
+        N.OperControl(1, 0)
+        M.Draw_Ver_Handler()
+        N.OperControl(0, 0)
+        M.Draw_Insert_Row_Handler()
+        Assert.True(N.theEditManager.theArray.Cast(Of ControlEdit).All(Function(E) E.xIndex <= 31 AndAlso E.yIndex > 0))
+        Assert.Contains("LD I0.0|O I0.1|= Q0.0", Stl(M))
+        M.SelectAllToolStripMenuItem.PerformClick()
+        Assert.True(N.Selected)
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub NetworksAreCutAndPastedWithAllRowsAndWholeBoxes()
+        Dim M As xMainForm = StartMain(Data("edit-or.bap"))
+        Dim L As SubLADForm = M.MainLadForm
+        L.theNetworkArray(0).OperControl(0, 0)
+        M.SelectAllToolStripMenuItem.PerformClick()
+        M.CutToolStripMenuItem.PerformClick()
+        Assert.DoesNotContain("I0.1", Stl(M))
+        L.theNetworkArray(1).OperControl(0, 0)
+        M.PasteToolStripMenuItem.PerformClick()
+        Assert.Contains("LD I0.0|O I0.1|= Q0.0", Stl(M))
+        L.theNetworkArray(3).OperControl(0, 0)
+        Typing(Sub() M.Draw_Box_Handler(), "CTU", "C1", "10")
+        M.SelectAllToolStripMenuItem.PerformClick()
+        M.CopyToolStripMenuItem.PerformClick()
+        M.PasteToolStripMenuItem.PerformClick()
+        L.theNetworkArray(3).OperControl(1, 0)
+        M.Draw_DelNode_Handler()
+        Assert.Equal(0, L.theNetworkArray(3).theEditManager.theArray.Count)
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoGoStepByStepInBothModes()
+        Dim M As xMainForm = StartMain()
+        Dim L As SubLADForm = M.MainLadForm
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.0")
+        Typing(Sub() M.Draw_Coil_Handler(), "", "Q0.0")
+        Dim Cells = Function() L.theNetworkArray(0).theEditManager.theArray.Count
+        M.UndoToolStripMenuItem.PerformClick()
+        Assert.Equal(1, Cells())
+        M.UndoToolStripMenuItem.PerformClick()
+        Assert.Equal(0, Cells())
+        M.RedoToolStripMenuItem.PerformClick()
+        M.RedoToolStripMenuItem.PerformClick()
+        Assert.Contains("LD I0.0|= Q0.0", Stl(M))
+        M.语句模式TToolStripMenuItem.PerformClick()
+        Dim T As SuperText = M.MainTextForm.LText
+        Dim Steps As New List(Of String) From {T.Text}
+        For Each S As String In {"//注释一", vbLf & "A I0.1"}
+            T.SelectionStart = T.TextLength
+            T.SelectedText = S
+            Steps.Add(T.Text)
+        Next
+        Assert.Contains("//程序段注释", Steps(0))
+        For i As Integer = 1 To 2
+            M.UndoToolStripMenuItem.PerformClick()
+            Assert.Equal(Steps(2 - i), T.Text)
+        Next
+        For i As Integer = 1 To 2
+            M.RedoToolStripMenuItem.PerformClick()
+            Assert.Equal(Steps(i), T.Text)
+        Next
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub StatementListMarksAWrongLineAndSwitchesBackWhenFixed()
+        Dim M As xMainForm = StartMain(Data("edit-or.bap"))
+        M.语句模式TToolStripMenuItem.PerformClick()
+        Dim T As SuperText = M.MainTextForm.LText
+        Assert.Matches("O\s+I0.1", T.Text)
+        T.SelectionStart = T.TextLength
+        T.SelectedText = vbLf & "XYZ I0.3"
+        Answering(Sub() M.梯形图模式LToolStripMenuItem.PerformClick())
+        Assert.Equal(MManager.EditMode.TextMode, M.Emode)
+        Assert.False(T.Compile(True))
+        T.Select(T.TextLength - 1, 1)
+        Assert.True(T.SelectionFont.Bold)
+        Assert.Equal(Drawing.Color.Red.ToArgb, T.SelectionColor.ToArgb)
+        T.Select(T.TextLength - 8, 8)
+        T.ContextMenuStrip.Items(3).PerformClick()
+        T.SelectedText = "= Q0.1"
+        M.梯形图模式LToolStripMenuItem.PerformClick()
+        Assert.Equal(MManager.EditMode.LadMode, M.Emode)
+        Assert.Contains("LD I0.0|O I0.1|= Q0.0|= Q0.1", Stl(M))
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SymbolNameTypedAsOperandGivesItsAddress()
+        Dim Row As DataRow = xMainForm.SymbolForm.SymbolTable.Rows.Add("I0.3", "START", "")
+        Try
+            Dim M As xMainForm = StartMain()
+            Typing(Sub() M.Draw_Contract_Handler(), "", "START")
+            Assert.Equal("I0.3", M.MainLadForm.theNetworkArray(0).theEditManager.Sentence(0, 0)(0))
+            M.Dispose()
+        Finally
+            xMainForm.SymbolForm.SymbolTable.Rows.Remove(Row)
+        End Try
+    End Sub
 End Class
