@@ -1,0 +1,177 @@
+Public Class EditTests
+    ''' <summary>
+    ''' Runs Action; each operand dialog that comes up gets the next text as operand 1 (and the
+    ''' one after as operand 2 when it shows two), and each box dialog gets the command named Box.
+    ''' </summary>
+    Private Sub Typing(ByVal Action As Action, ByVal Box As String, ByVal ParamArray Texts As String())
+        Dim Q As New Queue(Of String)(Texts)
+        Dim Tmr As New Timer With {.Interval = 100}
+        AddHandler Tmr.Tick, Sub()
+                                 For Each F As FormGetEditInfo In Application.OpenForms.OfType(Of FormGetEditInfo).ToArray
+                                     If F.Tag Is Nothing AndAlso F.Visible Then
+                                         F.Tag = 1
+                                         F.TextBox1.Text = Q.Dequeue
+                                         If F.TextBox2.Visible Then F.TextBox2.Text = Q.Dequeue
+                                         F.OK.PerformClick()
+                                     End If
+                                 Next
+                                 For Each F As FormGetBoxCommand In Application.OpenForms.OfType(Of FormGetBoxCommand).ToArray
+                                     If F.Visible AndAlso F.TreeView1.SelectedNode Is Nothing Then
+                                         F.TreeView1.SelectedNode = Nodes(F.TreeView1.Nodes).First(Function(N) N.Text = Box)
+                                         F.OK.PerformClick()
+                                     End If
+                                 Next
+                             End Sub
+        Tmr.Start()
+        Try
+            Action()
+        Finally
+            Tmr.Stop()
+        End Try
+    End Sub
+
+    Private Function Nodes(ByVal C As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return C.Cast(Of TreeNode).SelectMany(Function(N) {N}.Concat(Nodes(N.Nodes)))
+    End Function
+
+    ''' <summary>The ladder as statement list, one "|" between sentences, spaces collapsed.</summary>
+    Private Function Stl(ByVal M As xMainForm) As String
+        Dim P As New Collection
+        Assert.True(M.LadGetInfo(P))
+        Return String.Join("|", P.Cast(Of ClassSentence).Select(Function(S) Text.RegularExpressions.Regex.Replace(S.SentenceString, "\s+", " ")))
+    End Function
+
+    <Fact>
+    Public Sub ContactsBoxAndCoilAreDrawnAndBoxCancelKeepsTheCell()
+        Dim M As xMainForm = StartMain()
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.0")
+        Typing(Sub() M.Draw_CloseContract_Handler(), "", "I0.2")
+        Typing(Sub() M.Draw_Box_Handler(), "TON", "T37", "100")
+        M.MainLadForm.theNetworkArray(0).OperControl(0, 1)
+        Answering(Sub() M.Draw_Box_Handler(), {DialogResult.Cancel})
+        M.MainLadForm.theNetworkArray(1).OperControl(0, 0)
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.3")
+        Typing(Sub() M.Draw_Coil_Handler(), "", "Q0.0")
+        Assert.Equal("//程序段注释|NETWORK 0|//|LD I0.0|AN I0.2|TON T37,100|NETWORK 1|//|LD I0.3|= Q0.0", Stl(M))
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub RowColumnAndNetworkAreInsertedAndColumn32IsDropped()
+        Dim M As xMainForm = StartMain(Data("edit-or.bap"))
+        Dim L As SubLADForm = M.MainLadForm
+        Dim Count As Integer = L.theNetworkArray.Count
+        L.theNetworkArray(0).OperControl(0, 0)
+        M.Draw_Insert_Network_Handler()
+        Assert.Equal(Count + 1, L.theNetworkArray.Count)
+        M.Draw_DeleteNetwork_Handler()
+        Assert.Equal(Count, L.theNetworkArray.Count)
+        Dim N As ControlNetwork = L.theNetworkArray(0)
+        N.OperControl(0, 31)
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.5")
+        N.OperControl(0, 0)
+        M.Draw_Insert_Col_Handler()
+        M.Draw_Ver_Handler()
+        N.OperControl(1, 0)
+        M.Draw_Ver_Handler()
+        N.OperControl(0, 0)
+        M.Draw_Insert_Row_Handler()
+        Assert.True(N.theEditManager.theArray.Cast(Of ControlEdit).All(Function(E) E.xIndex <= 31 AndAlso E.yIndex > 0))
+        Assert.Contains("LD I0.0|O I0.1|= Q0.0", Stl(M))
+        M.SelectAllToolStripMenuItem.PerformClick()
+        Assert.True(N.Selected)
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub NetworksAreCutAndPastedWithAllRowsAndWholeBoxes()
+        Dim M As xMainForm = StartMain(Data("edit-or.bap"))
+        Dim L As SubLADForm = M.MainLadForm
+        L.theNetworkArray(0).OperControl(0, 0)
+        M.SelectAllToolStripMenuItem.PerformClick()
+        M.CutToolStripMenuItem.PerformClick()
+        Assert.DoesNotContain("I0.1", Stl(M))
+        L.theNetworkArray(1).OperControl(0, 0)
+        M.PasteToolStripMenuItem.PerformClick()
+        Assert.Contains("LD I0.0|O I0.1|= Q0.0", Stl(M))
+        L.theNetworkArray(3).OperControl(0, 0)
+        Typing(Sub() M.Draw_Box_Handler(), "CTU", "C1", "10")
+        M.SelectAllToolStripMenuItem.PerformClick()
+        M.CopyToolStripMenuItem.PerformClick()
+        M.PasteToolStripMenuItem.PerformClick()
+        L.theNetworkArray(3).OperControl(1, 0)
+        M.Draw_DelNode_Handler()
+        Assert.Equal(0, L.theNetworkArray(3).theEditManager.theArray.Count)
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoGoStepByStepInBothModes()
+        Dim M As xMainForm = StartMain()
+        Dim L As SubLADForm = M.MainLadForm
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.0")
+        Typing(Sub() M.Draw_Coil_Handler(), "", "Q0.0")
+        Dim Cells = Function() L.theNetworkArray(0).theEditManager.theArray.Count
+        M.UndoToolStripMenuItem.PerformClick()
+        Assert.Equal(1, Cells())
+        M.UndoToolStripMenuItem.PerformClick()
+        Assert.Equal(0, Cells())
+        M.RedoToolStripMenuItem.PerformClick()
+        M.RedoToolStripMenuItem.PerformClick()
+        Assert.Contains("LD I0.0|= Q0.0", Stl(M))
+        M.语句模式TToolStripMenuItem.PerformClick()
+        Dim T As SuperText = M.MainTextForm.LText
+        Dim Steps As New List(Of String) From {T.Text}
+        For Each S As String In {"//注释一", vbLf & "A I0.1"}
+            T.SelectionStart = T.TextLength
+            T.SelectedText = S
+            Steps.Add(T.Text)
+        Next
+        Assert.Contains("//程序段注释", Steps(0))
+        For i As Integer = 1 To 2
+            M.UndoToolStripMenuItem.PerformClick()
+            Assert.Equal(Steps(2 - i), T.Text)
+        Next
+        For i As Integer = 1 To 2
+            M.RedoToolStripMenuItem.PerformClick()
+            Assert.Equal(Steps(i), T.Text)
+        Next
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub StatementListMarksAWrongLineAndSwitchesBackWhenFixed()
+        Dim M As xMainForm = StartMain(Data("edit-or.bap"))
+        M.语句模式TToolStripMenuItem.PerformClick()
+        Dim T As SuperText = M.MainTextForm.LText
+        Assert.Matches("O\s+I0.1", T.Text)
+        T.SelectionStart = T.TextLength
+        T.SelectedText = vbLf & "XYZ I0.3"
+        Answering(Sub() M.梯形图模式LToolStripMenuItem.PerformClick())
+        Assert.Equal(MManager.EditMode.TextMode, M.Emode)
+        Assert.False(T.Compile(True))
+        T.Select(T.TextLength - 1, 1)
+        Assert.True(T.SelectionFont.Bold)
+        Assert.Equal(Drawing.Color.Red.ToArgb, T.SelectionColor.ToArgb)
+        T.Select(T.TextLength - 8, 8)
+        T.ContextMenuStrip.Items(3).PerformClick()
+        T.SelectedText = "= Q0.1"
+        M.梯形图模式LToolStripMenuItem.PerformClick()
+        Assert.Equal(MManager.EditMode.LadMode, M.Emode)
+        Assert.Contains("LD I0.0|O I0.1|= Q0.0|= Q0.1", Stl(M))
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SymbolNameTypedAsOperandGivesItsAddress()
+        Dim Row As DataRow = xMainForm.SymbolForm.SymbolTable.Rows.Add("I0.3", "START", "")
+        Try
+            Dim M As xMainForm = StartMain()
+            Typing(Sub() M.Draw_Contract_Handler(), "", "START")
+            Assert.Equal("I0.3", M.MainLadForm.theNetworkArray(0).theEditManager.Sentence(0, 0)(0))
+            M.Dispose()
+        Finally
+            xMainForm.SymbolForm.SymbolTable.Rows.Remove(Row)
+        End Try
+    End Sub
+End Class
