@@ -164,9 +164,9 @@ Public Class EditTests
 
     <Fact>
     Public Sub SymbolNameTypedAsOperandGivesItsAddress()
+        Dim M As xMainForm = StartMain()
         Dim Row As DataRow = xMainForm.SymbolForm.SymbolTable.Rows.Add("I0.3", "START", "")
         Try
-            Dim M As xMainForm = StartMain()
             Typing(Sub() M.Draw_Contract_Handler(), "", "START")
             Assert.Equal("I0.3", M.MainLadForm.theNetworkArray(0).theEditManager.Sentence(0, 0)(0))
             M.Dispose()
