@@ -87,9 +87,9 @@ Public Module A521_CommuRS
             Return SPort.BaudRate
         End Get
         Set(ByVal value As Integer)
-            ' Any rate outside the four listed falls back to 9600 rather than failing.
+            ' Any rate outside the five listed falls back to 9600 rather than failing.
             Select Case value
-                Case 9600, 19200, 38400, 115200
+                Case 9600, 19200, 38400, 57600, 115200
                     SPort.BaudRate = value
                 Case Else
                     SPort.BaudRate = 9600
@@ -227,7 +227,7 @@ Public Module A521_CommuRS
         End If
     End Function
 
-    Private Sub PullAll()
+    Private Sub PullAll() Handles RcCycTmr.Tick
         Dim LG As Integer = SPort.BytesToRead
         If LG = 0 Then Exit Sub '读进零字节不是问题
         ' An expired inter-byte timer means these bytes start a new frame, so the counter restarts

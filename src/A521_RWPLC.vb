@@ -262,7 +262,7 @@ Module A521_RWPLC
         End Function
         Private Function FAdrBS(ByVal iStr As String, ByVal iBNL As Integer, Optional ByVal IsBit As Boolean = False) As Byte()
             If IsBit Then
-                If (BK And MManager.BinKind.TB) = MManager.BinKind.TB OrElse (BK And MManager.BinKind.TB) = MManager.BinKind.CB Then
+                If (BK And MManager.BinKind.TB) = MManager.BinKind.TB OrElse (BK And MManager.BinKind.CB) = MManager.BinKind.CB Then
                     ' Bit number n is split into byte n >> 3 and bit n And 7: "13" gives byte 1,
                     ' bit 5, mask &H20, and the bit index goes into the upper three bits of nBK.
                     nMask = 1 << (CByte(iStr) And 7 And 7)

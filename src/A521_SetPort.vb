@@ -36,7 +36,7 @@ Public Class A521_SetPort
             If Parity = IO.Ports.Parity.None Then
                 Return 8
             Else
-                Return 9
+                Return 8
             End If
         End Get
     End Property
