@@ -110,7 +110,7 @@ Module PlcDevice
         Dim D As Byte() = New Byte(N - 7) {} ' the request's bytes after the command, without CRC
         Array.Copy(Q, 4, D, 0, N - 6)
         Requests += 1
-        Console.WriteLine("request " & Cmd & ", " & N & " bytes")
+        Console.WriteLine("request " & Cmd & ": " & Hex(D))
         Select Case Cmd
             Case 1
                 Records.Clear()
@@ -189,6 +189,7 @@ Module PlcDevice
         Next
         Dim R As Integer = Crc(F, F.Length - 2)
         F(F.Length - 2) = CByte(R And &HFF) : F(F.Length - 1) = CByte(R >> 8)
+        Console.WriteLine("answer " & Cmd & ": " & Hex(Data))
         Reply = F
     End Sub
 

@@ -1,0 +1,306 @@
+''' <summary>
+''' PLC jobs 16-23 from the program's menus against the device stand-in (stubs/PlcDevice) on a
+''' socat pty pair, which each test starts through stubs/plc-device.sh and stops again.
+''' </summary>
+Public Class PlcLinkTests
+    Implements IDisposable
+
+    <Runtime.InteropServices.DllImport("__Internal")>
+    Private Shared Sub mono_dllmap_insert(ByVal Image As IntPtr, ByVal Dll As String, ByVal Func As String, ByVal TDll As String, ByVal TFunc As String)
+    End Sub
+
+    Shared Sub New()
+        ' What stubs/plc-device.sh's mono.config does for the program: a pty has no modem lines.
+        mono_dllmap_insert(IntPtr.Zero, "MonoPosixHelper", "set_signal", "/usr/lib/libMonoPosixHelper.so", "tcdrain")
+    End Sub
+
+    ReadOnly Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "plc-" & Guid.NewGuid.ToString("N"))
+    Dim Dev As Process
+    Dim Main As xMainForm
+
+    ''' <summary>Starts the stand-in (with a code image if given) and the program on sample.bap.</summary>
+    Private Sub Link(Optional ByVal Image As String = "", Optional ByVal Open As Boolean = True, Optional ByVal File As String = "sample.bap")
+        Dim Script As String = Data(IO.Path.Combine("..", "..", "stubs", "plc-device.sh"))
+        Dev = Process.Start(New ProcessStartInfo("bash", """" & Script & """ " & Dir & " " & Image) With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+        Dev.BeginOutputReadLine()
+        Do Until IO.File.Exists(Dir & "/plc.state")
+            Threading.Thread.Sleep(50)
+        Loop
+        Main = StartMain(Data(File))
+        If Open Then A521_CommuRS.OpenPort(Dir & "/pc", 9600, IO.Ports.Parity.None, 8, 1, 1000)
+        Messages.Clear()
+    End Sub
+
+    Private Function State() As String
+        Return IO.File.ReadAllText(Dir & "/plc.state")
+    End Function
+
+    ''' <summary>Sets the stand-in's memory: "AREA ADDR W VALUE".</summary>
+    Private Sub SetAtDevice(ByVal Line As String)
+        Dim Before As String = State()
+        Dev.StandardInput.WriteLine(Line)
+        Do While State() = Before
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>Clicks a menu item; each modal dialog meanwhile goes to the next handler (OK when
+    ''' none is left), and its text is recorded in Messages.</summary>
+    Private Sub Click(ByVal Item As ToolStripItem, ByVal ParamArray Handlers As Action(Of Form)())
+        Dim Queue As New Queue(Of Action(Of Form))(Handlers)
+        Dim Seen As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim Tmr As New Timer With {.Interval = 100}
+        AddHandler Tmr.Tick, Sub()
+                                 For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray
+                                     If F.Modal AndAlso F.Visible AndAlso Not Seen.Contains(F) Then
+                                         Seen.Add(F)
+                                         Dim Text As Reflection.FieldInfo = F.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                         Messages.Add(F.Text & "|" & If(Text Is Nothing, "", Text.GetValue(F)))
+                                         If Queue.Count > 0 Then Queue.Dequeue()(F) Else F.DialogResult = DialogResult.OK
+                                     End If
+                                 Next
+                             End Sub
+        Tmr.Start()
+        Try
+            Item.PerformClick()
+        Finally
+            Tmr.Stop()
+        End Try
+    End Sub
+
+    Private Shared Function Ctl(ByVal F As Form, ByVal Name As String) As Control
+        Return F.Controls.Find(Name, True)(0)
+    End Function
+
+    ''' <summary>Types Text into the named box and clicks the named button; with no names, into
+    ''' the first text box, then OK.</summary>
+    Private Shared Function Typing(ByVal Text As String, Optional ByVal Name As String = "", Optional ByVal Button As String = "") As Action(Of Form)
+        Return Sub(F)
+                   If Name = "" Then
+                       AllControls(F).OfType(Of TextBox).First.Text = Text
+                       F.DialogResult = DialogResult.OK
+                   Else
+                       Ctl(F, Name).Text = Text
+                       CType(Ctl(F, Button), Button).PerformClick()
+                   End If
+               End Sub
+    End Function
+
+    Private Shared Function AllControls(ByVal C As Control) As IEnumerable(Of Control)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(AllControls(X)))
+    End Function
+
+    Private Sub Wait(ByVal Ms As Integer)
+        Dim Until As Date = Now.AddMilliseconds(Ms)
+        Do While Now < Until
+            Application.DoEvents()
+        Loop
+    End Sub
+
+    ''' <summary>Waits until the stand-in's state file contains Text (the last frame of a job may
+    ''' still be on its way) and returns the state.</summary>
+    Private Function StateWith(ByVal Text As String) As String
+        Dim Until As Date = Now.AddSeconds(6)
+        Do Until State().Contains(Text) OrElse Now > Until
+            Wait(20)
+        Loop
+        Return State()
+    End Function
+
+    ''' <summary>Fills an empty status table with rows "address format" and returns its 目前值.</summary>
+    Private Function StatusRows(ByVal ParamArray Addrs As String()) As String()
+        Dim T As DataTable = Main.StatusForm.STable
+        If T.Rows.Count = 0 Then
+            For Each A As String In Addrs
+                Dim R As DataRow = T.NewRow
+                R("地址") = A.Split(" "c)(0)
+                R("格式") = A.Split(" "c)(1)
+                T.Rows.Add(R)
+            Next
+        End If
+        Return T.Rows.Cast(Of DataRow).Select(Function(R) CStr(R("目前值") & "")).ToArray
+    End Function
+
+    <Fact>
+    Public Sub PortDialogAndConnectReachTheDeviceAndWrongAddressEndsInErrorBox()
+        Link(Open:=False)
+        Click(Main.通讯MToolStripMenuItem, Sub(F)
+                                          Ctl(F, "SelCom").Text = Dir & "/pc"
+                                          Ctl(F, "Sel_Baud").Text = "57600"
+                                          CType(Ctl(F, "OK_Button"), Button).PerformClick()
+                                      End Sub)
+        Messages.Clear()
+        Click(Main.连接PLCNToolStripMenuItem)
+        Assert.Empty(Messages)
+        Assert.Contains("requests 1" & vbLf, State())
+        Assert.Equal(57600, A521_CommuRS.SPBaudRate)
+        ' With a parity the dialog hands SerialPort 8 data bits, not 9.
+        Click(Main.通讯MToolStripMenuItem, Sub(F)
+                                          Ctl(F, "Sel_Adr").Text = "2"
+                                          Ctl(F, "Sel_Parity").Text = "偶校验"
+                                          CType(Ctl(F, "OK_Button"), Button).PerformClick()
+                                      End Sub)
+        Assert.Equal(8, Main.PortSetForm.Databits)
+        Click(Main.通讯MToolStripMenuItem, Sub(F)
+                                          Ctl(F, "Sel_Parity").Text = "无校验"
+                                          CType(Ctl(F, "OK_Button"), Button).PerformClick()
+                                      End Sub)
+        Messages.Clear()
+        Click(Main.连接PLCNToolStripMenuItem)
+        Assert.Equal({"|与PLC通讯错误，请确认PLC是否已经与PC可靠连接并处在正确的状态"}, Messages.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub RunStopAndRestartSetTheRunState()
+        Link()
+        Click(Main.运行RToolStripMenuItem)
+        Assert.Contains("run 1" & vbLf, State())
+        Click(Main.停止SToolStripMenuItem)
+        Assert.Contains("run 0" & vbLf, State())
+        Click(Main.重启EToolStripMenuItem)
+        Assert.Contains("run 1" & vbLf & "restarts 1" & vbLf, StateWith("restarts 1"))
+        Assert.Equal(3, Messages.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SingleAndMultiScanReachTheDeviceWithTheirCounts()
+        Link()
+        Click(Main.单周期扫描SToolStripMenuItem)
+        Assert.Contains("scans 1" & vbLf, State())
+        Click(Main.多周期扫描MToolStripMenuItem, Typing("3"))
+        Assert.Contains("scans 4" & vbLf, State())
+        Click(Main.多周期扫描MToolStripMenuItem, Typing("200"))
+        Assert.Contains("输入数字超出范围", Messages.Last)
+        Assert.Contains("scans 4" & vbLf, State())
+    End Sub
+
+    <Fact>
+    Public Sub StatusTableReadsWritesAndFollowsTheDevice()
+        Link()
+        For Each L As String In {"I 0.0 0 1", "M 1 1 7", "V 2 2 1234", "T 37 2 55", "C 5 2 9"}
+            SetAtDevice(L)
+        Next
+        StatusRows("I0.0 位", "MB1 无符号值", "VW2 有符号值", "T37 有符号值", "C5 无符号值")
+        Click(Main.读状态RToolStripMenuItem)
+        Assert.Equal({"ON", "7", "1234", "55", "9"}, StatusRows())
+        Main.StatusForm.STable.Rows(2)("写入值") = "-2"
+        Click(Main.写状态WToolStripMenuItem)
+        Assert.Contains("mem V 2 254" & vbLf & "mem V 3 255" & vbLf, State())
+        Click(Main.连续读状态CToolStripMenuItem)
+        SetAtDevice("M 1 1 9")
+        Dim Until As Date = Now.AddSeconds(5)
+        Do Until StatusRows()(1) = "9" OrElse Now > Until
+            Wait(50)
+        Loop
+        Click(Main.连续读状态CToolStripMenuItem)
+        Assert.Equal({"ON", "9", "-2", "55", "9"}, StatusRows())
+    End Sub
+
+    ''' <summary>A 64 KiB code image holding "LD I0.0 / = Q0.1" as PIC18 code made with ASMBIN, with
+    ''' the area table at F000 and the start/end table at FF00 that upload reads first.</summary>
+    Private Function CodeImage() As String
+        Const Calu As Byte = &H10, StAddr As Integer = &H1000
+        Dim Img(65535) As Byte
+        For i As Integer = 0 To 65535
+            Img(i) = &HFF
+        Next
+        Dim Acc As ASMBIN.a = ASMBIN.a.Access, b0 As ASMBIN.b = ASMBIN.b.b0, B1 As Byte() = ASMBIN.cmd_MOVLB(ASMBIN.BSRn.BSR1)
+        Dim Code As New List(Of Byte)
+        For Each W As Byte() In {ASMBIN.cmd_RLNCF(Calu, ASMBIN.d.f, Acc), ASMBIN.cmd_BCF(Calu, b0, Acc), B1, ASMBIN.cmd_BTFSC(0, b0, ASMBIN.a.uBsr), ASMBIN.cmd_BSF(Calu, b0, Acc),
+                                 B1, ASMBIN.cmd_BTFSS(Calu, b0, Acc), ASMBIN.cmd_BCF(&H10, ASMBIN.b.b1), ASMBIN.cmd_BTFSC(Calu, b0, Acc), ASMBIN.cmd_BSF(&H10, ASMBIN.b.b1)}
+            Code.AddRange(W)
+        Next
+        Code.CopyTo(Img, StAddr)
+        Dim Areas As Integer() = {&H100, &H110, &H120, &H140, &HB40, &HB50, &HC18, &HC1D, &HC25}
+        For i As Integer = 0 To 8
+            BitConverter.GetBytes(CShort(Areas(i))).CopyTo(Img, &HF000 + i * 2)
+        Next
+        Dim k As Integer = &HFF00
+        For Each A As Integer In {StAddr, StAddr + 64, &HE8 + Calu * 256, &H800, &H810, &H820, &H830, &H840, &H900, &HA00, &HB00, &HC00}
+            BitConverter.GetBytes(CUShort(A)).CopyTo(Img, k)
+            k += 2
+        Next
+        IO.Directory.CreateDirectory(Dir)
+        IO.File.WriteAllBytes(Dir & "/code.bin", Img)
+        Return Dir & "/code.bin"
+    End Function
+
+    Private Shared Function Answer(ByVal R As DialogResult) As Action(Of Form)
+        Return Sub(F) F.DialogResult = R
+    End Function
+
+    Private Shared Function SetPassword(ByVal Pw As String) As Action(Of Form)
+        Return Sub(F)
+                   Ctl(F, "SetPassword1").Text = Pw
+                   Ctl(F, "SetPassword2").Text = Pw
+                   CType(Ctl(F, "OK"), Button).PerformClick()
+               End Sub
+    End Function
+
+    Private Function Records() As String()
+        Dim S As String = State()
+        Return S.Substring(S.IndexOf("records ")).Split(CChar(vbLf)).Skip(1).Where(Function(L) L <> "").ToArray
+    End Function
+
+    <Fact>
+    Public Sub DownloadDeliversTheCompiledRecordsAndEncryptedDownloadStoresThePassword()
+        Link(File:="compile-sub.bap")
+        Click(Main.下载DToolStripMenuItem, Answer(DialogResult.OK), Answer(DialogResult.No))
+        Dim Col As New Collection
+        Main.CompileASM(Col)
+        Dim Sent As String() = Col.Cast(Of Byte()).Select(Function(B) BitConverter.ToString(B).Replace("-", " ")).ToArray
+        Assert.Equal(Sent, Records())
+        Assert.Contains("info 03 03 FF ", State())
+        Click(Main.加密下载LToolStripMenuItem, Answer(DialogResult.OK), SetPassword("abc123"), Answer(DialogResult.No))
+        Assert.Equal(Sent.Length + 1, Records().Length)
+        Assert.Contains("info 03 03 A5 FF 61 62 63 31 32 33 20 20 ", State())
+    End Sub
+
+    <Fact>
+    Public Sub UploadAsksForThePasswordAndShowsTheImageAsStatements()
+        Link(CodeImage())
+        Click(Main.加密下载LToolStripMenuItem, Answer(DialogResult.OK), SetPassword("abc123"), Answer(DialogResult.No))
+        Click(Main.上载UToolStripMenuItem, Answer(DialogResult.No), Typing("abc", "PasswordText", "OK"))
+        Assert.Contains("密码校验错误", Messages.Last)
+        Click(Main.上载UToolStripMenuItem, Answer(DialogResult.No), Typing("abc123", "PasswordText", "OK"))
+        Assert.Equal({"LD I0.0", "= Q0.1"}, Main.MainTextForm.LText.Lines.Select(Function(L) L.Trim).Where(Function(L) L <> "" AndAlso Not L.StartsWith("NETWORK")).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub LadderMonitoringShowsContactsAndCounterBitsFromTheDevice()
+        Link(File:="compile-sub.bap")
+        SetAtDevice("I 0.0 0 1")
+        SetAtDevice("CB 1.5 0 1")
+        Click(Main.梯形图监控LToolStripMenuItem)
+        A521_RWPLC.ReadPLCReg("C13", False, 0)
+        Wait(1000)
+        Assert.Equal({"1", "0", "1"}, {A521_RWPLC.ReadPLCReg("I0.0", False, 0), A521_RWPLC.ReadPLCReg("I0.1", False, 0), A521_RWPLC.ReadPLCReg("C13", False, 0)})
+        Click(Main.梯形图监控LToolStripMenuItem)
+        Assert.False(A521_RWPLC.Watching)
+    End Sub
+
+    <Fact>
+    Public Sub ForceSetsQ01AndI02AtTheDeviceAndUnforceClearsThem()
+        Link()
+        Click(Main.输入输出强制FToolStripMenuItem, Sub(F)
+                                                   CType(Ctl(F, "BtForceSwitch"), Button).PerformClick()
+                                                   CType(Ctl(F, "FQ01"), CheckBox).Checked = True
+                                                   CType(Ctl(F, "BQ01"), Button).PerformClick()
+                                                   CType(Ctl(F, "FI02"), CheckBox).Checked = True
+                                                   CType(Ctl(F, "BI02"), Button).PerformClick()
+                                                   F.Hide()
+                                               End Sub)
+        Assert.Contains(" Qor 02 00 ", State())
+        Assert.Contains(" Ior 04 00 ", State())
+        Main.GetType.GetMethod("Debug_UnforceAll_Handler", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, Nothing)
+        Assert.Contains(" Qor 00 00 ", State())
+        Assert.Contains(" Ior 00 00 ", State())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Main IsNot Nothing Then Main.Dispose()
+        Dev.StandardInput.Close()
+        Dev.WaitForExit(5000)
+        IO.Directory.Delete(Dir, True)
+    End Sub
+End Class
