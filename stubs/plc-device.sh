@@ -8,6 +8,7 @@
 #                 MONO_CONFIG=DIR/mono.config so that its SerialPort can open DIR/pc.
 #   IMAGE         optional 64 KiB code image the device answers uploads from (else all 0xFF).
 # Lines "AREA ADDR W VALUE" on standard input set the device's memory; end of input stops it.
+# DIR/pids holds the process ids of the stand-in and socat.
 set -u
 here=$(cd "$(dirname "$0")" && pwd)
 dir=${1:?usage: plc-device.sh DIR [IMAGE]}
@@ -18,5 +19,7 @@ rm -f "$dir/pc" "$dir/plc" "$dir/plc.state"
 socat pty,raw,echo=0,link="$dir/pc" pty,raw,echo=0,link="$dir/plc" &
 pair=$!
 while [ ! -e "$dir/pc" ] || [ ! -e "$dir/plc" ]; do sleep 0.05; done
-MONO_CONFIG="$dir/mono.config" mono "$here/PlcDevice/bin/Debug/net48/PlcDevice.exe" "$dir/plc" "$@"
+MONO_CONFIG="$dir/mono.config" mono "$here/PlcDevice/bin/Debug/net48/PlcDevice.exe" "$dir/plc" "$@" <&0 &
+echo $! $pair >"$dir/pids"
+wait $!
 kill $pair

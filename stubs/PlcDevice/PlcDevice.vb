@@ -22,6 +22,7 @@ Module PlcDevice
     Dim Info(63) As Byte
     Dim Config(23) As Byte
     Dim Mem(14)() As Byte
+    ReadOnly Used As New SortedSet(Of Integer) ' area << 20 Or offset of each byte ever stored
     Dim QAnd(15) As Byte, QOr(15) As Byte, IAnd(15) As Byte, IOr(15) As Byte
     Dim Code(65535) As Byte
     Dim Reply As Byte() ' sent once the state is written
@@ -204,6 +205,9 @@ Module PlcDevice
     Sub Store(ByVal K As Integer, ByVal Adr As Integer, ByVal W As Integer, ByVal V As Byte(), ByVal At As Integer)
         Dim M As Byte() = Mem(K And &H1F)
         Dim O As Integer = Offset(K And &H1F, Adr)
+        For i As Integer = 0 To Math.Max(W, 1) - 1
+            Used.Add(((K And &H1F) << 20) Or (O + i))
+        Next
         If W = 0 Then
             Dim Bit As Byte = CByte(1 << (K >> 5))
             If V(At) <> 0 Then M(O) = M(O) Or Bit Else M(O) = M(O) And Not Bit
@@ -242,11 +246,9 @@ Module PlcDevice
         S.AppendLine("requests " & Requests & vbLf & "run " & If(Running, 1, 0) & vbLf & "restarts " & Restarts & vbLf & "scans " & Scans & vbLf & "debug " & If(Debugging, 1, 0))
         S.AppendLine("info " & Hex(Info))
         S.AppendLine("force Qand " & Hex(QAnd) & " Qor " & Hex(QOr) & " Iand " & Hex(IAnd) & " Ior " & Hex(IOr))
-        For k As Integer = 0 To 14
-            For i As Integer = 0 To Mem(k).Length - 1
-                Dim W As Integer = Offset(k, 1)
-                If Mem(k)(i) <> 0 Then S.AppendLine("mem " & Areas(k) & " " & (i \ W) & If(W > 1, "+" & (i Mod W), "") & " " & Mem(k)(i))
-            Next
+        For Each U As Integer In Used
+            Dim k As Integer = U >> 20, i As Integer = U And &HFFFFF, W As Integer = Offset(k, 1)
+            If Mem(k)(i) <> 0 Then S.AppendLine("mem " & Areas(k) & " " & (i \ W) & If(W > 1, "+" & (i Mod W), "") & " " & Mem(k)(i))
         Next
         S.AppendLine("records " & Records.Count)
         For Each Rec As Byte() In Records

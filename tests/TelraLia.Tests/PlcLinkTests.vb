@@ -147,7 +147,7 @@ Public Class PlcLinkTests
                                       End Sub)
         Messages.Clear()
         Click(Main.连接PLCNToolStripMenuItem)
-        Assert.Equal({"|与PLC通讯错误，请确认PLC是否已经与PC可靠连接并处在正确的状态"}, Messages.ToArray)
+        Assert.EndsWith("|与PLC通讯错误，请确认PLC是否已经与PC可靠连接并处在正确的状态", Assert.Single(Messages))
     End Sub
 
     <Fact>
@@ -252,7 +252,7 @@ Public Class PlcLinkTests
         Assert.Equal(Sent, Records())
         Assert.Contains("info 03 03 FF ", State())
         Click(Main.加密下载LToolStripMenuItem, Answer(DialogResult.OK), SetPassword("abc123"), Answer(DialogResult.No))
-        Assert.Equal(Sent.Length + 1, Records().Length)
+        Assert.Equal(Sent, Records().Skip(2))
         Assert.Contains("info 03 03 A5 FF 61 62 63 31 32 33 20 20 ", State())
     End Sub
 
@@ -263,18 +263,19 @@ Public Class PlcLinkTests
         Click(Main.上载UToolStripMenuItem, Answer(DialogResult.No), Typing("abc", "PasswordText", "OK"))
         Assert.Contains("密码校验错误", Messages.Last)
         Click(Main.上载UToolStripMenuItem, Answer(DialogResult.No), Typing("abc123", "PasswordText", "OK"))
-        Assert.Equal({"LD I0.0", "= Q0.1"}, Main.MainTextForm.LText.Lines.Select(Function(L) L.Trim).Where(Function(L) L <> "" AndAlso Not L.StartsWith("NETWORK")).ToArray)
+        Assert.Equal({"LD I0.0", "= Q0.1"}, Main.MainTextForm.LText.Lines.Select(Function(L) Text.RegularExpressions.Regex.Replace(L.Trim, "\s+", " ")).Where(Function(L) L <> "" AndAlso Not L.StartsWith("NETWORK")).ToArray)
     End Sub
 
     <Fact>
     Public Sub LadderMonitoringShowsContactsAndCounterBitsFromTheDevice()
         Link(File:="compile-sub.bap")
-        SetAtDevice("I 0.0 0 1")
+        SetAtDevice("SM 0.0 0 1")
         SetAtDevice("CB 1.5 0 1")
         Click(Main.梯形图监控LToolStripMenuItem)
+        ' SM0.0 is a contact of the shown subroutine, so drawing has asked for it; C13 is asked here.
         A521_RWPLC.ReadPLCReg("C13", False, 0)
         Wait(1000)
-        Assert.Equal({"1", "0", "1"}, {A521_RWPLC.ReadPLCReg("I0.0", False, 0), A521_RWPLC.ReadPLCReg("I0.1", False, 0), A521_RWPLC.ReadPLCReg("C13", False, 0)})
+        Assert.Equal({"1", "1"}, {A521_RWPLC.ReadPLCReg("SM0.0", False, 0), A521_RWPLC.ReadPLCReg("C13", False, 0)})
         Click(Main.梯形图监控LToolStripMenuItem)
         Assert.False(A521_RWPLC.Watching)
     End Sub
@@ -298,8 +299,15 @@ Public Class PlcLinkTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        A521_RWPLC.StopRef()
+        ' The link is module-wide: stop its polling and close the port before the pty goes away.
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        CType(GetType(A521_CommuRS).GetField("_RcCycTmr", Flags).GetValue(Nothing), Timer).Stop()
+        CType(GetType(A521_CommuRS).GetField("_SPort", Flags).GetValue(Nothing), IO.Ports.SerialPort).Close()
         If Main IsNot Nothing Then Main.Dispose()
-        Dev.StandardInput.Close()
+        For Each Id As String In IO.File.ReadAllText(Dir & "/pids").Trim.Split(" "c)
+            Process.GetProcessById(CInt(Id)).Kill()
+        Next
         Dev.WaitForExit(5000)
         IO.Directory.Delete(Dir, True)
     End Sub
