@@ -5,7 +5,7 @@ Public Class CoupleTests
     Private Function Compile(ByVal Program As String, ByRef Errors As String) As Boolean
         Dim File As String = IO.Path.GetTempFileName
         IO.File.WriteAllText(File, Program.Replace("|", vbNewLine) & vbNewLine)
-        Dim Main As xMainForm = StartMain(File, {DialogResult.Yes})
+        Dim Main As xMainForm = StartMain(File, DialogResult.Yes)
         Try
             Compile = Main.CompileAll()
             Errors = String.Join(vbLf, Main.ErrorListBox.Items.Cast(Of String))

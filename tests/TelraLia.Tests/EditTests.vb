@@ -48,7 +48,7 @@ Public Class EditTests
         Typing(Sub() M.Draw_CloseContract_Handler(), "", "I0.2")
         Typing(Sub() M.Draw_Box_Handler(), "TON", "T37", "100")
         M.MainLadForm.theNetworkArray(0).OperControl(0, 1)
-        Answering(Sub() M.Draw_Box_Handler(), {DialogResult.Cancel})
+        Answering(Sub() M.Draw_Box_Handler(), Answer(DialogResult.Cancel))
         M.MainLadForm.theNetworkArray(1).OperControl(0, 0)
         Typing(Sub() M.Draw_Contract_Handler(), "", "I0.3")
         Typing(Sub() M.Draw_Coil_Handler(), "", "Q0.0")

@@ -11,9 +11,9 @@ Public Module Helpers
         Return IO.Path.GetFullPath(IO.Path.Combine(DataDir, Name))
     End Function
 
-    Public Function StartMain(Optional ByVal FileName As String = "", Optional ByVal Answers As DialogResult() = Nothing) As xMainForm
+    Public Function StartMain(Optional ByVal FileName As String = "", Optional ByVal Reply As DialogResult = DialogResult.OK) As xMainForm
         Dim Main As xMainForm = Nothing
-        Answering(Sub() Main = New xMainForm(FileName), Answers)
+        Answering(Sub() Main = New xMainForm(FileName), Answer(Reply))
         Main.Show()
         Application.DoEvents()
         Return Main
@@ -22,18 +22,22 @@ Public Module Helpers
     Public Messages As New List(Of String)
 
     ''' <summary>
-    ''' Runs Action; each modal dialog that comes up meanwhile is recorded (its text and its labels'
-    ''' text) and closed with the next answer (OK when none is left).
+    ''' Runs Action; each modal dialog that comes up meanwhile is recorded in Messages (a message
+    ''' box's text, else the dialog's title) and handed to the next handler (Answer(OK) when none is
+    ''' left). Returns what this call recorded, joined by "|".
     ''' </summary>
-    Public Sub Answering(ByVal Action As Action, Optional ByVal Answers As DialogResult() = Nothing)
-        Dim Queue As New Queue(Of DialogResult)(If(Answers, New DialogResult() {}))
-        Dim Known As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+    Public Function Answering(ByVal Action As Action, ByVal ParamArray Handlers As Action(Of Form)()) As String
+        Dim Queue As New Queue(Of Action(Of Form))(Handlers)
+        Dim Seen As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim First As Integer = Messages.Count
         Dim Tmr As New Timer With {.Interval = 100}
         AddHandler Tmr.Tick, Sub()
                                  For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray
-                                     If F.Modal AndAlso Not Known.Contains(F) Then
-                                         Messages.Add(F.Text & "|" & String.Join("|", AllText(F)))
-                                         F.DialogResult = If(Queue.Count > 0, Queue.Dequeue, DialogResult.OK)
+                                     If F.Modal AndAlso F.Visible AndAlso Not Seen.Contains(F) Then
+                                         Seen.Add(F)
+                                         Dim Text As Reflection.FieldInfo = F.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                         Messages.Add(If(Text Is Nothing, F.Text, CStr(Text.GetValue(F))))
+                                         If Queue.Count > 0 Then Queue.Dequeue()(F) Else Answer(DialogResult.OK)(F)
                                      End If
                                  Next
                              End Sub
@@ -43,14 +47,17 @@ Public Module Helpers
         Finally
             Tmr.Stop()
         End Try
-    End Sub
+        Return String.Join("|", Messages.Skip(First))
+    End Function
 
-    Private Function AllText(ByVal C As Control) As List(Of String)
-        Dim L As New List(Of String)
-        For Each Child As Control In C.Controls
-            If Child.Text <> "" Then L.Add(Child.Text)
-            L.AddRange(AllText(Child))
-        Next
-        Return L
+    ''' <summary>OK presses the dialog's accept button where it has one, as a file dialog needs.</summary>
+    Public Function Answer(ByVal Result As DialogResult) As Action(Of Form)
+        Return Sub(F)
+                   If Result = DialogResult.OK AndAlso F.AcceptButton IsNot Nothing Then F.BeginInvoke(New Action(AddressOf F.AcceptButton.PerformClick)) Else F.DialogResult = Result
+               End Sub
+    End Function
+
+    Public Function Answers(ByVal ParamArray Results As DialogResult()) As Action(Of Form)()
+        Return Results.Select(Function(R) Answer(R)).ToArray
     End Function
 End Module

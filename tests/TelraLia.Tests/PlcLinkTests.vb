@@ -47,25 +47,7 @@ Public Class PlcLinkTests
     ''' <summary>Clicks a menu item; each modal dialog meanwhile goes to the next handler (OK when
     ''' none is left), and its text is recorded in Messages.</summary>
     Private Sub Click(ByVal Item As ToolStripItem, ByVal ParamArray Handlers As Action(Of Form)())
-        Dim Queue As New Queue(Of Action(Of Form))(Handlers)
-        Dim Seen As New List(Of Form)(Application.OpenForms.Cast(Of Form))
-        Dim Tmr As New Timer With {.Interval = 100}
-        AddHandler Tmr.Tick, Sub()
-                                 For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray
-                                     If F.Modal AndAlso F.Visible AndAlso Not Seen.Contains(F) Then
-                                         Seen.Add(F)
-                                         Dim Text As Reflection.FieldInfo = F.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                         Messages.Add(F.Text & "|" & If(Text Is Nothing, "", Text.GetValue(F)))
-                                         If Queue.Count > 0 Then Queue.Dequeue()(F) Else F.DialogResult = DialogResult.OK
-                                     End If
-                                 Next
-                             End Sub
-        Tmr.Start()
-        Try
-            Item.PerformClick()
-        Finally
-            Tmr.Stop()
-        End Try
+        Answering(AddressOf Item.PerformClick, Handlers)
     End Sub
 
     Private Shared Function Ctl(ByVal F As Form, ByVal Name As String) As Control
@@ -147,7 +129,7 @@ Public Class PlcLinkTests
                                       End Sub)
         Messages.Clear()
         Click(Main.连接PLCNToolStripMenuItem)
-        Assert.EndsWith("|与PLC通讯错误，请确认PLC是否已经与PC可靠连接并处在正确的状态", Assert.Single(Messages))
+        Assert.Equal("与PLC通讯错误，请确认PLC是否已经与PC可靠连接并处在正确的状态", Assert.Single(Messages))
     End Sub
 
     <Fact>
@@ -223,10 +205,6 @@ Public Class PlcLinkTests
         IO.Directory.CreateDirectory(Dir)
         IO.File.WriteAllBytes(Dir & "/code.bin", Img)
         Return Dir & "/code.bin"
-    End Function
-
-    Private Shared Function Answer(ByVal R As DialogResult) As Action(Of Form)
-        Return Sub(F) F.DialogResult = R
     End Function
 
     Private Shared Function SetPassword(ByVal Pw As String) As Action(Of Form)

@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class PrintTests
     ''' <summary>Runs Action with Answering, ticking every program in the selection dialog first.</summary>
-    Private Sub TickingAll(ByVal Action As Action, Optional ByVal Answers As DialogResult() = Nothing)
+    Private Sub TickingAll(ByVal Action As Action, ByVal ParamArray Results As DialogResult())
         Dim Tick As New Timer With {.Interval = 10}
         AddHandler Tick.Tick, Sub()
                                   For Each Sel As 打印程序选择窗体 In Application.OpenForms.OfType(Of 打印程序选择窗体)()
@@ -15,7 +15,7 @@ Public Class PrintTests
                               End Sub
         Tick.Start()
         Try
-            Answering(Action, Answers)
+            Answering(Action, Answers(Results))
         Finally
             Tick.Stop()
         End Try

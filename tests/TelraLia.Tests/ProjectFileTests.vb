@@ -11,35 +11,6 @@ Public Class ProjectFileTests
         Return IO.Path.Combine(IO.Path.GetTempPath, "project-" & Name & ".bap")
     End Function
 
-    ''' <summary>
-    ''' Runs Action; each modal dialog that comes up is answered with the next answer (OK when none
-    ''' is left; OK presses the dialog's accept button, as a file dialog needs). Returns the texts of
-    ''' the message boxes (or the titles of other dialogs), joined by "|".
-    ''' </summary>
-    Private Shared Function Said(ByVal Action As Action, ParamArray Answers As DialogResult()) As String
-        Dim Texts As New List(Of String), Seen As New List(Of Form)
-        Dim Queue As New Queue(Of DialogResult)(Answers)
-        Dim Tmr As New Timer With {.Interval = 100}
-        AddHandler Tmr.Tick, Sub()
-                                 For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray
-                                     If F.Modal AndAlso F.Visible AndAlso Not Seen.Contains(F) Then
-                                         Seen.Add(F)
-                                         Dim Fld = F.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                                         Texts.Add(If(Fld Is Nothing, F.Text, CStr(Fld?.GetValue(F))))
-                                         Dim Answer As DialogResult = If(Queue.Count > 0, Queue.Dequeue, DialogResult.OK)
-                                         If Answer = DialogResult.OK AndAlso F.AcceptButton IsNot Nothing Then F.BeginInvoke(New Action(AddressOf F.AcceptButton.PerformClick)) Else F.DialogResult = Answer
-                                     End If
-                                 Next
-                             End Sub
-        Tmr.Start()
-        Try
-            Action()
-        Finally
-            Tmr.Stop()
-        End Try
-        Return String.Join("|", Texts)
-    End Function
-
     Private Shared Function Names(ByVal Main As xMainForm) As String
         Return String.Join(",", Main.ManageView.Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
     End Function
@@ -48,10 +19,10 @@ Public Class ProjectFileTests
     Public Sub NewAsksToSaveThenComesUpEmptyAndCancelCallsItOff()
         Dim Flag = GetType(xMainForm).Assembly.GetType("TelraLia.start").GetField("xNewWindow", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
         Dim Main As xMainForm = StartMain(Data("project-two.bap"))
-        Assert.Equal("是否保存工程？", Said(Sub() Main.新建ToolStripMenuItem.PerformClick(), DialogResult.Cancel))
+        Assert.Equal("是否保存工程？", Answering(Sub() Main.新建ToolStripMenuItem.PerformClick(), Answers(DialogResult.Cancel)))
         Assert.True(Main.Visible)
         Assert.False(CBool(Flag.GetValue(Nothing)))
-        Said(Sub() Main.新建ToolStripMenuItem.PerformClick(), DialogResult.No)
+        Answering(Sub() Main.新建ToolStripMenuItem.PerformClick(), Answers(DialogResult.No))
         Assert.True(CBool(Flag.GetValue(Nothing)))
         Assert.True(Main.IsDisposed)
         Flag.SetValue(Nothing, False)
@@ -67,25 +38,25 @@ Public Class ProjectFileTests
         Main.SaveFileDialog1.FileName = Temp("a")
         IO.File.Delete(Temp("a"))
         IO.File.Delete(Temp("t"))
-        Said(Sub() Main.SaveAsToolStripMenuItem.PerformClick())
+        Answering(Sub() Main.SaveAsToolStripMenuItem.PerformClick())
         Dim A As String = IO.File.ReadAllText(Temp("a"))
         Assert.StartsWith("REMBLOCK  I0.0,启动,按钮" & vbCrLf & "REMBLOCK  Q0.0,灯,输出", A)
         Main.Dispose()
         Main = StartMain(Temp("a"))
         Assert.Equal("主程序,子程序1", Names(Main))
-        Said(Sub() Main.SaveToolStripMenuItem.PerformClick())
+        Answering(Sub() Main.SaveToolStripMenuItem.PerformClick())
         Assert.Equal(A, IO.File.ReadAllText(Temp("a")))
         Main.语句模式TToolStripMenuItem.PerformClick()
         Main.SaveFileDialog1.FileName = Temp("t")
-        Said(Sub() Main.SaveAsToolStripMenuItem.PerformClick())
+        Answering(Sub() Main.SaveAsToolStripMenuItem.PerformClick())
         Dim T As String = IO.File.ReadAllText(Temp("t"))
         Main.Dispose()
         Main = StartMain()
         Main.语句模式TToolStripMenuItem.PerformClick()
         Main.OpenFileDialog1.FileName = Temp("t")
-        Said(Sub() Main.OpenToolStripButton.PerformClick(), DialogResult.No, DialogResult.OK)
+        Answering(Sub() Main.OpenToolStripButton.PerformClick(), Answers(DialogResult.No, DialogResult.OK))
         Assert.Equal("主程序,子程序1", Names(Main))
-        Said(Sub() Main.SaveToolStripMenuItem.PerformClick())
+        Answering(Sub() Main.SaveToolStripMenuItem.PerformClick())
         Assert.Equal(T, IO.File.ReadAllText(Temp("t")))
         Main.Dispose()
     End Sub
@@ -95,7 +66,7 @@ Public Class ProjectFileTests
         Dim Main As xMainForm = StartMain(Data("sample.bap"))
         Main.OpenFileDialog1.FileName = Data("project-bad.bap")
         Assert.Equal("是否保存现有工程？|Open|语句存在错误，无法使用梯形图模式打开文件，请尝试使用指令编辑模式打开文件",
-                     Said(Sub() Main.OpenToolStripMenuItem.PerformClick(), DialogResult.No, DialogResult.OK))
+                     Answering(Sub() Main.OpenToolStripMenuItem.PerformClick(), Answers(DialogResult.No, DialogResult.OK)))
         Assert.Equal("主程序,子程序1", Names(Main))
         Main.Dispose()
     End Sub
@@ -105,13 +76,13 @@ Public Class ProjectFileTests
         IO.File.Copy(Data("sample.bap"), Temp("exit"), True)
         Dim Before As String = IO.File.ReadAllText(Temp("exit"))
         Dim Main As xMainForm = StartMain(Temp("exit"))
-        Said(Sub() Main.ExitToolStripMenuItem.PerformClick(), DialogResult.Cancel)
+        Answering(Sub() Main.ExitToolStripMenuItem.PerformClick(), Answers(DialogResult.Cancel))
         Assert.False(Main.IsDisposed)
-        Said(Sub() Main.ExitToolStripMenuItem.PerformClick(), DialogResult.No)
+        Answering(Sub() Main.ExitToolStripMenuItem.PerformClick(), Answers(DialogResult.No))
         Assert.True(Main.IsDisposed)
         Assert.Equal(Before, IO.File.ReadAllText(Temp("exit")))
         Main = StartMain(Temp("exit"))
-        Said(Sub() Main.ExitToolStripMenuItem.PerformClick(), DialogResult.Yes)
+        Answering(Sub() Main.ExitToolStripMenuItem.PerformClick(), Answers(DialogResult.Yes))
         Assert.True(Main.IsDisposed)
         Assert.StartsWith("NETWORK   0", IO.File.ReadAllText(Temp("exit")))
     End Sub
@@ -119,14 +90,14 @@ Public Class ProjectFileTests
     <Fact>
     Public Sub SubroutineIsAddedOnceAndDeletedButNeverTheMainProgram()
         Dim Main As xMainForm = StartMain()
-        Said(Sub() Main.NewToolStripMenuItem.PerformClick())
+        Answering(Sub() Main.NewToolStripMenuItem.PerformClick())
         Assert.Equal("主程序,子程序0", Names(Main))
-        Assert.Equal("程序名冲突", Said(Sub() Run(Main, "AddForm", "0", MManager.EditMode.LadMode)))
+        Assert.Equal("程序名冲突", Answering(Sub() Run(Main, "AddForm", "0", MManager.EditMode.LadMode)))
         Main.ManageView.SelectedNode = Main.ManageView.Nodes(1)
-        Said(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete)))
+        Answering(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete)))
         Assert.Equal("主程序", Names(Main))
         Main.ManageView.SelectedNode = Main.ManageView.Nodes(0)
-        Assert.Equal("是否删除主程序？|不能删除主程序", Said(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete))))
+        Assert.Equal("是否删除主程序？|不能删除主程序", Answering(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete))))
         Assert.Equal(1, Main.LadFormCollection.Count)
         Main.Dispose()
     End Sub
@@ -142,11 +113,11 @@ Public Class ProjectFileTests
         Assert.True(Main.MainLadForm.Left <> Main.LadFormCollection("子程序1").Left)
         Main.CloseAllToolStripMenuItem.PerformClick()
         Assert.False(Main.MainLadForm.Visible)
-        Assert.StartsWith("关于 ", Said(Sub() Main.AboutToolStripMenuItem.PerformClick()))
+        Assert.StartsWith("关于 ", Answering(Sub() Main.AboutToolStripMenuItem.PerformClick()))
         Dim Key = GetType(ToolStripItem).GetField("ClickEvent", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
         Dim Events = CType(GetType(ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Main.注册用户ToolStripMenuItem), ComponentModel.EventHandlerList)
         Assert.NotNull(Events(Key))
-        Assert.Equal("", Said(Sub() Main.注册用户ToolStripMenuItem.PerformClick()))
+        Assert.Equal("", Answering(Sub() Main.注册用户ToolStripMenuItem.PerformClick()))
         Main.Dispose()
     End Sub
 
@@ -163,7 +134,7 @@ Public Class ProjectFileTests
 
     <Fact>
     Public Sub FileTooComplexForLadderOpensWholeInStatementListMode()
-        Dim Main As xMainForm = StartMain(Data("project-3net.bap"), {DialogResult.Yes})
+        Dim Main As xMainForm = StartMain(Data("project-3net.bap"), DialogResult.Yes)
         Assert.Equal(MManager.EditMode.TextMode, Main.Emode)
         Assert.Contains("LD        I0.0", Main.MainTextForm.LText.Text)
         Assert.Contains("LD        I0.3", Main.MainTextForm.LText.Text)
