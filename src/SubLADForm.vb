@@ -364,6 +364,8 @@ Public Class SubLADForm
                     Me.theNetworkArray.InsertNetwork(tempinfo.Index, tempinfo.OldNetwork)
             End Select
             Me.ReArrange()
+            ' The focused network may have been replaced; focus the one at the index so keys still arrive.
+            If tempinfo.Index < Me.theNetworkArray.Count Then Me.theNetworkArray(tempinfo.Index).Focus()
             Me.UndoLIFO.Remove(Me.UndoLIFO.Count)
         End If
         Me.RefUndoRedo()
@@ -387,6 +389,7 @@ Public Class SubLADForm
                     Me.theNetworkArray.InsertNetwork(tempinfo.Index, tempinfo.OldNetwork)
             End Select
             Me.ReArrange()
+            If tempinfo.Index < Me.theNetworkArray.Count Then Me.theNetworkArray(tempinfo.Index).Focus()
             Me.RedoLIFO.Remove(Me.RedoLIFO.Count)
         End If
         Me.RefUndoRedo()
