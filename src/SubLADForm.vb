@@ -235,6 +235,8 @@ Public Class SubLADForm
             Me.theNetworkArray(i).NetName = "NetWork" & CStr(i)
             Me.theNetworkArray(i).Top = Me.theNetworkArray(i - 1).Top + Me.theNetworkArray(i - 1).Height
         Next i
+        ' A removed network takes the keyboard focus with it under Mono, so the active one gets it back.
+        If Me.OperNetworkIndex < Me.theNetworkArray.Count AndAlso Not Me.theNetworkArray(Me.OperNetworkIndex).Focused Then Me.theNetworkArray(Me.OperNetworkIndex).Focus()
     End Sub
     ''' <summary>
     ''' Closing only hides the form, so the instance and its networks survive to be shown again.
@@ -364,8 +366,6 @@ Public Class SubLADForm
                     Me.theNetworkArray.InsertNetwork(tempinfo.Index, tempinfo.OldNetwork)
             End Select
             Me.ReArrange()
-            ' The focused network may have been replaced; focus the one at the index so keys still arrive.
-            If tempinfo.Index < Me.theNetworkArray.Count Then Me.theNetworkArray(tempinfo.Index).Focus()
             Me.UndoLIFO.Remove(Me.UndoLIFO.Count)
         End If
         Me.RefUndoRedo()
@@ -389,7 +389,6 @@ Public Class SubLADForm
                     Me.theNetworkArray.InsertNetwork(tempinfo.Index, tempinfo.OldNetwork)
             End Select
             Me.ReArrange()
-            If tempinfo.Index < Me.theNetworkArray.Count Then Me.theNetworkArray(tempinfo.Index).Focus()
             Me.RedoLIFO.Remove(Me.RedoLIFO.Count)
         End If
         Me.RefUndoRedo()

@@ -71,6 +71,11 @@ Public Class SuperText
         If TextHasChanged AndAlso BeforeLine <> NowLine Then TextHasChanged = False
     End Sub
 
+    ' Under Mono a closed message box can leave the keys elsewhere; a click takes them back.
+    Private Sub SuperText_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+        Me.Focus()
+    End Sub
+
     Private Sub SuperText_TextChanged( ByVal sender As System.Object, ByVal e As System.EventArgs ) Handles MyBase.TextChanged
         If PaintLock Then
             Exit Sub
