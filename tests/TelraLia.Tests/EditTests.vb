@@ -174,4 +174,15 @@ Public Class EditTests
             xMainForm.SymbolForm.SymbolTable.Rows.Remove(Row)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub UndoLeavesTheKeysOnTheLadder()
+        Dim M As xMainForm = StartMain()
+        Dim L As SubLADForm = M.MainLadForm
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.0")
+        Assert.True(L.theNetworkArray(0).Focused)
+        M.UndoToolStripMenuItem.PerformClick()
+        Assert.True(L.theNetworkArray(0).Focused)
+        M.Dispose()
+    End Sub
 End Class
