@@ -235,6 +235,8 @@ Public Class SubLADForm
             Me.theNetworkArray(i).NetName = "NetWork" & CStr(i)
             Me.theNetworkArray(i).Top = Me.theNetworkArray(i - 1).Top + Me.theNetworkArray(i - 1).Height
         Next i
+        ' A removed network takes the keyboard focus with it under Mono, so the active one gets it back.
+        If Me.OperNetworkIndex < Me.theNetworkArray.Count AndAlso Not Me.theNetworkArray(Me.OperNetworkIndex).Focused Then Me.theNetworkArray(Me.OperNetworkIndex).Focus()
     End Sub
     ''' <summary>
     ''' Closing only hides the form, so the instance and its networks survive to be shown again.
