@@ -296,7 +296,7 @@ Public Class ControlNetwork
     ''' The host is told of the change before the cell is edited.
     ''' </summary>
     Private Sub ControlNetwork_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DoubleClick
-        HostForm.NetworkChange()
+        HostForm.NetworkChange(Me)
         '取得theEditmanager,clearm然后所有,重画minfo
         theEditManager.ReGetCommand(Me.OperControlYIndex, Me.OperControlXIndex)
         Call CheckScale()
@@ -1494,7 +1494,7 @@ lbl1:
     End Function
 
     Private Sub NetWorkLabel_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NetWorkLabel.DoubleClick
-        HostForm.NetworkChange()
+        HostForm.NetworkChange(Me)
         Call GetNetPromotion()
     End Sub
     Private Sub GetNetPromotion()
@@ -1503,7 +1503,7 @@ lbl1:
         NComment.Dispose()
     End Sub
     Private Sub NetNameLabel_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NetNameLabel.DoubleClick
-        HostForm.NetworkChange()
+        HostForm.NetworkChange(Me)
         Call GetNetPromotion()
     End Sub
 

@@ -79,7 +79,7 @@ Public Class ManagerLink
         ' Step0 求出完全包含此列以后的offend数组
         Dim offCol As New Collection
         For Each od As ControlLink In theArray
-            If od.yIndex >= yIndex Then
+            If od.yIndex >= yIndex - 1 Then
                 offCol.Add(od)
             End If
         Next
@@ -90,10 +90,11 @@ Public Class ManagerLink
         ' Step1 injure Array
         For Each od As ControlLink In offCol
             theArray.Remove(od.Keystring)
-            ' A link sitting on the inserted row also leaves a new link at its old position,
-            ' so the inserted row is joined in that column. The old link has already been
-            ' removed, so FindLink does not block this.
-            If od.yIndex = yIndex Then AddNewLink(od.yIndex, od.xIndex)
+            ' A link that reaches down into the inserted row (it starts on the row above) also
+            ' leaves a new link at its old position and moves on through the inserted row, so the
+            ' line stays joined in that column. The old link has already been removed, so
+            ' FindLink does not block this.
+            If od.yIndex = yIndex - 1 Then AddNewLink(od.yIndex, od.xIndex)
             od.yIndex += 1
         Next
         ' End of Step1

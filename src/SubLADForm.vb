@@ -418,9 +418,9 @@ Public Class SubLADForm
     Private Sub RefUndoRedo()
         Me.HostForm.RefUndoRedoEnb()
     End Sub
-    Public Sub NetworkChange()
+    Public Sub NetworkChange(ByVal Network As ControlNetwork)
         Savedo(New NetworkOpeaInfo(NetworkOpeaInfo.OpeaKind.Change, _
-                                            Me.OperNetworkIndex, Me.theNetworkArray(Me.OperNetworkIndex)))
+                                            CType(Me.theNetworkArray, IList).IndexOf(Network), Network))
 
     End Sub
 

@@ -177,7 +177,7 @@ Partial Public Class xMainForm
         ' Subroutine numbers are registered before compiling so calls can be matched against
         ' existing subroutines.
         CMDCoupleManager.Init()
-        For Each xLADForm As SubLADForm In LadFormCollection
+        For Each xLADForm As Form In If(Emode = MManager.EditMode.LadMode, LadFormCollection, TextFormCollection)
             If xLADForm.Name = "主程序" = False Then
                 CMDCoupleManager.AddSub(xLADForm.Name.Substring(3))
             End If

@@ -28,6 +28,17 @@ Public Class CompileTests
     End Sub
 
     <Fact>
+    Public Sub CallToASubroutineOpenedInStatementListModePasses()
+        Dim Main As xMainForm = ToText(StartMain(), "")
+        Main.OpenFileDialog1.FileName = Data("sample.bap")
+        Answering(Sub() Main.OpenToolStripMenuItem.PerformClick(), Answers(DialogResult.No, DialogResult.OK))
+        Assert.Equal("编译成功", Answering(Sub() Main.编译CToolStripMenuItem.PerformClick()))
+        Main.MainTextForm.LText.Text = "LD I0.0" & vbLf & "CALL 2"
+        Assert.Equal("编译错误", Answering(Sub() Main.编译CToolStripMenuItem.PerformClick()))
+        Main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub OutOfRangeConstantIsAWrongOperandNotAnOverflow()
         Assert.False(New ClassSentence("LDD= 2147483648,VD0", True).SentenceRight)
         Assert.False(New ClassSentence("LDW= VW0,99999999999", True).SentenceRight)

@@ -84,6 +84,33 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub RowInsertedUnderABranchKeepsItJoined()
+        Dim M As xMainForm = StartMain(Data("edit-or.bap"))
+        M.MainLadForm.theNetworkArray(0).OperControl(1, 0)
+        M.插入行WToolStripMenuItem.PerformClick()
+        Assert.Equal("I0.1", M.MainLadForm.theNetworkArray(0).theEditManager.Sentence(2, 0)(0))
+        Assert.Contains("LD I0.0|O I0.1|= Q0.0", Stl(M))
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CommentOfANetworkThatIsNotActiveIsUndone()
+        Dim M As xMainForm = StartMain(Data("edit-or.bap"))
+        Dim L As SubLADForm = M.MainLadForm
+        L.theNetworkArray(0).OperControl(0, 0)
+        Dim Old As String = L.theNetworkArray(1).NetWorkLabel.Text
+        Answering(Sub() GetType(Label).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(L.theNetworkArray(1).NetWorkLabel, {EventArgs.Empty}),
+                  Sub(F)
+                      CType(F, FormGetText).TextBox1.Text = "新注释"
+                      Answer(DialogResult.OK)(F)
+                  End Sub)
+        Assert.Equal("新注释", L.theNetworkArray(1).NetWorkLabel.Text)
+        M.UndoToolStripMenuItem.PerformClick()
+        Assert.Equal(Old, L.theNetworkArray(1).NetWorkLabel.Text)
+        M.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub NetworksAreCutAndPastedWithAllRowsAndWholeBoxes()
         Dim M As xMainForm = StartMain(Data("edit-or.bap"))
         Dim L As SubLADForm = M.MainLadForm
