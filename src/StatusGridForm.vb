@@ -768,7 +768,9 @@ Partial Public Class StatusGridForm
             ' Reads a reply laid out like the request and walks the rows with the same ForWrite
             ' filter, so rows and reply blocks stay aligned. Each block must repeat the row's B
             ' bytes and K. The next byte is skipped, then the value bytes are formatted into 目前值.
-            ' At the first mismatch it returns, and rows already read keep their new values.
+            ' At the first mismatch it returns, and rows already read keep their new values. The
+            ' grid is repainted at the end: Mono's DataGrid does not repaint for values written
+            ' into the rows, nor is it told of them in load mode (DataTableLock).
             Dim i As Integer
             Dim B1 As Integer = 0
             Try
@@ -917,6 +919,8 @@ Partial Public Class StatusGridForm
                     End Select
                 Next
             Catch ex As Exception
+            Finally
+                StatusGrid.Invalidate()
             End Try
         End Set
     End Property

@@ -178,6 +178,40 @@ Public Class PlcLinkTests
         Assert.Equal({"ON", "9", "-2", "55", "9"}, StatusRows())
     End Sub
 
+    ''' <summary>The pixels of the status table's second 目前值 cell as they are on the screen (the
+    ''' first row is the current one, which reading selects and so repaints anyway).</summary>
+    Private Function ShownValue() As String
+        Dim G As DataGrid = Main.StatusForm.StatusGrid
+        Dim R As Drawing.Rectangle = G.RectangleToScreen(G.GetCellBounds(1, 2))
+        Dim B As New Drawing.Bitmap(R.Width, R.Height)
+        Drawing.Graphics.FromImage(B).CopyFromScreen(R.Location, Drawing.Point.Empty, R.Size)
+        Return String.Join(",", From Y In Enumerable.Range(0, R.Height), X In Enumerable.Range(0, R.Width) Select B.GetPixel(X, Y).ToArgb)
+    End Function
+
+    <Fact>
+    Public Sub StatusTableShowsTheValuesOfASingleAndOfAContinuousRead()
+        Link()
+        StatusRows("VB0 无符号值", "VW10 有符号值")
+        Click(Main.读状态RToolStripMenuItem)
+        Wait(500)
+        Dim Shown As String = ShownValue()
+        SetAtDevice("V 10 2 12")
+        Click(Main.读状态RToolStripMenuItem)
+        Wait(500)
+        Assert.NotEqual(Shown, ShownValue())
+        Click(Main.连续读状态CToolStripMenuItem)
+        Wait(1000)
+        Shown = ShownValue()
+        SetAtDevice("V 10 2 34")
+        Dim Until As Date = Now.AddSeconds(5)
+        Do Until StatusRows()(1) = "34" OrElse Now > Until
+            Wait(50)
+        Loop
+        Wait(500)
+        Assert.NotEqual(Shown, ShownValue())
+        Click(Main.连续读状态CToolStripMenuItem)
+    End Sub
+
     ''' <summary>A 64 KiB code image holding "LD I0.0 / = Q0.1" as PIC18 code made with ASMBIN, with
     ''' the area table at F000 and the start/end table at FF00 that upload reads first.</summary>
     Private Function CodeImage() As String
