@@ -631,18 +631,14 @@ Public Class ForceIQ
 
     Private Sub ForceIQ_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
-        ' The form is hidden rather than closed in every path except No. That keeps this instance
-        ' and its masks alive for the next time the screen is shown.
+        ' The form is shown with ShowDialog, so a close that is not cancelled only hides it. That
+        ' keeps this instance and its masks alive for the next time the screen is shown.
         If IsForceing = True Then
 
             Select Case MsgBox("是否保持强制状态？", MsgBoxStyle.YesNoCancel)
                 Case MsgBoxResult.Yes
-                    ' Cancelling the close keeps the device forced and the form's state intact
-                    ' while it is out of sight.
-                    e.Cancel = True
-                    Me.Hide()
-                ' Here e.Cancel stays False, so the form really closes after forcing is released,
-                ' and the local masks go with it.
+                    ' The device stays forced while the form is out of sight.
+                ' Forcing is released before the form is hidden; the masks are kept.
                 Case MsgBoxResult.No
                     IsForceing = False
                     BtForceSwitch.Text = "开始强制"
@@ -652,11 +648,6 @@ Public Class ForceIQ
                     e.Cancel = True
 
             End Select
-        Else
-            ' When nothing is being forced, closing only hides the form, so the selections survive
-            ' until it is shown again.
-            e.Cancel = True
-            Me.Hide()
         End If
 
     End Sub

@@ -310,6 +310,34 @@ Public Class PlcLinkTests
         Assert.Contains(" Ior 00 00 ", State())
     End Sub
 
+    ''' <summary>Whether Mono lets input reach the main window: a modal dialog switches its native
+    ''' window off while the dialog is up, which Control.Enabled does not show.</summary>
+    Private Function MainTakesInput() As Boolean
+        Dim Hwnd As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd")
+        Return Hwnd.GetProperty("Enabled").GetValue(Hwnd.GetMethod("ObjectFromHandle").Invoke(Nothing, {Main.Handle}))
+    End Function
+
+    <Fact>
+    Public Sub ClosingTheForceDialogHidesItKeepsItsForcingAndGivesTheMainWindowBack()
+        Link()
+        Dim Close As Action(Of Form) = Sub(F) F.BeginInvoke(New Action(AddressOf F.Close))
+        Click(Main.输入输出强制FToolStripMenuItem, Close)
+        Assert.True(MainTakesInput())
+        Click(Main.输入输出强制FToolStripMenuItem, Sub(F)
+                                                   CType(Ctl(F, "FQ00"), CheckBox).Checked = True
+                                                   CType(Ctl(F, "BQ00"), Button).PerformClick()
+                                                   CType(Ctl(F, "BtForceSwitch"), Button).PerformClick()
+                                                   Close(F)
+                                               End Sub, Answer(DialogResult.Yes))
+        Assert.True(MainTakesInput())
+        Assert.Contains(" Qor 01 00 ", State())
+        Assert.True(CType(Ctl(Main.ForceIQForm, "FQ00"), CheckBox).Checked)
+        Click(Main.输入输出强制FToolStripMenuItem, Close, Answer(DialogResult.No))
+        Assert.True(MainTakesInput())
+        Assert.Contains(" Qor 00 00 ", State())
+        Assert.Equal(2, Messages.LongCount(Function(M) M = "是否保持强制状态？"))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         A521_RWPLC.StopRef()
         ' The link is module-wide: stop its polling and close the port before the pty goes away.
