@@ -419,7 +419,7 @@ Partial Public Class xMainForm
             ' Non-numeric input makes CType throw and is reported below; nothing is sent to the
             ' controller.
             temp = CType(ts, Integer)
-            If temp > 127 OrElse temp < 0 Then
+            If temp > 127 OrElse temp < 1 Then
                 MsgBox("输入数字超出范围")
                 Exit Sub
             End If

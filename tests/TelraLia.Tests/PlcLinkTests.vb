@@ -157,6 +157,14 @@ Public Class PlcLinkTests
     End Sub
 
     <Fact>
+    Public Sub MultiScanOfZeroIsOutOfRangeAndSendsNothing()
+        Link()
+        Click(Main.多周期扫描MToolStripMenuItem, Typing("0"))
+        Assert.Contains("输入数字超出范围", Messages.Last)
+        Assert.Contains("requests 0" & vbLf, State())
+    End Sub
+
+    <Fact>
     Public Sub StatusTableReadsWritesAndFollowsTheDevice()
         Link()
         For Each L As String In {"I 0.0 0 1", "M 1 1 7", "V 2 2 1234", "T 37 2 55", "C 5 2 9"}
