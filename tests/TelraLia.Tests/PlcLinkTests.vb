@@ -157,6 +157,14 @@ Public Class PlcLinkTests
     End Sub
 
     <Fact>
+    Public Sub MultiScanOfZeroIsOutOfRangeAndSendsNothing()
+        Link()
+        Click(Main.多周期扫描MToolStripMenuItem, Typing("0"))
+        Assert.Contains("输入数字超出范围", Messages.Last)
+        Assert.Contains("requests 0" & vbLf, State())
+    End Sub
+
+    <Fact>
     Public Sub StatusTableReadsWritesAndFollowsTheDevice()
         Link()
         For Each L As String In {"I 0.0 0 1", "M 1 1 7", "V 2 2 1234", "T 37 2 55", "C 5 2 9"}
@@ -176,6 +184,40 @@ Public Class PlcLinkTests
         Loop
         Click(Main.连续读状态CToolStripMenuItem)
         Assert.Equal({"ON", "9", "-2", "55", "9"}, StatusRows())
+    End Sub
+
+    ''' <summary>The pixels of the status table's second 目前值 cell as they are on the screen (the
+    ''' first row is the current one, which reading selects and so repaints anyway).</summary>
+    Private Function ShownValue() As String
+        Dim G As DataGrid = Main.StatusForm.StatusGrid
+        Dim R As Drawing.Rectangle = G.RectangleToScreen(G.GetCellBounds(1, 2))
+        Dim B As New Drawing.Bitmap(R.Width, R.Height)
+        Drawing.Graphics.FromImage(B).CopyFromScreen(R.Location, Drawing.Point.Empty, R.Size)
+        Return String.Join(",", From Y In Enumerable.Range(0, R.Height), X In Enumerable.Range(0, R.Width) Select B.GetPixel(X, Y).ToArgb)
+    End Function
+
+    <Fact>
+    Public Sub StatusTableShowsTheValuesOfASingleAndOfAContinuousRead()
+        Link()
+        StatusRows("VB0 无符号值", "VW10 有符号值")
+        Click(Main.读状态RToolStripMenuItem)
+        Wait(500)
+        Dim Shown As String = ShownValue()
+        SetAtDevice("V 10 2 12")
+        Click(Main.读状态RToolStripMenuItem)
+        Wait(500)
+        Assert.NotEqual(Shown, ShownValue())
+        Click(Main.连续读状态CToolStripMenuItem)
+        Wait(1000)
+        Shown = ShownValue()
+        SetAtDevice("V 10 2 34")
+        Dim Until As Date = Now.AddSeconds(5)
+        Do Until StatusRows()(1) = "34" OrElse Now > Until
+            Wait(50)
+        Loop
+        Wait(500)
+        Assert.NotEqual(Shown, ShownValue())
+        Click(Main.连续读状态CToolStripMenuItem)
     End Sub
 
     ''' <summary>A 64 KiB code image holding "LD I0.0 / = Q0.1" as PIC18 code made with ASMBIN, with
@@ -274,6 +316,34 @@ Public Class PlcLinkTests
         Main.GetType.GetMethod("Debug_UnforceAll_Handler", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, Nothing)
         Assert.Contains(" Qor 00 00 ", State())
         Assert.Contains(" Ior 00 00 ", State())
+    End Sub
+
+    ''' <summary>Whether Mono lets input reach the main window: a modal dialog switches its native
+    ''' window off while the dialog is up, which Control.Enabled does not show.</summary>
+    Private Function MainTakesInput() As Boolean
+        Dim Hwnd As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd")
+        Return Hwnd.GetProperty("Enabled").GetValue(Hwnd.GetMethod("ObjectFromHandle").Invoke(Nothing, {Main.Handle}))
+    End Function
+
+    <Fact>
+    Public Sub ClosingTheForceDialogHidesItKeepsItsForcingAndGivesTheMainWindowBack()
+        Link()
+        Dim Close As Action(Of Form) = Sub(F) F.BeginInvoke(New Action(AddressOf F.Close))
+        Click(Main.输入输出强制FToolStripMenuItem, Close)
+        Assert.True(MainTakesInput())
+        Click(Main.输入输出强制FToolStripMenuItem, Sub(F)
+                                                   CType(Ctl(F, "FQ00"), CheckBox).Checked = True
+                                                   CType(Ctl(F, "BQ00"), Button).PerformClick()
+                                                   CType(Ctl(F, "BtForceSwitch"), Button).PerformClick()
+                                                   Close(F)
+                                               End Sub, Answer(DialogResult.Yes))
+        Assert.True(MainTakesInput())
+        Assert.Contains(" Qor 01 00 ", State())
+        Assert.True(CType(Ctl(Main.ForceIQForm, "FQ00"), CheckBox).Checked)
+        Click(Main.输入输出强制FToolStripMenuItem, Close, Answer(DialogResult.No))
+        Assert.True(MainTakesInput())
+        Assert.Contains(" Qor 00 00 ", State())
+        Assert.Equal(2, Messages.LongCount(Function(M) M = "是否保持强制状态？"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
