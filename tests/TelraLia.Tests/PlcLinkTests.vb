@@ -328,6 +328,7 @@ Public Class PlcLinkTests
     <Fact>
     Public Sub ClosingTheForceDialogHidesItKeepsItsForcingAndGivesTheMainWindowBack()
         Link()
+        Dim Seen As Integer = Messages.Count
         Dim Close As Action(Of Form) = Sub(F) F.BeginInvoke(New Action(AddressOf F.Close))
         Click(Main.输入输出强制FToolStripMenuItem, Close)
         Assert.True(MainTakesInput())
@@ -343,7 +344,7 @@ Public Class PlcLinkTests
         Click(Main.输入输出强制FToolStripMenuItem, Close, Answer(DialogResult.No))
         Assert.True(MainTakesInput())
         Assert.Contains(" Qor 00 00 ", State())
-        Assert.Equal(2, Messages.LongCount(Function(M) M = "是否保持强制状态？"))
+        Assert.Equal(2, Messages.Skip(Seen).LongCount(Function(M) M = "是否保持强制状态？"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
