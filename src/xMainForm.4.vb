@@ -628,6 +628,8 @@ Partial Public Class xMainForm
                 If Result = Windows.Forms.DialogResult.OK Then
                     ' The document name is what the print queue shows.
                     PrtDoc.DocumentName = WorkingForm.Name
+                    ' Windows' default controller: under Mono the last print dialog or preview leaves its own on PrtDoc.
+                    PrtDoc.PrintController = New PrintControllerWithStatusDialog(New System.Drawing.Printing.StandardPrintController)
                     PrtDoc.Print()
                 End If
             End If
@@ -644,6 +646,8 @@ Partial Public Class xMainForm
             If PrintInit() Then
                 Dim ppvDlg As New PrintPreviewDialog
                 ppvDlg.Document = PrtDoc
+                ' Mono's preview puts in its own controller only when PrtDoc's is not a status-dialog one.
+                PrtDoc.PrintController = New System.Drawing.Printing.StandardPrintController
                 ppvDlg.ShowDialog(Me)
             End If
         Catch ex As Exception
