@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class PrintTests
     ''' <summary>Runs Action with Answering, ticking every program in the selection dialog first.</summary>
-    Private Sub TickingAll(ByVal Action As Action, ByVal ParamArray Results As DialogResult())
+    Private Sub TickingAll(ByVal Action As Action, ByVal ParamArray Handlers As Action(Of Form)())
         Dim Tick As New Timer With {.Interval = 10}
         AddHandler Tick.Tick, Sub()
                                   For Each Sel As 打印程序选择窗体 In Application.OpenForms.OfType(Of 打印程序选择窗体)()
@@ -15,7 +15,7 @@ Public Class PrintTests
                               End Sub
         Tick.Start()
         Try
-            Answering(Action, Answers(Results))
+            Answering(Action, Handlers)
         Finally
             Tick.Stop()
         End Try
@@ -28,6 +28,18 @@ Public Class PrintTests
         Return If(M.Success, CInt(M.Groups(1).Value), 0)
     End Function
 
+    ''' <summary>Waits up to a minute for a PDF in Dir that is not in Before; returns its pages, 0 when none came.</summary>
+    Private Function NewPdfPages(ByVal Dir As String, ByVal Before As String()) As Integer
+        Dim Pages As Integer = 0
+        For i As Integer = 1 To 600
+            Dim Pdf As String = IO.Directory.GetFiles(Dir, "*.pdf").Except(Before).FirstOrDefault
+            If Pdf IsNot Nothing Then Pages = PdfPages(Pdf)
+            If Pages > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return Pages
+    End Function
+
     <Fact>
     Public Sub PrintingMainAndSubroutineWritesPdfWithTheirPages()
         Dim Dir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
@@ -37,15 +49,32 @@ Public Class PrintTests
         Dim Seen As Integer = Messages.Count
         TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
         Assert.Equal(2, Messages.Count - Seen) ' the selection dialog, then the print dialog
-        Dim Pages As Integer = 0
-        For i As Integer = 1 To 600
-            Dim Pdf As String = IO.Directory.GetFiles(Dir, "*.pdf").Except(Before).FirstOrDefault
-            If Pdf IsNot Nothing Then Pages = PdfPages(Pdf)
-            If Pages > 0 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Dim Pages As Integer = NewPdfPages(Dir, Before)
         ' Each program starts on a page of its own, so two programs give two pages at least.
         Assert.True(Pages >= 2, "pages: " & Pages)
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PrintThenPreviewThenPrintGivesPdfPreviewPagesAndPdf()
+        Dim Dir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        IO.Directory.CreateDirectory(Dir)
+        Dim Before As String() = IO.Directory.GetFiles(Dir, "*.pdf")
+        Dim Main As xMainForm = StartMain(Data("sample.bap"))
+        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
+        Assert.True(NewPdfPages(Dir, Before) >= 2, "first print")
+        Before = IO.Directory.GetFiles(Dir, "*.pdf")
+        Dim Shown As Integer = 0
+        TickingAll(Sub() Main.PrintPreviewToolStripMenuItem.PerformClick(), Answer(DialogResult.OK),
+                   Sub(F)
+                       Dim Preview As PrintPreviewControl = DirectCast(F, PrintPreviewDialog).PrintPreviewControl
+                       Preview.Refresh() ' the preview makes its pages when it is painted
+                       Shown = CType(GetType(PrintPreviewControl).GetField("page_infos", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Preview), Array).Length
+                       F.DialogResult = DialogResult.OK
+                   End Sub)
+        Assert.True(Shown >= 2, "preview pages: " & Shown)
+        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
+        Assert.True(NewPdfPages(Dir, Before) >= 2, "second print")
         Main.Dispose()
     End Sub
 
@@ -53,7 +82,7 @@ Public Class PrintTests
     Public Sub CancelInSelectionDialogPrintsNothing()
         Dim Main As xMainForm = StartMain(Data("sample.bap"))
         Dim Seen As Integer = Messages.Count
-        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick(), {DialogResult.Cancel, DialogResult.Cancel})
+        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick(), Answers(DialogResult.Cancel, DialogResult.Cancel))
         Assert.Equal(1, Messages.Count - Seen) ' no print dialog after 取消
         Main.Dispose()
     End Sub
