@@ -3,22 +3,20 @@
 ''' dialog. The PDF printer (cups-pdf, made the default by .ci/run) writes the job to ~/PDF.
 ''' </summary>
 Public Class PrintTests
-    ''' <summary>Runs Action with Answering, ticking every program in the selection dialog first.</summary>
+    ''' <summary>
+    ''' Runs Action with Answering. The selection dialog, the first to come up, gets every program
+    ''' ticked in its own answer, so OK can never come before the ticks.
+    ''' </summary>
     Private Sub TickingAll(ByVal Action As Action, ByVal ParamArray Handlers As Action(Of Form)())
-        Dim Tick As New Timer With {.Interval = 10}
-        AddHandler Tick.Tick, Sub()
-                                  For Each Sel As 打印程序选择窗体 In Application.OpenForms.OfType(Of 打印程序选择窗体)()
-                                      For i As Integer = 0 To Sel.SubListBox.Items.Count - 1
-                                          Sel.SubListBox.SetItemChecked(i, True)
-                                      Next
-                                  Next
-                              End Sub
-        Tick.Start()
-        Try
-            Answering(Action, Handlers)
-        Finally
-            Tick.Stop()
-        End Try
+        Dim First As Action(Of Form) = If(Handlers.Length > 0, Handlers(0), Answer(DialogResult.OK))
+        Dim Tick As Action(Of Form) = Sub(F)
+                                          Dim Sel As 打印程序选择窗体 = DirectCast(F, 打印程序选择窗体)
+                                          For i As Integer = 0 To Sel.SubListBox.Items.Count - 1
+                                              Sel.SubListBox.SetItemChecked(i, True)
+                                          Next
+                                          First(F)
+                                      End Sub
+        Answering(Action, {Tick}.Concat(Handlers.Skip(1)).ToArray)
     End Sub
 
     Private Function PdfPages(ByVal File As String) As Integer
@@ -68,8 +66,10 @@ Public Class PrintTests
         TickingAll(Sub() Main.PrintPreviewToolStripMenuItem.PerformClick(), Answer(DialogResult.OK),
                    Sub(F)
                        Dim Preview As PrintPreviewControl = DirectCast(F, PrintPreviewDialog).PrintPreviewControl
-                       Preview.Refresh() ' the preview makes its pages when it is painted
-                       Shown = CType(GetType(PrintPreviewControl).GetField("page_infos", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Preview), Array).Length
+                       Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                       ' Mono makes the pages on the first paint; made here, they need not wait for it.
+                       GetType(PrintPreviewControl).GetMethod("GeneratePreview", Flags).Invoke(Preview, Nothing)
+                       Shown = CType(GetType(PrintPreviewControl).GetField("page_infos", Flags).GetValue(Preview), Array).Length
                        F.DialogResult = DialogResult.OK
                    End Sub)
         Assert.True(Shown >= 2, "preview pages: " & Shown)
