@@ -3,22 +3,20 @@
 ''' dialog. The PDF printer (cups-pdf, made the default by .ci/run) writes the job to ~/PDF.
 ''' </summary>
 Public Class PrintTests
-    ''' <summary>Runs Action with Answering, ticking every program in the selection dialog first.</summary>
-    Private Sub TickingAll(ByVal Action As Action, ByVal ParamArray Results As DialogResult())
-        Dim Tick As New Timer With {.Interval = 10}
-        AddHandler Tick.Tick, Sub()
-                                  For Each Sel As 打印程序选择窗体 In Application.OpenForms.OfType(Of 打印程序选择窗体)()
-                                      For i As Integer = 0 To Sel.SubListBox.Items.Count - 1
-                                          Sel.SubListBox.SetItemChecked(i, True)
-                                      Next
-                                  Next
-                              End Sub
-        Tick.Start()
-        Try
-            Answering(Action, Answers(Results))
-        Finally
-            Tick.Stop()
-        End Try
+    ''' <summary>
+    ''' Runs Action with Answering. The selection dialog, the first to come up, gets every program
+    ''' ticked in its own answer, so OK can never come before the ticks.
+    ''' </summary>
+    Private Sub TickingAll(ByVal Action As Action, ByVal ParamArray Handlers As Action(Of Form)())
+        Dim First As Action(Of Form) = If(Handlers.Length > 0, Handlers(0), Answer(DialogResult.OK))
+        Dim Tick As Action(Of Form) = Sub(F)
+                                          Dim Sel As 打印程序选择窗体 = DirectCast(F, 打印程序选择窗体)
+                                          For i As Integer = 0 To Sel.SubListBox.Items.Count - 1
+                                              Sel.SubListBox.SetItemChecked(i, True)
+                                          Next
+                                          First(F)
+                                      End Sub
+        Answering(Action, {Tick}.Concat(Handlers.Skip(1)).ToArray)
     End Sub
 
     Private Function PdfPages(ByVal File As String) As Integer
@@ -26,6 +24,18 @@ Public Class PrintTests
         Dim Out As String = Diagnostics.Process.Start(Info).StandardOutput.ReadToEnd()
         Dim M = Text.RegularExpressions.Regex.Match(Out, "Pages:\s+(\d+)")
         Return If(M.Success, CInt(M.Groups(1).Value), 0)
+    End Function
+
+    ''' <summary>Waits up to a minute for a PDF in Dir that is not in Before; returns its pages, 0 when none came.</summary>
+    Private Function NewPdfPages(ByVal Dir As String, ByVal Before As String()) As Integer
+        Dim Pages As Integer = 0
+        For i As Integer = 1 To 600
+            Dim Pdf As String = IO.Directory.GetFiles(Dir, "*.pdf").Except(Before).FirstOrDefault
+            If Pdf IsNot Nothing Then Pages = PdfPages(Pdf)
+            If Pages > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return Pages
     End Function
 
     <Fact>
@@ -37,15 +47,34 @@ Public Class PrintTests
         Dim Seen As Integer = Messages.Count
         TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
         Assert.Equal(2, Messages.Count - Seen) ' the selection dialog, then the print dialog
-        Dim Pages As Integer = 0
-        For i As Integer = 1 To 600
-            Dim Pdf As String = IO.Directory.GetFiles(Dir, "*.pdf").Except(Before).FirstOrDefault
-            If Pdf IsNot Nothing Then Pages = PdfPages(Pdf)
-            If Pages > 0 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        Dim Pages As Integer = NewPdfPages(Dir, Before)
         ' Each program starts on a page of its own, so two programs give two pages at least.
         Assert.True(Pages >= 2, "pages: " & Pages)
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PrintThenPreviewThenPrintGivesPdfPreviewPagesAndPdf()
+        Dim Dir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        IO.Directory.CreateDirectory(Dir)
+        Dim Before As String() = IO.Directory.GetFiles(Dir, "*.pdf")
+        Dim Main As xMainForm = StartMain(Data("sample.bap"))
+        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
+        Assert.True(NewPdfPages(Dir, Before) >= 2, "first print")
+        Before = IO.Directory.GetFiles(Dir, "*.pdf")
+        Dim Shown As Integer = 0
+        TickingAll(Sub() Main.PrintPreviewToolStripMenuItem.PerformClick(), Answer(DialogResult.OK),
+                   Sub(F)
+                       Dim Preview As PrintPreviewControl = DirectCast(F, PrintPreviewDialog).PrintPreviewControl
+                       Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                       ' Mono makes the pages on the first paint; made here, they need not wait for it.
+                       GetType(PrintPreviewControl).GetMethod("GeneratePreview", Flags).Invoke(Preview, Nothing)
+                       Shown = CType(GetType(PrintPreviewControl).GetField("page_infos", Flags).GetValue(Preview), Array).Length
+                       F.DialogResult = DialogResult.OK
+                   End Sub)
+        Assert.True(Shown >= 2, "preview pages: " & Shown)
+        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
+        Assert.True(NewPdfPages(Dir, Before) >= 2, "second print")
         Main.Dispose()
     End Sub
 
@@ -53,7 +82,7 @@ Public Class PrintTests
     Public Sub CancelInSelectionDialogPrintsNothing()
         Dim Main As xMainForm = StartMain(Data("sample.bap"))
         Dim Seen As Integer = Messages.Count
-        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick(), {DialogResult.Cancel, DialogResult.Cancel})
+        TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick(), Answers(DialogResult.Cancel, DialogResult.Cancel))
         Assert.Equal(1, Messages.Count - Seen) ' no print dialog after 取消
         Main.Dispose()
     End Sub
