@@ -26,8 +26,11 @@ Public Class PrintTests
         Return If(M.Success, CInt(M.Groups(1).Value), 0)
     End Function
 
+    ''' <summary>Where cups-pdf writes the jobs.</summary>
+    Private Shared ReadOnly Dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")).FullName
+
     ''' <summary>Waits up to a minute for a PDF in Dir that is not in Before; returns its pages, 0 when none came.</summary>
-    Private Function NewPdfPages(ByVal Dir As String, ByVal Before As String()) As Integer
+    Private Function NewPdfPages(ByVal Before As String()) As Integer
         Dim Pages As Integer = 0
         For i As Integer = 1 To 600
             Dim Pdf As String = IO.Directory.GetFiles(Dir, "*.pdf").Except(Before).FirstOrDefault
@@ -40,14 +43,12 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PrintingMainAndSubroutineWritesPdfWithTheirPages()
-        Dim Dir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        IO.Directory.CreateDirectory(Dir)
         Dim Before As String() = IO.Directory.GetFiles(Dir, "*.pdf")
         Dim Main As xMainForm = StartMain(Data("sample.bap"))
         Dim Seen As Integer = Messages.Count
         TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
         Assert.Equal(2, Messages.Count - Seen) ' the selection dialog, then the print dialog
-        Dim Pages As Integer = NewPdfPages(Dir, Before)
+        Dim Pages As Integer = NewPdfPages(Before)
         ' Each program starts on a page of its own, so two programs give two pages at least.
         Assert.True(Pages >= 2, "pages: " & Pages)
         Main.Dispose()
@@ -55,12 +56,10 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PrintThenPreviewThenPrintGivesPdfPreviewPagesAndPdf()
-        Dim Dir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        IO.Directory.CreateDirectory(Dir)
         Dim Before As String() = IO.Directory.GetFiles(Dir, "*.pdf")
         Dim Main As xMainForm = StartMain(Data("sample.bap"))
         TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
-        Assert.True(NewPdfPages(Dir, Before) >= 2, "first print")
+        Assert.True(NewPdfPages(Before) >= 2, "first print")
         Before = IO.Directory.GetFiles(Dir, "*.pdf")
         Dim Shown As Integer = 0
         TickingAll(Sub() Main.PrintPreviewToolStripMenuItem.PerformClick(), Answer(DialogResult.OK),
@@ -74,7 +73,7 @@ Public Class PrintTests
                    End Sub)
         Assert.True(Shown >= 2, "preview pages: " & Shown)
         TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
-        Assert.True(NewPdfPages(Dir, Before) >= 2, "second print")
+        Assert.True(NewPdfPages(Before) >= 2, "second print")
         Main.Dispose()
     End Sub
 
