@@ -174,8 +174,8 @@ Partial Public Class xMainForm
     End Function
 
     Public Function CompileAll() As Boolean
-        ' Subroutine numbers are registered before compiling so calls can be matched against
-        ' existing subroutines.
+        ' Subroutine numbers of the current edit mode's forms are registered before compiling so
+        ' calls can be matched against existing subroutines.
         CMDCoupleManager.Init()
         For Each xLADForm As Form In If(Emode = MManager.EditMode.LadMode, LadFormCollection, TextFormCollection)
             If xLADForm.Name = "主程序" = False Then
