@@ -60,12 +60,22 @@ Public Class A521_SetPort
     End Function
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Dim iAddr As Byte, iBaud As Integer, iTimeout As Integer
+        Try
+            ' Text is converted implicitly; text that is not a whole number from 0 to 255 throws,
+            ' and the dialog stays open with the values it had.
+            iAddr = Sel_Adr.Text
+            iBaud = Sel_Baud.Text
+            iTimeout = TimeOutBox.Text
+        Catch ex As Exception
+            MsgBox("请输入数字")
+            Exit Sub
+        End Try
         miPort = SelCom.Text
-        ' Text is converted implicitly; text that is not a whole number from 0 to 255 throws.
-        miAddr = Sel_Adr.Text
-        miBaud = Sel_Baud.Text
+        miAddr = iAddr
+        miBaud = iBaud
         miParity = GetParityKind(Me.Sel_Parity.Text)
-        miTimeout = TimeOutBox.Text
+        miTimeout = iTimeout
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         ' Hide rather than Close keeps the instance and its fields, so the caller can read the
         ' properties and show the form again.
@@ -87,6 +97,7 @@ Public Class A521_SetPort
         Sel_Adr.Text = miAddr.ToString
         Sel_Baud.Text = miBaud.ToString
         Sel_Parity.Text = GetParityText(miParity)
+        TimeOutBox.Text = miTimeout.ToString
         Me.Hide()
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub

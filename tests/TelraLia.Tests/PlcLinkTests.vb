@@ -133,6 +133,29 @@ Public Class PlcLinkTests
     End Sub
 
     <Fact>
+    Public Sub PortDialogCancelKeepsTheTimeoutAndAnAddressThatIsNoNumberIsAskedAgain()
+        Link(Open:=False)
+        Click(Main.通讯MToolStripMenuItem, Sub(F)
+                                          Ctl(F, "TimeOutBox").Text = "2000"
+                                          CType(Ctl(F, "Cancel_Button"), Button).PerformClick()
+                                      End Sub)
+        ' OK outside the timer's handler, so that its message box can be answered, then Cancel.
+        Click(Main.通讯MToolStripMenuItem, Sub(F)
+                                          Ctl(F, "Sel_Adr").Text = "abc"
+                                          F.BeginInvoke(New Action(Sub()
+                                                                       Try
+                                                                           CType(Ctl(F, "OK_Button"), Button).PerformClick()
+                                                                       Finally
+                                                                           CType(Ctl(F, "Cancel_Button"), Button).PerformClick()
+                                                                       End Try
+                                                                   End Sub))
+                                      End Sub)
+        Assert.Equal("请输入数字", Messages.Last)
+        Click(Main.通讯MToolStripMenuItem, Sub(F) CType(Ctl(F, "OK_Button"), Button).PerformClick())
+        Assert.Equal({1000, 1}, {Main.PortSetForm.Timeout, Main.PortSetForm.Addr})
+    End Sub
+
+    <Fact>
     Public Sub RunStopAndRestartSetTheRunState()
         Link()
         Click(Main.运行RToolStripMenuItem)
