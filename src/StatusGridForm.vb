@@ -569,8 +569,8 @@ Partial Public Class StatusGridForm
             If tmpindex > 0 OrElse OldFMT = "浮点数" Then
                 RV.FMT = "浮点数"
                 TmpSignal = Val(tmpstr)
-                ' BTS is replaced by the 4 bytes of a Single whatever BytesNum was.
-                RV.BTS = BitConverter.GetBytes(TmpSignal)
+                ' The low BytesNum bytes of a Single, so the value keeps the row's width.
+                Array.Copy(BitConverter.GetBytes(TmpSignal), RV.BTS, BytesNum)
                 Return RV
             End If
             Dim tmpsignalP, tmpSignalN As Integer
@@ -761,6 +761,8 @@ Partial Public Class StatusGridForm
                 Next
                 Return RB
             Catch ex As Exception
+                ' A request that could not be filled is dropped whole, as for a rejected address.
+                RB = New Byte() {}
             End Try
             Return RB
         End Get

@@ -209,6 +209,16 @@ Public Class PlcLinkTests
         Assert.Equal({"ON", "9", "-2", "55", "9"}, StatusRows())
     End Sub
 
+    <Fact>
+    Public Sub StatusTableWordRowLeftWithTheFloatFormatKeepsTheRowsAfterIt()
+        Link()
+        SetAtDevice("M 1 1 7")
+        ' A VD row switched to 浮点数 whose address was then edited to a word.
+        StatusRows("VW2 浮点数", "MB1 无符号值")
+        Click(Main.读状态RToolStripMenuItem)
+        Assert.Equal("7", StatusRows()(1))
+    End Sub
+
     ''' <summary>The pixels of the status table's second 目前值 cell as they are on the screen (the
     ''' first row is the current one, which reading selects and so repaints anyway).</summary>
     Private Function ShownValue() As String
