@@ -597,8 +597,7 @@ Public Module A521_CommuRS
 
 
         ' EndAddr minus StAddr must be a multiple of 64, or the last 64-byte copy runs past
-        ' CBytesInfo. A failed read here passes Nothing to Array.Copy, which throws instead of
-        ' returning Nothing.
+        ' CBytesInfo. A failed read returns Nothing, as the table reads above do.
         Dim CBytesInfo(cCompiler.EndAddr - cCompiler.StAddr - 1) As Byte
         For AddrPos As Int32 = cCompiler.StAddr To cCompiler.EndAddr - 1 Step 64
             Dim AddrSplit() As Byte, Addr As UInt16
@@ -606,7 +605,9 @@ Public Module A521_CommuRS
             ' BitConverter gives low byte first on little-endian machines, so AddrSplit(1) is the
             ' high byte: &H1240 is read with AddrH &H12 and AddrL &H40.
             AddrSplit = BitConverter.GetBytes(Addr)
-            Array.Copy(ReportFrm(AddrSplit(1), AddrSplit(0), 64), 0, CBytesInfo, AddrPos - cCompiler.StAddr, 64)
+            CVAr = ReportFrm(AddrSplit(1), AddrSplit(0), 64)
+            If CVAr Is Nothing Then Return Nothing
+            Array.Copy(CVAr, 0, CBytesInfo, AddrPos - cCompiler.StAddr, 64)
         Next
         cCompiler.SetBinInfo = CBytesInfo
         Return cCompiler.BinToAsm

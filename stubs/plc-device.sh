@@ -7,7 +7,8 @@
 #                 set_signal to libc's tcdrain (a pty has no modem lines); start the program with
 #                 MONO_CONFIG=DIR/mono.config so that its SerialPort can open DIR/pc.
 #   IMAGE         optional 64 KiB code image the device answers uploads from (else all 0xFF).
-# Lines "AREA ADDR W VALUE" on standard input set the device's memory; end of input stops it.
+# Lines "AREA ADDR W VALUE" on standard input set the device's memory, "mute N" makes it answer
+# nothing from its Nth request on; end of input stops it.
 # DIR/pids holds the process ids of the stand-in and socat.
 set -u
 here=$(cd "$(dirname "$0")" && pwd)

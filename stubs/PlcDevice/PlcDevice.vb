@@ -7,7 +7,8 @@
 ''' request. After every request it writes its state to PTY.state.
 ''' Usage: mono PlcDevice.exe PTY [IMAGE] (stubs/plc-device.sh starts it with socat).
 ''' A line "AREA ADDR W VALUE" on standard input sets memory, e.g. "V 2 2 1234", "I 0.3 0 1"
-''' (W = 0 is a bit, ADDR byte.bit); the program ends when standard input ends.
+''' (W = 0 is a bit, ADDR byte.bit); a line "mute N" makes it answer nothing from its Nth
+''' request on (a link that goes dead); the program ends when standard input ends.
 ''' </summary>
 Module PlcDevice
     Const C As Byte = &HA2
@@ -18,6 +19,7 @@ Module PlcDevice
     Dim sMM As Byte
     Dim Rand As New Random
     Dim Running As Boolean, Debugging As Boolean, Scans As Integer, Restarts As Integer, Requests As Integer
+    Dim Mute As Integer = Integer.MaxValue
     Dim Records As New List(Of Byte())
     Dim Info(63) As Byte
     Dim Config(23) As Byte
@@ -57,7 +59,7 @@ Module PlcDevice
                     SyncLock Lock
                         Handle(Buf.ToArray())
                         WriteState()
-                        If Reply IsNot Nothing Then Port.Write(Reply, 0, Reply.Length)
+                        If Reply IsNot Nothing AndAlso Requests < Mute Then Port.Write(Reply, 0, Reply.Length)
                         Reply = Nothing
                     End SyncLock
                     Buf.Clear()
@@ -72,6 +74,10 @@ Module PlcDevice
             Dim Line As String = Console.ReadLine()
             If Line Is Nothing Then Environment.Exit(0)
             Dim P As String() = Line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+            If P.Length = 2 AndAlso P(0) = "mute" Then
+                Mute = CInt(P(1))
+                Continue Do
+            End If
             If P.Length <> 4 OrElse Array.IndexOf(Areas, P(0).ToUpper) < 0 Then
                 Console.WriteLine("? AREA ADDR W VALUE")
                 Continue Do

@@ -320,6 +320,15 @@ Public Class PlcLinkTests
     End Sub
 
     <Fact>
+    Public Sub UploadThatLosesTheDeviceInTheCodeEndsInItsMessage()
+        Link(CodeImage())
+        ' StopRun, LoadInfo and the 26 table reads are answered, the first code read is not.
+        Dev.StandardInput.WriteLine("mute 29")
+        Click(Main.上载UToolStripMenuItem, Answer(DialogResult.No))
+        Assert.Equal("上载失败，请检查PLC状态及型号", Messages.Last)
+    End Sub
+
+    <Fact>
     Public Sub LadderMonitoringShowsContactsAndCounterBitsFromTheDevice()
         Link(File:="compile-sub.bap")
         SetAtDevice("SM 0.0 0 1")
