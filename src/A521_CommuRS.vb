@@ -688,7 +688,8 @@ Public Module A521_CommuRS
 
     ''' <summary>
     ''' The reply's data bytes overwrite InfoBytes in place, so a read returns its result through
-    ''' the same array.
+    ''' the same array. Its last byte is a spare that every caller appends: the CRC goes in its
+    ''' place, so it is never sent, and the reply's first CRC byte comes back into it.
     ''' </summary>
     Public Function ReadWrite(ByVal WheatherWrite As Boolean, ByRef InfoBytes() As Byte) As Boolean
         Dim ArBpos As Int32 ' 长度信息
