@@ -638,11 +638,14 @@ Partial Public Class xMainForm
     Private Sub Testbut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Testbut.Click
         Dim myRegKey As Microsoft.Win32.RegistryKey
         myRegKey = My.Computer.Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\0")
+        ' The key is missing where there is no Windows registry (Mono on Linux).
+        If myRegKey Is Nothing Then Exit Sub
 
         Dim Sz As String
         For Each Sz In myRegKey.GetValueNames()
         Next
         For Each Sz In myRegKey.GetSubKeyNames()
         Next Sz
+        myRegKey.Close()
     End Sub
 End Class
