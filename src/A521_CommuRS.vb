@@ -23,7 +23,6 @@ Public Module A521_CommuRS
     Public DelayTmr As New Tmr(1) ' 用于串口通讯之前延时
     Private WithEvents RcCycTmr As New Timer '查询式串口读取字节，主要用于Mono Linux下的CPU占用低速通讯工作。
     Private RCFlag As Boolean = False ' 当缓冲区读入时被置True ，RcCycTmr 事件被处理后被清False
-    Private ReadOnly RcLock As New Object ' PullAll runs on the serial event thread and on RcCycTmr
     Private PEXFLAG As Boolean = False
 
     Private ReadOnly Property cMMB As Byte
@@ -229,35 +228,33 @@ Public Module A521_CommuRS
     End Function
 
     Private Sub PullAll() Handles RcCycTmr.Tick
-        SyncLock RcLock
-            Dim LG As Integer = SPort.BytesToRead
-            If LG = 0 Then Exit Sub '读进零字节不是问题
-            ' An expired inter-byte timer means these bytes start a new frame, so the counter
-            ' restarts at 0.
-            If RcTbB.Timeout Then RcCounter = 0
-            '截止到读进缓冲区的字节流之前是不会发生超时的
-            Hdt.Pause()
-            RcTbB.Pause()
-            ' RcBuf holds 256 bytes; a chunk that would push the count past 255 is thrown away
-            ' together with the bytes already gathered.
-            If RcCounter + LG > 255 Then
-                SPort.DiscardInBuffer()
+        Dim LG As Integer = SPort.BytesToRead
+        If LG = 0 Then Exit Sub '读进零字节不是问题
+        ' An expired inter-byte timer means these bytes start a new frame, so the counter restarts
+        ' at 0.
+        If RcTbB.Timeout Then RcCounter = 0
+        '截止到读进缓冲区的字节流之前是不会发生超时的
+        Hdt.Pause()
+        RcTbB.Pause()
+        ' RcBuf holds 256 bytes; a chunk that would push the count past 255 is thrown away
+        ' together with the bytes already gathered.
+        If RcCounter + LG > 255 Then
+            SPort.DiscardInBuffer()
+            RcCounter = 0
+        Else
+            Try
+                SPort.Read(RcBuf, RcCounter, LG)
+                ' In mono targeting linux xj cant work this
+                RcCounter = RcCounter + LG
+                RCFlag = True
+            Catch ex As System.TimeoutException
+                Return
+            Catch ex As Exception
+                '在Read之后的清空缓冲区不是好办法，因为会丢掉无效数据之外的东西。
+                SPort.DiscardInBuffer() '清空缓冲区。
                 RcCounter = 0
-            Else
-                Try
-                    SPort.Read(RcBuf, RcCounter, LG)
-                    ' In mono targeting linux xj cant work this
-                    RcCounter = RcCounter + LG
-                    RCFlag = True
-                Catch ex As System.TimeoutException
-                    Return
-                Catch ex As Exception
-                    '在Read之后的清空缓冲区不是好办法，因为会丢掉无效数据之外的东西。
-                    SPort.DiscardInBuffer() '清空缓冲区。
-                    RcCounter = 0
-                End Try
-            End If
-        End SyncLock
+            End Try
+        End If
     End Sub
 
     ' 串口在Mono linux下有事件丢失的问题，同时也会丢失DataReceived,ErrorReceived事件 .
@@ -266,10 +263,8 @@ Public Module A521_CommuRS
     End Sub
 
     Private Sub SPort_ErrorReceived(ByVal sender As Object, ByVal e As SerialErrorReceivedEventArgs) Handles SPort.ErrorReceived
-        SyncLock RcLock
-            SPort.DiscardInBuffer()
-            RcCounter = 0
-        End SyncLock
+        SPort.DiscardInBuffer()
+        RcCounter = 0
     End Sub
 
     ''' <summary>
