@@ -22,7 +22,7 @@ Public Class ASMBIN
             ' Non-negative offsets pass through unchanged, so 5 becomes 0x05.
             SepI8Comp = Convert.ToByte(i)
         Else
-            SepI8Comp = Convert.ToByte(Not (i) + 1)
+            SepI8Comp = Convert.ToByte(256 + i)
         End If
     End Function
 
@@ -47,9 +47,10 @@ Public Class ASMBIN
             ' whole, so Convert.ToByte never has to round.
             JES(1) = Convert.ToByte((i - JES(0)) / 256)
         Else
-            i = -1 * i
+            ' Two's complement in 11 bits: -1 gives 2047, so {0xFF, 0x07}.
+            i = 2048 + i
             JES(0) = Convert.ToByte(i Mod 256)
-            JES(1) = Convert.ToByte((i - JES(0)) / 256 + 4)
+            JES(1) = Convert.ToByte((i - JES(0)) / 256)
         End If
         SepI11Comp = JES
     End Function

@@ -82,6 +82,12 @@ Public Class CompileTests
         Main.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub BackwardBranchesAreTwosComplement()
+        Assert.Equal(New Byte() {&HFB, &HE0}, ASMBIN.cmd_BZ(-5))
+        Assert.Equal(New Byte() {&HFF, &HD7}, ASMBIN.cmd_BRA(-1))
+    End Sub
+
     Private Shared Function Bank(ByVal Op As Func(Of Byte, ASMBIN.b, ASMBIN.a, Byte()), ByVal Adr As Integer, ByVal Bit As Integer) As Byte()
         Return ASMBIN.cmd_MOVLB(CType(Adr >> 8, ASMBIN.BSRn)).Concat(Op(CByte(Adr And 255), CType(Bit * 2, ASMBIN.b), ASMBIN.a.uBsr)).ToArray
     End Function
