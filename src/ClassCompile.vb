@@ -133,10 +133,11 @@ Public Class ClassCompile
                 Try
                     ' The before-key is the offset of the decoded instruction at the target, so
                     ' the label lands just ahead of it. If no record has that key, Add throws and
-                    ' the label is appended at the end instead.
-                    asmcoll.Add(CompB, Addr.ToString + "LBL", Addr.ToString)
+                    ' the label is appended at the end instead. Each label has its own key, so
+                    ' two labels on one instruction both land ahead of it.
+                    asmcoll.Add(CompB, iLBL.ToString + "LBL", Addr.ToString)
                 Catch e As Exception
-                    asmcoll.Add(CompB, Addr.ToString + "LBL")
+                    asmcoll.Add(CompB, iLBL.ToString + "LBL")
                 End Try
             End If
         Next
