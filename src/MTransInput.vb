@@ -251,6 +251,10 @@ Module MTransInput
                 Para = "&SB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 29
                 Para = "&SMB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
+            Case 33
+                Para = "&AIW" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
+            Case 34
+                Para = "&AQW" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 35
                 Para = "&T" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 36
@@ -701,14 +705,14 @@ Module MTransInput
 
         Res = CheckAdrAIW(Permissions, s)
         If Res.R Then
-            Kind = MManager.BinKind.adrIB
+            Kind = MManager.BinKind.adrAIW
             Bin = BitConverter.GetBytes(CShort(Res.CutStr))
             Return New BinResult(True, Bin, Kind)
         End If
 
         Res = CheckAdrAQW(Permissions, s)
         If Res.R Then
-            Kind = MManager.BinKind.adrQB
+            Kind = MManager.BinKind.adrAQW
             Bin = BitConverter.GetBytes(CShort(Res.CutStr))
             Return New BinResult(True, Bin, Kind)
         End If
