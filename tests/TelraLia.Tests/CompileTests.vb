@@ -46,6 +46,13 @@ Public Class CompileTests
     End Sub
 
     <Fact>
+    Public Sub OperandsOfTheListedAreasAreAccepted()
+        For Each S As String In {"ITA LW0,VB0,0", "ITA T5,VB0,0", "GPA 0,AC0", "GPA 0,*VD4", "SPA 0,AC0", "SPA 0,*VD4"}
+            Assert.True(New ClassSentence(S, True).SentenceRight, S)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SignedBinaryConstantIsTwosComplement()
         Dim B As Byte() = New ClassSentence("MOVW 2#1111_1111_1111_1111,VW0", True).Asm
         Assert.Equal(New Byte() {255, 255, 18}, B.Skip(2).Take(3).ToArray)
