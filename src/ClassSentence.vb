@@ -10,7 +10,8 @@ Public Class ClassSentence
     '克隆
     Public ReadOnly Property clone() As ClassSentence
         Get
-            Dim Childat As New ClassSentence(CMD, Para(0), Para(1), Para(2), Expl)
+            Dim Childat As ClassSentence = CType(MemberwiseClone(), ClassSentence)
+            Childat.SPara = CType(SPara.Clone(), String())
             Return Childat
         End Get
     End Property

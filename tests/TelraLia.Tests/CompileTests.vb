@@ -53,6 +53,14 @@ Public Class CompileTests
     End Sub
 
     <Fact>
+    Public Sub CopyOfASentenceKeepsItsTextAndState()
+        For Each S As ClassSentence In {New ClassSentence("LD I0.0,I0.1", True), New ClassSentence("// note", True)}
+            Assert.Equal(S.SentenceString, S.clone.SentenceString)
+            Assert.Equal(S.InitMsg, S.clone.InitMsg)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SignedBinaryConstantIsTwosComplement()
         Dim B As Byte() = New ClassSentence("MOVW 2#1111_1111_1111_1111,VW0", True).Asm
         Assert.Equal(New Byte() {255, 255, 18}, B.Skip(2).Take(3).ToArray)
