@@ -973,6 +973,7 @@ lbl2:
         Dim BlockCount As Integer = 0
         Dim TempEditInfo As ClassEditInfo
         Dim HaveMuti As Boolean = False
+        Me.HaveMuti = False
         Dim HaveOut As Boolean = False
         Dim TempParallelStack As New ClassBlock
         Dim ParallelStack As New Collection

@@ -98,6 +98,24 @@ Public Class CompileTests
     End Sub
 
     <Fact>
+    Public Sub LadderWhoseCounterWasDeletedCompiles()
+        Dim Main As xMainForm = ToText(StartMain(), String.Join(vbLf, {"NETWORK 0", "LD I0.3", "LD I0.4", "CTU C0,10"}))
+        Answering(Sub() Main.梯形图模式LToolStripMenuItem.PerformClick())
+        Dim N As ControlNetwork = Main.MainLadForm.theNetworkArray(0)
+        N.OperControl(1, 1)
+        Main.Draw_DelNode_Handler()
+        N.OperControl(1, 0)
+        Main.Draw_DelNode_Handler()
+        N.OperControl(0, 1)
+        Answering(Sub() Main.Draw_Coil_Handler(), Sub(F)
+                                                      CType(F, FormGetEditInfo).TextBox1.Text = "Q0.0"
+                                                      CType(F, FormGetEditInfo).OK.PerformClick()
+                                                  End Sub)
+        Assert.Equal("编译成功", Answering(Sub() Main.编译CToolStripMenuItem.PerformClick()))
+        Main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub BackwardBranchesAreTwosComplement()
         Assert.Equal(New Byte() {&HFB, &HE0}, ASMBIN.cmd_BZ(-5))
         Assert.Equal(New Byte() {&HFF, &HD7}, ASMBIN.cmd_BRA(-1))
