@@ -1044,7 +1044,9 @@ lbl2:
                         TempB2 = BlockStack.Item(BlockStack.Count)
                         BlockStack.Remove(BlockStack.Count)
                         TempB = BlockStack.Item(BlockStack.Count)
-                        Call ParallelBlocks(TempB, TempB2)
+                        If ParallelBlocks(TempB, TempB2) = False Then
+                            Return False
+                        End If
                         TempB2 = TempB
                     Case MManager.CompileKind.LE
                         HaveOut = True
