@@ -851,9 +851,9 @@ Module MTransInput
                             ' the type's width. Example: 16#FFFF as TINT gives 65535 - 65536 = -1,
                             ' and 16#80000000 as TDINT gives -2147483648. Values too large even
                             ' for that still fail the range check.
-                            If Type = MManager.NumType.TINT AndAlso NewValue > 32767 Then
+                            If Type = MManager.NumType.TINT AndAlso NewValue > 32767 AndAlso NewValue <= 65535 Then
                                 NewValue = NewValue - 65536L
-                            ElseIf Type = MManager.NumType.TDINT AndAlso NewValue > 2147483647 Then
+                            ElseIf Type = MManager.NumType.TDINT AndAlso NewValue > 2147483647 AndAlso NewValue <= 4294967295L Then
                                 NewValue = NewValue - 4294967296L
                             End If
                             s = NewValue.ToString
