@@ -953,7 +953,7 @@ NumLabel:
 
             'T后面的数字
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "T", "")
-            If CInt(num) >= 0 And CInt(num) <= 63 Then
+            If Val(num) >= 0 And Val(num) <= 63 Then
                 Return New CheckResult(True, num)
             End If
 
@@ -979,7 +979,7 @@ NumLabel:
         r = New Regex("^&T\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&T", "")
-            If CInt(num) >= 0 And CInt(num) <= 63 Then
+            If Val(num) >= 0 And Val(num) <= 63 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1003,7 +1003,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "C", "")
             ' Counter numbers 0..32, stored in the same split form as timers when the operand is a
             ' bit.
-            If CInt(num) >= 0 And CInt(num) <= 32 Then
+            If Val(num) >= 0 And Val(num) <= 32 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1025,7 +1025,7 @@ NumLabel:
         r = New Regex("^&C\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&C", "")
-            If CInt(num) >= 0 And CInt(num) <= 32 Then
+            If Val(num) >= 0 And Val(num) <= 32 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1048,7 +1048,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "DB", "")
             ' The upper bound is exclusive here, so DB numbers 0..998 are valid.
-            If CInt(num) >= 0 And CInt(num) < 999 Then
+            If Val(num) >= 0 And Val(num) < 999 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1110,7 +1110,7 @@ NumLabel:
         r = New Regex("^IB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "IB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1135,7 +1135,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "IW", "")
             ' The upper bound 14 keeps the two bytes of the word inside IB0..IB15.
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1161,7 +1161,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "ID", "")
             ' The upper bound 12 keeps all four bytes of the double word inside IB0..IB15.
-            If CInt(num) >= 0 And CInt(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= 12 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1187,7 +1187,7 @@ NumLabel:
         r = New Regex("^&IB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&IB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1240,7 +1240,7 @@ NumLabel:
         r = New Regex("^QB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1265,7 +1265,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QW", "")
             ' The upper bound 14 keeps the word inside QB0..QB15.
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1290,7 +1290,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QD", "")
             ' The upper bound 12 keeps the double word inside QB0..QB15.
-            If CInt(num) >= 0 And CInt(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= 12 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1313,7 +1313,7 @@ NumLabel:
         r = New Regex("^&QB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&QB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1367,7 +1367,7 @@ NumLabel:
         r = New Regex("^VB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VB", "")
-            If CInt(num) >= 0 And CInt(num) <= 2559 Then
+            If Val(num) >= 0 And Val(num) <= 2559 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1393,7 +1393,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VW", "")
             ' The upper bound 2558 keeps the word inside VB0..VB2559.
-            If CInt(num) >= 0 And CInt(num) <= 2558 Then
+            If Val(num) >= 0 And Val(num) <= 2558 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1420,7 +1420,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VD", "")
             ' The upper bound 2556 keeps the four bytes inside VB0..VB2559. Example: VD2556 covers
             ' VB2556..VB2559.
-            If CInt(num) >= 0 And CInt(num) <= 2556 Then
+            If Val(num) >= 0 And Val(num) <= 2556 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1445,7 +1445,7 @@ NumLabel:
         r = New Regex("^&VB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&VB", "")
-            If CInt(num) >= 0 And CInt(num) <= 2559 Then
+            If Val(num) >= 0 And Val(num) <= 2559 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1471,7 +1471,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*VD", "")
             ' The pointer must name a double word, so it uses the same bound as CheckVD.
-            If CInt(num) >= 0 And CInt(num) <= 2556 Then
+            If Val(num) >= 0 And Val(num) <= 2556 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1521,7 +1521,7 @@ NumLabel:
         r = New Regex("^MB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MB", "")
-            If CInt(num) >= 0 And CInt(num) <= 31 Then
+            If Val(num) >= 0 And Val(num) <= 31 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1548,7 +1548,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MW", "")
             ' The upper bound 30 keeps the word inside MB0..MB31.
-            If CInt(num) >= 0 And CInt(num) <= 30 Then
+            If Val(num) >= 0 And Val(num) <= 30 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1574,7 +1574,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MD", "")
             ' The upper bound 28 keeps the double word inside MB0..MB31.
-            If CInt(num) >= 0 And CInt(num) <= 28 Then
+            If Val(num) >= 0 And Val(num) <= 28 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1600,7 +1600,7 @@ NumLabel:
         r = New Regex("^&MB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&MB", "")
-            If CInt(num) >= 0 And CInt(num) <= 31 Then
+            If Val(num) >= 0 And Val(num) <= 31 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1653,7 +1653,7 @@ NumLabel:
         r = New Regex("^SB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1679,7 +1679,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SW", "")
             ' The upper bound 14 keeps the word inside SB0..SB15.
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1706,7 +1706,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SD", "")
             ' The upper bound 12 keeps the double word inside SB0..SB15.
-            If CInt(num) >= 0 And CInt(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= 12 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1730,7 +1730,7 @@ NumLabel:
         r = New Regex("^&SB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&SB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1781,7 +1781,7 @@ NumLabel:
         r = New Regex("^SMB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMB", "")
-            If CInt(num) >= 0 And CInt(num) <= 199 Then
+            If Val(num) >= 0 And Val(num) <= 199 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1807,7 +1807,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMW", "")
             ' The upper bound 198 keeps the word inside SMB0..SMB199.
-            If CInt(num) >= 0 And CInt(num) <= 198 Then
+            If Val(num) >= 0 And Val(num) <= 198 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1833,7 +1833,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMD", "")
             ' The upper bound 196 keeps the double word inside SMB0..SMB199.
-            If CInt(num) >= 0 And CInt(num) <= 196 Then
+            If Val(num) >= 0 And Val(num) <= 196 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1858,7 +1858,7 @@ NumLabel:
         r = New Regex("^&SMB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&SMB", "")
-            If CInt(num) >= 0 And CInt(num) <= 199 Then
+            If Val(num) >= 0 And Val(num) <= 199 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1883,7 +1883,7 @@ NumLabel:
         r = New Regex("^&AIW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&AIW", "")
-            If CInt(num) >= 0 And CInt(num) <= 23 Then
+            If Val(num) >= 0 And Val(num) <= 23 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1908,7 +1908,7 @@ NumLabel:
         r = New Regex("^&AQW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&AQW", "")
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1957,7 +1957,7 @@ NumLabel:
         r = New Regex("^LB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LB", "")
-            If CInt(num) >= 0 And CInt(num) <= 4 Then
+            If Val(num) >= 0 And Val(num) <= 4 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1981,7 +1981,7 @@ NumLabel:
         r = New Regex("^LW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LW", "")
-            If CInt(num) >= 0 And CInt(num) <= 3 Then
+            If Val(num) >= 0 And Val(num) <= 3 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2006,7 +2006,7 @@ NumLabel:
         r = New Regex("^LD\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LD", "")
-            If CInt(num) >= 0 And CInt(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= 1 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2030,7 +2030,7 @@ NumLabel:
 
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*LD", "")
-            If CInt(num) >= 0 And CInt(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= 1 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2054,7 +2054,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AC", "")
             ' Only AC0 is accepted.
-            If CInt(num) >= 0 And CInt(num) <= 0 Then
+            If Val(num) >= 0 And Val(num) <= 0 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2081,7 +2081,7 @@ NumLabel:
         r = New Regex("^\*AC\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*AC", "")
-            If CInt(num) >= 0 And CInt(num) <= 0 Then
+            If Val(num) >= 0 And Val(num) <= 0 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2106,7 +2106,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AIW", "")
             ' AIW numbers 0..23.
-            If CInt(num) >= 0 And CInt(num) <= 23 Then
+            If Val(num) >= 0 And Val(num) <= 23 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2131,7 +2131,7 @@ NumLabel:
         r = New Regex("^AQW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AQW", "")
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2157,7 +2157,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "HC", "")
             ' HC numbers 0..1.
-            If CInt(num) >= 0 And CInt(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= 1 Then
                 Return New CheckResult(True, num)
             End If
         End If
