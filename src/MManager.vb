@@ -42,8 +42,7 @@ Public Module MManager
     End Enum
     ''' <summary>
     ''' Unvalued members count on from the one before. D is 16, so 15 is skipped. ptAC to adrSMB run
-    ''' 22 to 29. An address kind is its area's code plus 24, as adrT is T + 24 = 35, so adrAIW and
-    ''' adrAQW are 33 and 34.
+    ''' 22 to 29, so adrAIW and adrAQW share 24 and 25 with adrIB and adrQB.
     ''' </summary>
     Public Enum BinKind As Byte
         I
@@ -73,8 +72,8 @@ Public Module MManager
         adrVB
         adrSB
         adrSMB
-        adrAIW = 33
-        adrAQW = 34
+        adrAIW = 24
+        adrAQW = 25
         adrT = 35
         adrC = 36
     End Enum

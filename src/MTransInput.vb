@@ -251,10 +251,6 @@ Module MTransInput
                 Para = "&SB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 29
                 Para = "&SMB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 33
-                Para = "&AIW" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 34
-                Para = "&AQW" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 35
                 Para = "&T" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
             Case 36
@@ -705,14 +701,14 @@ Module MTransInput
 
         Res = CheckAdrAIW(Permissions, s)
         If Res.R Then
-            Kind = MManager.BinKind.adrAIW
+            Kind = MManager.BinKind.adrIB
             Bin = BitConverter.GetBytes(CShort(Res.CutStr))
             Return New BinResult(True, Bin, Kind)
         End If
 
         Res = CheckAdrAQW(Permissions, s)
         If Res.R Then
-            Kind = MManager.BinKind.adrAQW
+            Kind = MManager.BinKind.adrQB
             Bin = BitConverter.GetBytes(CShort(Res.CutStr))
             Return New BinResult(True, Bin, Kind)
         End If

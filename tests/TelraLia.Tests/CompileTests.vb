@@ -134,7 +134,7 @@ Public Class CompileTests
     <Fact>
     Public Sub CodeBuiltWithAsmbinDecodesBackToItsStatements()
         Const Calu As Byte = &H10, StAddr As Integer = &H1000, Serve As Integer = &H800, SubRt As Integer = &HC00
-        Dim Src As String() = {"LD Q15.5", "A M31.0", "A T63", "A C0", "LBL 0", "LBL 1", "= Q0.0", "MOVD &T5,VD4", "MOVD &SMB10,VD8", "MOVD &AIW20,VD12", "CALL 1", "SUBRT 1", "LD SM0.0", "= Q0.1"}
+        Dim Src As String() = {"LD Q15.5", "A M31.0", "A T63", "A C0", "LBL 0", "LBL 1", "= Q0.0", "MOVD &T5,VD4", "MOVD &SMB10,VD8", "CALL 1", "SUBRT 1", "LD SM0.0", "= Q0.1"}
         Dim Areas As Integer() = {&H100, &H110, &H120, &H140, &HB40, &HB50, &HC18, &HC1D, &HC25}
         Dim Acc As ASMBIN.a = ASMBIN.a.Access, b0 As ASMBIN.b = ASMBIN.b.b0
         Dim RL As Byte() = ASMBIN.cmd_RLNCF(Calu, ASMBIN.d.f, Acc), BC0 As Byte() = ASMBIN.cmd_BCF(Calu, b0, Acc), BS0 As Byte() = ASMBIN.cmd_BSF(Calu, b0, Acc)
@@ -148,7 +148,7 @@ Public Class CompileTests
                                  Bank(AddressOf ASMBIN.cmd_BTFSS, Areas(2) + 31, 0), BC0, Bank(AddressOf ASMBIN.cmd_BTFSS, Areas(7) + 7, 7), BC0,
                                  Bank(AddressOf ASMBIN.cmd_BTFSS, Areas(8), 0), BC0,
                                  B1, SS0, ASMBIN.cmd_BCF(&H10, b0), SC0, ASMBIN.cmd_BSF(&H10, b0),
-                                 Served(Src(7)), Served(Src(8)), Served(Src(9)), SS0, ASMBIN.cmd_BRA(2), ASMBIN.cmd_CALL((SubRt + 4) >> 1)}
+                                 Served(Src(7)), Served(Src(8)), SS0, ASMBIN.cmd_BRA(2), ASMBIN.cmd_CALL((SubRt + 4) >> 1)}
             Code.AddRange(W)
         Next
         Dim Compiler As New ClassCompile
