@@ -973,6 +973,7 @@ lbl2:
         Dim BlockCount As Integer = 0
         Dim TempEditInfo As ClassEditInfo
         Dim HaveMuti As Boolean = False
+        Me.HaveMuti = False
         Dim HaveOut As Boolean = False
         Dim TempParallelStack As New ClassBlock
         Dim ParallelStack As New Collection
@@ -1043,7 +1044,9 @@ lbl2:
                         TempB2 = BlockStack.Item(BlockStack.Count)
                         BlockStack.Remove(BlockStack.Count)
                         TempB = BlockStack.Item(BlockStack.Count)
-                        Call ParallelBlocks(TempB, TempB2)
+                        If ParallelBlocks(TempB, TempB2) = False Then
+                            Return False
+                        End If
                         TempB2 = TempB
                     Case MManager.CompileKind.LE
                         HaveOut = True

@@ -847,9 +847,9 @@ Module MTransInput
                             ' the type's width. Example: 16#FFFF as TINT gives 65535 - 65536 = -1,
                             ' and 16#80000000 as TDINT gives -2147483648. Values too large even
                             ' for that still fail the range check.
-                            If Type = MManager.NumType.TINT AndAlso NewValue > 32767 Then
+                            If Type = MManager.NumType.TINT AndAlso NewValue > 32767 AndAlso NewValue <= 65535 Then
                                 NewValue = NewValue - 65536L
-                            ElseIf Type = MManager.NumType.TDINT AndAlso NewValue > 2147483647 Then
+                            ElseIf Type = MManager.NumType.TDINT AndAlso NewValue > 2147483647 AndAlso NewValue <= 4294967295L Then
                                 NewValue = NewValue - 4294967296L
                             End If
                             s = NewValue.ToString
@@ -949,7 +949,7 @@ NumLabel:
 
             'T后面的数字
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "T", "")
-            If CInt(num) >= 0 And CInt(num) <= 63 Then
+            If Val(num) >= 0 And Val(num) <= 63 Then
                 Return New CheckResult(True, num)
             End If
 
@@ -975,7 +975,7 @@ NumLabel:
         r = New Regex("^&T\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&T", "")
-            If CInt(num) >= 0 And CInt(num) <= 63 Then
+            If Val(num) >= 0 And Val(num) <= 63 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -999,7 +999,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "C", "")
             ' Counter numbers 0..32, stored in the same split form as timers when the operand is a
             ' bit.
-            If CInt(num) >= 0 And CInt(num) <= 32 Then
+            If Val(num) >= 0 And Val(num) <= 32 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1021,7 +1021,7 @@ NumLabel:
         r = New Regex("^&C\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&C", "")
-            If CInt(num) >= 0 And CInt(num) <= 32 Then
+            If Val(num) >= 0 And Val(num) <= 32 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1044,7 +1044,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "DB", "")
             ' The upper bound is exclusive here, so DB numbers 0..998 are valid.
-            If CInt(num) >= 0 And CInt(num) < 999 Then
+            If Val(num) >= 0 And Val(num) < 999 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1106,7 +1106,7 @@ NumLabel:
         r = New Regex("^IB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "IB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1131,7 +1131,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "IW", "")
             ' The upper bound 14 keeps the two bytes of the word inside IB0..IB15.
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1157,7 +1157,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "ID", "")
             ' The upper bound 12 keeps all four bytes of the double word inside IB0..IB15.
-            If CInt(num) >= 0 And CInt(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= 12 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1183,7 +1183,7 @@ NumLabel:
         r = New Regex("^&IB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&IB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1236,7 +1236,7 @@ NumLabel:
         r = New Regex("^QB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1261,7 +1261,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QW", "")
             ' The upper bound 14 keeps the word inside QB0..QB15.
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1286,7 +1286,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QD", "")
             ' The upper bound 12 keeps the double word inside QB0..QB15.
-            If CInt(num) >= 0 And CInt(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= 12 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1309,7 +1309,7 @@ NumLabel:
         r = New Regex("^&QB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&QB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1363,7 +1363,7 @@ NumLabel:
         r = New Regex("^VB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VB", "")
-            If CInt(num) >= 0 And CInt(num) <= 2559 Then
+            If Val(num) >= 0 And Val(num) <= 2559 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1389,7 +1389,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VW", "")
             ' The upper bound 2558 keeps the word inside VB0..VB2559.
-            If CInt(num) >= 0 And CInt(num) <= 2558 Then
+            If Val(num) >= 0 And Val(num) <= 2558 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1416,7 +1416,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VD", "")
             ' The upper bound 2556 keeps the four bytes inside VB0..VB2559. Example: VD2556 covers
             ' VB2556..VB2559.
-            If CInt(num) >= 0 And CInt(num) <= 2556 Then
+            If Val(num) >= 0 And Val(num) <= 2556 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1441,7 +1441,7 @@ NumLabel:
         r = New Regex("^&VB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&VB", "")
-            If CInt(num) >= 0 And CInt(num) <= 2559 Then
+            If Val(num) >= 0 And Val(num) <= 2559 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1467,7 +1467,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*VD", "")
             ' The pointer must name a double word, so it uses the same bound as CheckVD.
-            If CInt(num) >= 0 And CInt(num) <= 2556 Then
+            If Val(num) >= 0 And Val(num) <= 2556 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1517,7 +1517,7 @@ NumLabel:
         r = New Regex("^MB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MB", "")
-            If CInt(num) >= 0 And CInt(num) <= 31 Then
+            If Val(num) >= 0 And Val(num) <= 31 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1544,7 +1544,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MW", "")
             ' The upper bound 30 keeps the word inside MB0..MB31.
-            If CInt(num) >= 0 And CInt(num) <= 30 Then
+            If Val(num) >= 0 And Val(num) <= 30 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1570,7 +1570,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MD", "")
             ' The upper bound 28 keeps the double word inside MB0..MB31.
-            If CInt(num) >= 0 And CInt(num) <= 28 Then
+            If Val(num) >= 0 And Val(num) <= 28 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1596,7 +1596,7 @@ NumLabel:
         r = New Regex("^&MB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&MB", "")
-            If CInt(num) >= 0 And CInt(num) <= 31 Then
+            If Val(num) >= 0 And Val(num) <= 31 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1649,7 +1649,7 @@ NumLabel:
         r = New Regex("^SB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1675,7 +1675,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SW", "")
             ' The upper bound 14 keeps the word inside SB0..SB15.
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1702,7 +1702,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SD", "")
             ' The upper bound 12 keeps the double word inside SB0..SB15.
-            If CInt(num) >= 0 And CInt(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= 12 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1726,7 +1726,7 @@ NumLabel:
         r = New Regex("^&SB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&SB", "")
-            If CInt(num) >= 0 And CInt(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= 15 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1777,7 +1777,7 @@ NumLabel:
         r = New Regex("^SMB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMB", "")
-            If CInt(num) >= 0 And CInt(num) <= 199 Then
+            If Val(num) >= 0 And Val(num) <= 199 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1803,7 +1803,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMW", "")
             ' The upper bound 198 keeps the word inside SMB0..SMB199.
-            If CInt(num) >= 0 And CInt(num) <= 198 Then
+            If Val(num) >= 0 And Val(num) <= 198 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1829,7 +1829,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMD", "")
             ' The upper bound 196 keeps the double word inside SMB0..SMB199.
-            If CInt(num) >= 0 And CInt(num) <= 196 Then
+            If Val(num) >= 0 And Val(num) <= 196 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1854,7 +1854,7 @@ NumLabel:
         r = New Regex("^&SMB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&SMB", "")
-            If CInt(num) >= 0 And CInt(num) <= 199 Then
+            If Val(num) >= 0 And Val(num) <= 199 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1879,7 +1879,7 @@ NumLabel:
         r = New Regex("^&AIW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&AIW", "")
-            If CInt(num) >= 0 And CInt(num) <= 23 Then
+            If Val(num) >= 0 And Val(num) <= 23 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1904,7 +1904,7 @@ NumLabel:
         r = New Regex("^&AQW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&AQW", "")
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1953,7 +1953,7 @@ NumLabel:
         r = New Regex("^LB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LB", "")
-            If CInt(num) >= 0 And CInt(num) <= 4 Then
+            If Val(num) >= 0 And Val(num) <= 4 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1977,7 +1977,7 @@ NumLabel:
         r = New Regex("^LW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LW", "")
-            If CInt(num) >= 0 And CInt(num) <= 3 Then
+            If Val(num) >= 0 And Val(num) <= 3 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2002,7 +2002,7 @@ NumLabel:
         r = New Regex("^LD\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LD", "")
-            If CInt(num) >= 0 And CInt(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= 1 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2026,7 +2026,7 @@ NumLabel:
 
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*LD", "")
-            If CInt(num) >= 0 And CInt(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= 1 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2050,7 +2050,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AC", "")
             ' Only AC0 is accepted.
-            If CInt(num) >= 0 And CInt(num) <= 0 Then
+            If Val(num) >= 0 And Val(num) <= 0 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2077,7 +2077,7 @@ NumLabel:
         r = New Regex("^\*AC\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*AC", "")
-            If CInt(num) >= 0 And CInt(num) <= 0 Then
+            If Val(num) >= 0 And Val(num) <= 0 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2102,7 +2102,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AIW", "")
             ' AIW numbers 0..23.
-            If CInt(num) >= 0 And CInt(num) <= 23 Then
+            If Val(num) >= 0 And Val(num) <= 23 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2127,7 +2127,7 @@ NumLabel:
         r = New Regex("^AQW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AQW", "")
-            If CInt(num) >= 0 And CInt(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= 14 Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2153,7 +2153,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "HC", "")
             ' HC numbers 0..1.
-            If CInt(num) >= 0 And CInt(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= 1 Then
                 Return New CheckResult(True, num)
             End If
         End If
