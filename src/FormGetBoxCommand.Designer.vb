@@ -88,9 +88,9 @@ Partial Class FormGetBoxCommand
         '
         'CMDNameLabel
         '
-        Me.CMDNameLabel.Location = New System.Drawing.Point(262, 56)
+        Me.CMDNameLabel.Location = New System.Drawing.Point(280, 56)
         Me.CMDNameLabel.Name = "CMDNameLabel"
-        Me.CMDNameLabel.Size = New System.Drawing.Size(246, 368)
+        Me.CMDNameLabel.Size = New System.Drawing.Size(200, 40)
         Me.CMDNameLabel.TabIndex = 9
         '
         'FormGetBoxCommand

@@ -48,7 +48,14 @@ Public Class EditTests
         Typing(Sub() M.Draw_CloseContract_Handler(), "", "I0.2")
         Typing(Sub() M.Draw_Box_Handler(), "TON", "T37", "100")
         M.MainLadForm.theNetworkArray(0).OperControl(0, 1)
-        Answering(Sub() M.Draw_Box_Handler(), Answer(DialogResult.Cancel))
+        Dim HelpInFront As Boolean
+        Answering(Sub() M.Draw_Box_Handler(), Sub(F)
+                                                  Dim B As FormGetBoxCommand = CType(F, FormGetBoxCommand)
+                                                  B.TreeView1.SelectedNode = Nodes(B.TreeView1.Nodes).First(Function(N) N.Text = "TON")
+                                                  HelpInFront = B.ExplLabel.Text <> "" AndAlso B.GetChildAtPoint(B.ExplLabel.Location + New Drawing.Size(5, 5)) Is B.ExplLabel
+                                                  Answer(DialogResult.Cancel)(F)
+                                              End Sub)
+        Assert.True(HelpInFront)
         M.MainLadForm.theNetworkArray(1).OperControl(0, 0)
         Typing(Sub() M.Draw_Contract_Handler(), "", "I0.3")
         Typing(Sub() M.Draw_Coil_Handler(), "", "Q0.0")
