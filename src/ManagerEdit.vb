@@ -260,11 +260,12 @@ Public Class ManagerEdit
 
     End Property
     ''' <summary>
-    ''' Adds without redraw or GetInfo. NULL is ignored, and an already used key makes
-    ''' Collection.Add throw.
+    ''' Adds without redraw or GetInfo. NULL is ignored, a VER in the cell gives way (as the one
+    ''' InsertACol leaves where a block goes), and any other used key makes Collection.Add throw.
     ''' </summary>
     Public Sub SetOrigCommand(ByVal yIndex As Integer, ByVal xIndex As Integer, ByVal Sentence As ClassSentence)
         If Sentence.CMD.KeyString = "NULL" Then Exit Sub
+        FindEdit(yIndex, xIndex, False)
         Dim t As New ControlEdit
         t.xIndex = xIndex
         t.yIndex = yIndex

@@ -64,6 +64,18 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub CounterIsPlacedOnAHorizontalLink()
+        Dim M As xMainForm = StartMain()
+        Dim N As ControlNetwork = M.MainLadForm.theNetworkArray(0)
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.0")
+        M.Draw_Ver_Handler()
+        N.OperControl(0, 1)
+        Typing(Sub() M.Draw_Box_Handler(), "CTU", "C1", "10")
+        Assert.Equal("C1", N.theEditManager.Sentence(1, 1)(0))
+        M.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub RowColumnAndNetworkAreInsertedAndColumn32IsDropped()
         Dim M As xMainForm = StartMain(Data("edit-or.bap"))
         Dim L As SubLADForm = M.MainLadForm
