@@ -195,8 +195,11 @@ Public Class SubLADForm
             Me.OperNetworkIndex = NetworkIndex
             Me.ReArrange()
         End If
+        ' Appended as it is, with no undo entry and without taking the cursor from the network
+        ' just activated.
         If NetworkIndex >= Me.theNetworkArray.Count - 1 Then
-            Me.InsertNetwork(Me.theNetworkArray.Count)
+            Me.theNetworkArray.InsertNewLine(Me.theNetworkArray.Count)
+            Me.ReArrange()
         End If
     End Sub
     Private Sub NetworkChangeScaleHandler(ByVal NetworkIndex As Integer)
@@ -235,6 +238,8 @@ Public Class SubLADForm
             Me.theNetworkArray(i).NetName = "NetWork" & CStr(i)
             Me.theNetworkArray(i).Top = Me.theNetworkArray(i - 1).Top + Me.theNetworkArray(i - 1).Height
         Next i
+        ' Removing the last network leaves the active index past the end; the new last one takes it.
+        If Me.OperNetworkIndex >= Me.theNetworkArray.Count Then Me.OperNetworkIndex = Me.theNetworkArray.Count - 1
         ' A removed network takes the keyboard focus with it under Mono, so the active one gets it back.
         If Me.OperNetworkIndex < Me.theNetworkArray.Count AndAlso Not Me.theNetworkArray(Me.OperNetworkIndex).Focused Then Me.theNetworkArray(Me.OperNetworkIndex).Focus()
     End Sub

@@ -76,6 +76,22 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub LastNetworkKeepsTheCursorAndItsDeleteLeavesTheNewLastActive()
+        Dim M As xMainForm = StartMain()
+        Dim L As SubLADForm = M.MainLadForm
+        Dim Last As Integer = L.theNetworkArray.Count - 1
+        L.theNetworkArray(Last).OperControl(0, 2)
+        Assert.False(L.CanUndo)
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.0")
+        Assert.Equal("I0.0", L.theNetworkArray(Last).theEditManager.Sentence(0, 2)(0))
+        M.Draw_DeleteNetwork_Handler()
+        M.Draw_DeleteNetwork_Handler()
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.1")
+        Assert.Equal("I0.1", L.theNetworkArray(Last - 1).theEditManager.GetEditSentence(0, 0)(0))
+        M.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub RowColumnAndNetworkAreInsertedAndColumn32IsDropped()
         Dim M As xMainForm = StartMain(Data("edit-or.bap"))
         Dim L As SubLADForm = M.MainLadForm
