@@ -94,24 +94,33 @@ Public Class SymbolTableForm
     End Function
 
     Private cellold, cellnow As DataGridCell
+    ' The rows under those cells when each became current: committing an edit can re-sort the
+    ' grid, and then the row just left is no longer at cellold's row number.
+    Private rowold, rownow As DataRow
     Private Sub DataGrid1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.CurrentCellChanged
         cellold = cellnow
         cellnow = DataGrid1.CurrentCell
+        rowold = rownow
+        ' The grid shows the table's DefaultView, in the order of the column it is sorted by. A
+        ' row number equal to its Count is the grid's empty new-row line, which has no DataRow.
+        rownow = If(cellnow.RowNumber < SymbolTable.DefaultView.Count, SymbolTable.DefaultView(cellnow.RowNumber).Row, Nothing)
 
         ' cellold is the cell just left. Its address is normalised once the user moves off it.
         Dim LastCol As Integer = cellold.ColumnNumber
 
         Try
             Dim RowSelected As DataRow
-            ' A row number equal to Rows.Count is the grid's empty new-row line, which has no
-            ' DataRow.
-            If cellold.RowNumber < SymbolTable.Rows.Count Then
-                RowSelected = SymbolTable.Rows(cellold.RowNumber)
+            ' A row deleted since, or a new row not added (still being typed, or given up), has
+            ' no address to normalise yet.
+            If rowold IsNot Nothing AndAlso rowold.RowState <> DataRowState.Deleted AndAlso rowold.RowState <> DataRowState.Detached Then
+                RowSelected = rowold
             Else
                 Exit Sub
             End If
             RowSelected.Item(0) = CStr(RowSelected(0)).Trim.ToUpper
         Catch ex As Exception
+            ' Most often the normalised address is already in the table.
+            MsgBox(ex.Message)
             Exit Sub
         End Try
 

@@ -238,6 +238,23 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub SymbolAddressIsNormalisedInTheSortedRowThatWasEdited()
+        ' The shared form went with the windows that earlier tests disposed.
+        xMainForm.SymbolForm = New SymbolTableForm
+        Dim M As xMainForm = StartMain()
+        Dim S As SymbolTableForm = xMainForm.SymbolForm
+        S.SymbolTable.Rows.Add("Q0.1", "B", "")
+        S.SymbolTable.Rows.Add("I0.1", "A", "")
+        M.元件注释表RToolStripMenuItem.PerformClick()
+        S.SymbolTable.DefaultView.Sort = "地址"
+        S.DataGrid1.CurrentCell = New DataGridCell(1, 0)
+        S.DataGrid1(1, 0) = " q0.2"
+        S.DataGrid1.CurrentCell = New DataGridCell(0, 0)
+        Assert.Equal("Q0.2", S.SearchForAddr("B"))
+        M.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub UndoLeavesTheKeysOnTheLadder()
         Dim M As xMainForm = StartMain()
         Dim L As SubLADForm = M.MainLadForm
