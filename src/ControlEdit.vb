@@ -332,6 +332,7 @@ q:
         tfont.Dispose()
         brush.Dispose()
         brushB.Dispose()
+        brushC.Dispose()
 
     End Sub
 
@@ -451,6 +452,7 @@ q:
         tfont.Dispose()
         brush.Dispose()
         brushB.Dispose()
+        brushC.Dispose()
 
     End Sub
 
@@ -480,7 +482,9 @@ q:
 
         pen.Dispose()
         tfont.Dispose()
+        tfont1.Dispose()
         brush.Dispose()
+        sf.Dispose()
 
     End Sub
 
@@ -509,6 +513,7 @@ q:
         sf.Dispose()
         pen.Dispose()
         tfont.Dispose()
+        tfont1.Dispose()
         brush.Dispose()
 
     End Sub
@@ -580,6 +585,7 @@ q:
         brush.Dispose()
         sf.Dispose()
         brushB.Dispose()
+        brushC.Dispose()
     End Sub
 
     Private Sub DrawBox4(ByVal g As System.Drawing.Graphics)
@@ -678,8 +684,11 @@ q:
 
         pen.Dispose()
         tfont.Dispose()
+        tfont1.Dispose()
         brush.Dispose()
         brushB.Dispose()
+        brushC.Dispose()
+        sf.Dispose()
     End Sub
 
     Private Sub DrawBox5(ByVal g As System.Drawing.Graphics)
@@ -812,8 +821,11 @@ q:
 
         pen.Dispose()
         tfont.Dispose()
+        tfont1.Dispose()
         brush.Dispose()
         brushB.Dispose()
+        brushC.Dispose()
+        sf.Dispose()
     End Sub
 
     ''' <summary>
@@ -845,8 +857,8 @@ q:
                 '绘制图形
                 g.DrawLine(pen, Me.Left + 9, Me.Top + 0, Me.Left + 9, Me.Top + 0 + 80)
                 g.DrawLine(pen, Me.Left + 108 - 9, Me.Top + 0, Me.Left + 108 - 9, Me.Top + 0 + 80)
-                pen.Dispose()
         End Select
+        pen.Dispose()
 
     End Sub
 
@@ -857,6 +869,7 @@ q:
             Case 1, 2, 3
                 Dim F As New FormGetEditInfo
                 F.GetInfo(Me.ESentence)
+                F.Dispose()
         End Select
         ' This runs even when no dialog was shown, so AllRight always reflects the current
         ' sentence.

@@ -70,10 +70,11 @@ Public Class SubTextForm
             Case 1, 2, 3
                 Dim EditForm As New FormGetEditInfo
                 EditForm.GetInfo(iSentence)
+                EditForm.Dispose()
         End Select
         ' Line breaks on both sides keep the inserted sentence on its own line.
         LText.SelectedText = (ControlChars.CrLf & iSentence.SentenceString & ControlChars.CrLf)
-        Return Nothing
+        Return True
     End Function
 
     Private Sub SubTextForm_Load( ByVal sender As System.Object, ByVal e As System.EventArgs ) Handles MyBase.Load
