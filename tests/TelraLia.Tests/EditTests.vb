@@ -251,6 +251,8 @@ Public Class EditTests
         S.DataGrid1(1, 0) = " q0.2"
         S.DataGrid1.CurrentCell = New DataGridCell(0, 0)
         Assert.Equal("Q0.2", S.SearchForAddr("B"))
+        ' Hidden first, so later windows do not try to show it once it is disposed with this one.
+        S.Hide()
         M.Dispose()
     End Sub
 
