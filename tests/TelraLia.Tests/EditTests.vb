@@ -48,11 +48,46 @@ Public Class EditTests
         Typing(Sub() M.Draw_CloseContract_Handler(), "", "I0.2")
         Typing(Sub() M.Draw_Box_Handler(), "TON", "T37", "100")
         M.MainLadForm.theNetworkArray(0).OperControl(0, 1)
-        Answering(Sub() M.Draw_Box_Handler(), Answer(DialogResult.Cancel))
+        Dim HelpInFront As Boolean
+        Answering(Sub() M.Draw_Box_Handler(), Sub(F)
+                                                  Dim B As FormGetBoxCommand = CType(F, FormGetBoxCommand)
+                                                  B.TreeView1.SelectedNode = Nodes(B.TreeView1.Nodes).First(Function(N) N.Text = "TON")
+                                                  HelpInFront = B.ExplLabel.Text <> "" AndAlso B.GetChildAtPoint(B.ExplLabel.Location + New Drawing.Size(5, 5)) Is B.ExplLabel
+                                                  Answer(DialogResult.Cancel)(F)
+                                              End Sub)
+        Assert.True(HelpInFront)
         M.MainLadForm.theNetworkArray(1).OperControl(0, 0)
         Typing(Sub() M.Draw_Contract_Handler(), "", "I0.3")
         Typing(Sub() M.Draw_Coil_Handler(), "", "Q0.0")
         Assert.Equal("//程序段注释|NETWORK 0|//|LD I0.0|AN I0.2|TON T37,100|NETWORK 1|//|LD I0.3|= Q0.0", Stl(M))
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CounterIsPlacedOnAHorizontalLink()
+        Dim M As xMainForm = StartMain()
+        Dim N As ControlNetwork = M.MainLadForm.theNetworkArray(0)
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.0")
+        M.Draw_Ver_Handler()
+        N.OperControl(0, 1)
+        Typing(Sub() M.Draw_Box_Handler(), "CTU", "C1", "10")
+        Assert.Equal("C1", N.theEditManager.Sentence(1, 1)(0))
+        M.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub LastNetworkKeepsTheCursorAndItsDeleteLeavesTheNewLastActive()
+        Dim M As xMainForm = StartMain()
+        Dim L As SubLADForm = M.MainLadForm
+        Dim Last As Integer = L.theNetworkArray.Count - 1
+        L.theNetworkArray(Last).OperControl(0, 2)
+        Assert.False(L.CanUndo)
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.0")
+        Assert.Equal("I0.0", L.theNetworkArray(Last).theEditManager.Sentence(0, 2)(0))
+        M.Draw_DeleteNetwork_Handler()
+        M.Draw_DeleteNetwork_Handler()
+        Typing(Sub() M.Draw_Contract_Handler(), "", "I0.1")
+        Assert.Equal("I0.1", L.theNetworkArray(Last - 1).theEditManager.GetEditSentence(0, 0)(0))
         M.Dispose()
     End Sub
 
@@ -200,6 +235,25 @@ Public Class EditTests
         Finally
             xMainForm.SymbolForm.SymbolTable.Rows.Remove(Row)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub SymbolAddressIsNormalisedInTheSortedRowThatWasEdited()
+        ' The shared form went with the windows that earlier tests disposed.
+        xMainForm.SymbolForm = New SymbolTableForm
+        Dim M As xMainForm = StartMain()
+        Dim S As SymbolTableForm = xMainForm.SymbolForm
+        S.SymbolTable.Rows.Add("Q0.1", "B", "")
+        S.SymbolTable.Rows.Add("I0.1", "A", "")
+        M.元件注释表RToolStripMenuItem.PerformClick()
+        S.SymbolTable.DefaultView.Sort = "地址"
+        S.DataGrid1.CurrentCell = New DataGridCell(1, 0)
+        S.DataGrid1(1, 0) = " q0.2"
+        S.DataGrid1.CurrentCell = New DataGridCell(0, 0)
+        Assert.Equal("Q0.2", S.SearchForAddr("B"))
+        ' Hidden first, so later windows do not try to show it once it is disposed with this one.
+        S.Hide()
+        M.Dispose()
     End Sub
 
     <Fact>
