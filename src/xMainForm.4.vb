@@ -432,16 +432,14 @@ Partial Public Class xMainForm
 
     ''' <summary>
     ''' Yes saves first and then opens. No opens without saving. Cancel falls through both cases and
-    ''' does nothing.
+    ''' does nothing, and so does Yes when the save is cancelled or fails.
     ''' </summary>
     Private Sub File_Open_Handler()
         Dim OpenFileName As String
 
         Select Case MsgBox("是否保存现有工程？", MsgBoxStyle.YesNoCancel)
             Case MsgBoxResult.Yes
-                ' If the save goes to Save As and that dialog is cancelled, the open still goes
-                ' ahead and unsaved work is lost.
-                File_Save_Handler()
+                If Not File_Save_Handler() Then Exit Sub
                 If OpenFileDialog1.ShowDialog(Me) = DialogResult.OK Then
                     OpenFileName = OpenFileDialog1.FileName
                     OpenTheFile(OpenFileName)
@@ -454,28 +452,31 @@ Partial Public Class xMainForm
         End Select
     End Sub
 
-    Private Sub File_Save_Handler()
+    ''' <summary>Returns True once the project is saved; False when Save As is cancelled or the save fails.</summary>
+    Private Function File_Save_Handler() As Boolean
         ' A path that is empty or whose file no longer exists on disk falls back to Save As.
         If My.Computer.FileSystem.FileExists(WorkingFile) Then
-            SaveToFile(WorkingFile)
+            Return SaveToFile(WorkingFile)
         Else
-            File_SaveAs_Handler()
+            Return File_SaveAs_Handler()
         End If
-    End Sub
+    End Function
 
-    Private Sub File_SaveAs_Handler()
+    Private Function File_SaveAs_Handler() As Boolean
         If SaveFileDialog1.ShowDialog(Me) = DialogResult.OK Then
-            SaveToFile(SaveFileDialog1.FileName)
+            Return SaveToFile(SaveFileDialog1.FileName)
         End If
-    End Sub
+        Return False
+    End Function
 
     Private Sub File_Exit_Handler()
         Me.Close()
     End Sub
 
     ''' <summary>
-    ''' Returns False when the ladder cannot be turned into statements or an exception is raised. In
-    ''' every case WorkingFile and the title already point to FileName.
+    ''' Returns False, with a message, when the ladder cannot be turned into statements or an
+    ''' exception is raised, a failed write included. In every case WorkingFile and the title already
+    ''' point to FileName.
     ''' </summary>
     Private Function SaveToFile(ByVal FileName As String) As Boolean
         Try
@@ -518,6 +519,7 @@ Partial Public Class xMainForm
             End Select
             Return True
         Catch ex As Exception
+            MsgBox("文件存储出错 - " & ex.Message)
             Return False
         End Try
 
@@ -553,7 +555,9 @@ Partial Public Class xMainForm
                 fs.Close()
             End If
         Catch ex As Exception
-
+            ' The file is let go and the error passed on, so SaveToFile reports the failed save.
+            If fs IsNot Nothing Then fs.Close()
+            Throw
         End Try
     End Sub
 

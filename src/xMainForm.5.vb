@@ -23,7 +23,8 @@ Partial Public Class xMainForm
         If MainForm_UnLoad Then
             Select Case (MsgBox("是否保存工程？", MsgBoxStyle.YesNoCancel))
                 Case MsgBoxResult.Yes
-                    File_Save_Handler()
+                    ' A save that is cancelled or fails keeps the window open, as Cancel does.
+                    If Not File_Save_Handler() Then e.Cancel = True : start.NewWindows(False) : Exit Sub
                 Case MsgBoxResult.No
                 Case MsgBoxResult.Cancel
                     ' Cancel leaves every child form open and the flag set, so the next close asks

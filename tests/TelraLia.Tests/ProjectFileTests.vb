@@ -88,6 +88,23 @@ Public Class ProjectFileTests
     End Sub
 
     <Fact>
+    Public Sub SaveThatFailsOrIsCancelledSaysSoAndNeitherExitNorOpenGoesOn()
+        IO.File.Copy(Data("sample.bap"), Temp("locked"), True)
+        Dim Main As xMainForm = StartMain(Temp("locked"))
+        Using Lock As New IO.FileStream(Temp("locked"), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+            Assert.StartsWith("文件存储出错", Answering(Sub() Main.SaveToolStripMenuItem.PerformClick()))
+            Assert.StartsWith("是否保存工程？|文件存储出错", Answering(Sub() Main.ExitToolStripMenuItem.PerformClick(), Answers(DialogResult.Yes)))
+            Assert.False(Main.IsDisposed)
+        End Using
+        Main.Dispose()
+        Main = StartMain()
+        Main.OpenFileDialog1.FileName = Data("sample.bap")
+        Assert.Equal("是否保存现有工程？|Save As", Answering(Sub() Main.OpenToolStripMenuItem.PerformClick(), Answers(DialogResult.Yes, DialogResult.Cancel)))
+        Assert.Equal("主程序", Names(Main))
+        Main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub SubroutineIsAddedOnceAndDeletedButNeverTheMainProgram()
         Dim Main As xMainForm = StartMain()
         Answering(Sub() Main.NewToolStripMenuItem.PerformClick())
