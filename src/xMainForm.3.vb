@@ -491,6 +491,7 @@ Partial Public Class xMainForm
     End Sub
     Private Sub DelSubHandler()
         ' The main program cannot be deleted; only the current mode's collection is changed.
+        If ManageView.SelectedNode Is Nothing Then Exit Sub
         If MsgBox("是否删除" + Me.ManageView.SelectedNode.Text + "？", MsgBoxStyle.OkCancel, "删除程序") = MsgBoxResult.Ok Then
             Select Case Emode
                 Case MManager.EditMode.LadMode

@@ -109,6 +109,7 @@ Public Class ProjectFileTests
         Dim Main As xMainForm = StartMain()
         Answering(Sub() Main.NewToolStripMenuItem.PerformClick())
         Assert.Equal("主程序,子程序0", Names(Main))
+        Assert.Equal("", Answering(Sub() Main.删除子程序段DToolStripMenuItem.PerformClick())) ' no node selected
         Assert.Equal("程序名冲突", Answering(Sub() Run(Main, "AddForm", "0", MManager.EditMode.LadMode)))
         Main.ManageView.SelectedNode = Main.ManageView.Nodes(1)
         Answering(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete)))
