@@ -762,14 +762,17 @@ Partial Public Class xMainForm
                         memoryImage = New Bitmap(SK.MinOf(LadFormforPrint.FormLabel.Width, PrtDoc.DefaultPageSettings.Bounds.Width - PrtDoc.DefaultPageSettings.Margins.Left - PrtDoc.DefaultPageSettings.Margins.Right), LadFormforPrint.FormLabel.Height)
                         LadFormforPrint.FormLabel.DrawToBitmap(memoryImage, LadFormforPrint.FormLabel.ClientRectangle)
                         e.Graphics.DrawImage(memoryImage, PrtDoc.DefaultPageSettings.Margins.Left, HLocation)
+                        memoryImage.Dispose()
+                        TempFont.Dispose()
+                        MyBrush.Dispose()
                         HLocation = HLocation + LadFormforPrint.FormLabel.Height
                     End If
                     While pCtli < LadFormforPrint.theNetworkArray.Count
                         TempNet = LadFormforPrint.theNetworkArray.Item(pCtli)
-                        ' Page-break test. With a 1100 page height and 100 margins, a new page
-                        ' starts once HLocation passes 900. The check runs before drawing, so the
-                        ' current network is not counted and goes at the top of the next page.
-                        If HLocation > PrtDoc.DefaultPageSettings.Bounds.Height - PrtDoc.DefaultPageSettings.Margins.Bottom - PrtDoc.DefaultPageSettings.Margins.Top Then
+                        ' Page-break test. A new page starts when the network, as high as it is
+                        ' drawn below, would reach past the bottom margin; it then goes at the top
+                        ' of the next page.
+                        If HLocation + SK.MinOf(TempNet.Height, PrtDoc.DefaultPageSettings.Bounds.Height - PrtDoc.DefaultPageSettings.Margins.Top - PrtDoc.DefaultPageSettings.Margins.Bottom) > e.MarginBounds.Bottom Then
                             'New page begin
                             HLocation = PrtDoc.DefaultPageSettings.Margins.Top
                             e.HasMorePages = True
@@ -781,6 +784,7 @@ Partial Public Class xMainForm
                             memoryImage = New Bitmap(SK.MinOf(TempNet.Width, PrtDoc.DefaultPageSettings.Bounds.Width - PrtDoc.DefaultPageSettings.Margins.Left - PrtDoc.DefaultPageSettings.Margins.Right), SK.MinOf(TempNet.Height, PrtDoc.DefaultPageSettings.Bounds.Height - PrtDoc.DefaultPageSettings.Margins.Top - PrtDoc.DefaultPageSettings.Margins.Bottom))
                             TempNet.DrawToBitmap(memoryImage, TempNet.ClientRectangle)
                             e.Graphics.DrawImage(memoryImage, PrtDoc.DefaultPageSettings.Margins.Left, HLocation)
+                            memoryImage.Dispose()
                             HLocation = HLocation + TempNet.Height
                             pCtli += 1
                         End If
@@ -801,6 +805,7 @@ Partial Public Class xMainForm
             Case EditMode.TextMode
                 ' The line height is measured against the printer's Graphics, so spacing matches
                 ' the printer resolution rather than the screen.
+                If printFont IsNot Nothing Then printFont.Dispose()
                 printFont = New System.Drawing.Font("宋体", 10, FontStyle.Regular)
                 Dim nPrintLineHeight As Integer, sLine As String
                 nPrintLineHeight = CInt(printFont.GetHeight(e.Graphics))
@@ -809,6 +814,7 @@ Partial Public Class xMainForm
                     If PageNum = 1 Then
                         Dim TempFont As New System.Drawing.Font("宋体", 14, FontStyle.Regular)
                         e.Graphics.DrawString(TextFormforPrint.Name, TempFont, Brushes.Black, PrtDoc.DefaultPageSettings.Margins.Left, HLocation)
+                        TempFont.Dispose()
                         HLocation = HLocation + 28
                     End If
                     ' Lines is read again on every pass. A program with no text still prints its

@@ -41,6 +41,25 @@ Public Class PrintTests
         Return Pages
     End Function
 
+    ''' <summary>
+    ''' 打印预览 with every program ticked; returns copies of the preview's pages, made directly
+    ''' (Mono makes them on the first paint) instead of waiting for a paint.
+    ''' </summary>
+    Private Function PreviewPages(ByVal Main As xMainForm) As List(Of Drawing.Bitmap)
+        Dim Pages As New List(Of Drawing.Bitmap)
+        TickingAll(Sub() Main.PrintPreviewToolStripMenuItem.PerformClick(), Answer(DialogResult.OK),
+                   Sub(F)
+                       Dim Preview As PrintPreviewControl = DirectCast(F, PrintPreviewDialog).PrintPreviewControl
+                       Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                       GetType(PrintPreviewControl).GetMethod("GeneratePreview", Flags).Invoke(Preview, Nothing)
+                       For Each Page As Drawing.Printing.PreviewPageInfo In CType(GetType(PrintPreviewControl).GetField("page_infos", Flags).GetValue(Preview), Array)
+                           Pages.Add(New Drawing.Bitmap(Page.Image))
+                       Next
+                       F.DialogResult = DialogResult.OK
+                   End Sub)
+        Return Pages
+    End Function
+
     <Fact>
     Public Sub PrintingMainAndSubroutineWritesPdfWithTheirPages()
         Dim Before As String() = IO.Directory.GetFiles(Dir, "*.pdf")
@@ -61,19 +80,24 @@ Public Class PrintTests
         TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
         Assert.True(NewPdfPages(Before) >= 2, "first print")
         Before = IO.Directory.GetFiles(Dir, "*.pdf")
-        Dim Shown As Integer = 0
-        TickingAll(Sub() Main.PrintPreviewToolStripMenuItem.PerformClick(), Answer(DialogResult.OK),
-                   Sub(F)
-                       Dim Preview As PrintPreviewControl = DirectCast(F, PrintPreviewDialog).PrintPreviewControl
-                       Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-                       ' Mono makes the pages on the first paint; made here, they need not wait for it.
-                       GetType(PrintPreviewControl).GetMethod("GeneratePreview", Flags).Invoke(Preview, Nothing)
-                       Shown = CType(GetType(PrintPreviewControl).GetField("page_infos", Flags).GetValue(Preview), Array).Length
-                       F.DialogResult = DialogResult.OK
-                   End Sub)
+        Dim Shown As Integer = PreviewPages(Main).Count
         Assert.True(Shown >= 2, "preview pages: " & Shown)
         TickingAll(Sub() Main.PrintToolStripMenuItem.PerformClick())
         Assert.True(NewPdfPages(Before) >= 2, "second print")
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TallNetworkNearThePageEndGoesToTheNextPageNotPastTheBottomMargin()
+        Dim Main As xMainForm = StartMain(Data("print-tall.bap"))
+        Dim Bottom As Integer = Main.PrtDoc.DefaultPageSettings.PaperSize.Height - Main.PrtDoc.DefaultPageSettings.Margins.Bottom
+        For Each Page As Drawing.Bitmap In PreviewPages(Main)
+            For y As Integer = Bottom + 1 To Page.Height - 1
+                For x As Integer = 0 To Page.Width - 1 Step 4
+                    Assert.True(Page.GetPixel(x, y).GetBrightness > 0.9, "drawn below the bottom margin at y " & y)
+                Next
+            Next
+        Next
         Main.Dispose()
     End Sub
 
