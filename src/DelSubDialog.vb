@@ -24,5 +24,6 @@ Public Class DelSubDialog
             NodeForSel.BackColor = Color.White
             Me.TreeView1.Nodes.Add(NodeForSel)
         Next
+        Return True
     End Function
 End Class

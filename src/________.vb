@@ -30,5 +30,6 @@ Public Class 打印程序选择窗体
             tmptreenode.BackColor = Color.White
             SubListBox.Items.Add(tmptreenode.Text)
         Next
+        Return True
     End Function
 End Class

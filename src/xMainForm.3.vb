@@ -297,7 +297,7 @@ Partial Public Class xMainForm
             tNum = tNum - 1
         End While
 
-        Return NetWorkSep
+        Return True
     End Function
 
     Public Function LadGetInfo(ByVal InfoPool As Collection) As Boolean
