@@ -432,16 +432,14 @@ Partial Public Class xMainForm
 
     ''' <summary>
     ''' Yes saves first and then opens. No opens without saving. Cancel falls through both cases and
-    ''' does nothing.
+    ''' does nothing, and so does Yes when the save is cancelled or fails.
     ''' </summary>
     Private Sub File_Open_Handler()
         Dim OpenFileName As String
 
         Select Case MsgBox("是否保存现有工程？", MsgBoxStyle.YesNoCancel)
             Case MsgBoxResult.Yes
-                ' If the save goes to Save As and that dialog is cancelled, the open still goes
-                ' ahead and unsaved work is lost.
-                File_Save_Handler()
+                If Not File_Save_Handler() Then Exit Sub
                 If OpenFileDialog1.ShowDialog(Me) = DialogResult.OK Then
                     OpenFileName = OpenFileDialog1.FileName
                     OpenTheFile(OpenFileName)
@@ -454,28 +452,31 @@ Partial Public Class xMainForm
         End Select
     End Sub
 
-    Private Sub File_Save_Handler()
+    ''' <summary>Returns True once the project is saved; False when Save As is cancelled or the save fails.</summary>
+    Private Function File_Save_Handler() As Boolean
         ' A path that is empty or whose file no longer exists on disk falls back to Save As.
         If My.Computer.FileSystem.FileExists(WorkingFile) Then
-            SaveToFile(WorkingFile)
+            Return SaveToFile(WorkingFile)
         Else
-            File_SaveAs_Handler()
+            Return File_SaveAs_Handler()
         End If
-    End Sub
+    End Function
 
-    Private Sub File_SaveAs_Handler()
+    Private Function File_SaveAs_Handler() As Boolean
         If SaveFileDialog1.ShowDialog(Me) = DialogResult.OK Then
-            SaveToFile(SaveFileDialog1.FileName)
+            Return SaveToFile(SaveFileDialog1.FileName)
         End If
-    End Sub
+        Return False
+    End Function
 
     Private Sub File_Exit_Handler()
         Me.Close()
     End Sub
 
     ''' <summary>
-    ''' Returns False when the ladder cannot be turned into statements or an exception is raised. In
-    ''' every case WorkingFile and the title already point to FileName.
+    ''' Returns False, with a message, when the ladder cannot be turned into statements or an
+    ''' exception is raised, a failed write included. In every case WorkingFile and the title already
+    ''' point to FileName.
     ''' </summary>
     Private Function SaveToFile(ByVal FileName As String) As Boolean
         Try
@@ -518,6 +519,7 @@ Partial Public Class xMainForm
             End Select
             Return True
         Catch ex As Exception
+            MsgBox("文件存储出错 - " & ex.Message)
             Return False
         End Try
 
@@ -553,7 +555,9 @@ Partial Public Class xMainForm
                 fs.Close()
             End If
         Catch ex As Exception
-
+            ' The file is let go and the error passed on, so SaveToFile reports the failed save.
+            If fs IsNot Nothing Then fs.Close()
+            Throw
         End Try
     End Sub
 
@@ -758,14 +762,17 @@ Partial Public Class xMainForm
                         memoryImage = New Bitmap(SK.MinOf(LadFormforPrint.FormLabel.Width, PrtDoc.DefaultPageSettings.Bounds.Width - PrtDoc.DefaultPageSettings.Margins.Left - PrtDoc.DefaultPageSettings.Margins.Right), LadFormforPrint.FormLabel.Height)
                         LadFormforPrint.FormLabel.DrawToBitmap(memoryImage, LadFormforPrint.FormLabel.ClientRectangle)
                         e.Graphics.DrawImage(memoryImage, PrtDoc.DefaultPageSettings.Margins.Left, HLocation)
+                        memoryImage.Dispose()
+                        TempFont.Dispose()
+                        MyBrush.Dispose()
                         HLocation = HLocation + LadFormforPrint.FormLabel.Height
                     End If
                     While pCtli < LadFormforPrint.theNetworkArray.Count
                         TempNet = LadFormforPrint.theNetworkArray.Item(pCtli)
-                        ' Page-break test. With a 1100 page height and 100 margins, a new page
-                        ' starts once HLocation passes 900. The check runs before drawing, so the
-                        ' current network is not counted and goes at the top of the next page.
-                        If HLocation > PrtDoc.DefaultPageSettings.Bounds.Height - PrtDoc.DefaultPageSettings.Margins.Bottom - PrtDoc.DefaultPageSettings.Margins.Top Then
+                        ' Page-break test. A new page starts when the network, as high as it is
+                        ' drawn below, would reach past the bottom margin; it then goes at the top
+                        ' of the next page.
+                        If HLocation + SK.MinOf(TempNet.Height, PrtDoc.DefaultPageSettings.Bounds.Height - PrtDoc.DefaultPageSettings.Margins.Top - PrtDoc.DefaultPageSettings.Margins.Bottom) > e.MarginBounds.Bottom Then
                             'New page begin
                             HLocation = PrtDoc.DefaultPageSettings.Margins.Top
                             e.HasMorePages = True
@@ -777,6 +784,7 @@ Partial Public Class xMainForm
                             memoryImage = New Bitmap(SK.MinOf(TempNet.Width, PrtDoc.DefaultPageSettings.Bounds.Width - PrtDoc.DefaultPageSettings.Margins.Left - PrtDoc.DefaultPageSettings.Margins.Right), SK.MinOf(TempNet.Height, PrtDoc.DefaultPageSettings.Bounds.Height - PrtDoc.DefaultPageSettings.Margins.Top - PrtDoc.DefaultPageSettings.Margins.Bottom))
                             TempNet.DrawToBitmap(memoryImage, TempNet.ClientRectangle)
                             e.Graphics.DrawImage(memoryImage, PrtDoc.DefaultPageSettings.Margins.Left, HLocation)
+                            memoryImage.Dispose()
                             HLocation = HLocation + TempNet.Height
                             pCtli += 1
                         End If
@@ -797,6 +805,7 @@ Partial Public Class xMainForm
             Case EditMode.TextMode
                 ' The line height is measured against the printer's Graphics, so spacing matches
                 ' the printer resolution rather than the screen.
+                If printFont IsNot Nothing Then printFont.Dispose()
                 printFont = New System.Drawing.Font("宋体", 10, FontStyle.Regular)
                 Dim nPrintLineHeight As Integer, sLine As String
                 nPrintLineHeight = CInt(printFont.GetHeight(e.Graphics))
@@ -805,6 +814,7 @@ Partial Public Class xMainForm
                     If PageNum = 1 Then
                         Dim TempFont As New System.Drawing.Font("宋体", 14, FontStyle.Regular)
                         e.Graphics.DrawString(TextFormforPrint.Name, TempFont, Brushes.Black, PrtDoc.DefaultPageSettings.Margins.Left, HLocation)
+                        TempFont.Dispose()
                         HLocation = HLocation + 28
                     End If
                     ' Lines is read again on every pass. A program with no text still prints its
