@@ -395,7 +395,9 @@ Public Class PlcLinkTests
         Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
         CType(GetType(A521_CommuRS).GetField("_RcCycTmr", Flags).GetValue(Nothing), Timer).Stop()
         CType(GetType(A521_CommuRS).GetField("_SPort", Flags).GetValue(Nothing), IO.Ports.SerialPort).Close()
-        If Main IsNot Nothing Then Main.Dispose()
+        ' The port dialog is hidden, not disposed, after use; left to the finalizer at the end of
+        ' the run, Mono's Form.Dispose lays out its disposed fonts and ends the runner.
+        If Main IsNot Nothing Then Main.PortSetForm.Dispose() : Main.Dispose()
         For Each Id As String In IO.File.ReadAllText(Dir & "/pids").Trim.Split(" "c)
             Process.GetProcessById(CInt(Id)).Kill()
         Next
