@@ -261,7 +261,7 @@ Module PlcDevice
             S.AppendLine(Hex(Rec))
         Next
         IO.File.WriteAllText(StateFile & ".tmp", S.ToString.Replace(vbCr, ""))
-        If IO.File.Exists(StateFile) Then IO.File.Delete(StateFile)
-        IO.File.Move(StateFile & ".tmp", StateFile)
+        ' Replace renames over the old file, so a reader never finds the state missing.
+        If IO.File.Exists(StateFile) Then IO.File.Replace(StateFile & ".tmp", StateFile, Nothing) Else IO.File.Move(StateFile & ".tmp", StateFile)
     End Sub
 End Module

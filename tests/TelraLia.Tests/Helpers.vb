@@ -13,6 +13,10 @@ Public Module Helpers
 
     Public Function StartMain(Optional ByVal FileName As String = "", Optional ByVal Reply As DialogResult = DialogResult.OK) As xMainForm
         Dim Main As xMainForm = Nothing
+        ' Fonts that earlier tests left are finalized now, while no window draws: under Mono,
+        ' libgdiplus can crash when its finalizer frees a font during text drawing.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Answering(Sub() Main = New xMainForm(FileName), Answer(Reply))
         Main.Show()
         Application.DoEvents()

@@ -397,7 +397,9 @@ Public Class PlcLinkTests
         CType(GetType(A521_CommuRS).GetField("_SPort", Flags).GetValue(Nothing), IO.Ports.SerialPort).Close()
         ' The port dialog is hidden, not disposed, after use; left to the finalizer at the end of
         ' the run, Mono's Form.Dispose lays out its disposed fonts and ends the runner.
-        If Main IsNot Nothing Then Main.PortSetForm.Dispose() : Main.Dispose()
+        ' The main window does not dispose its timers: a continuous read that a failed test left
+        ' running would tick on into the next test and ask for the closed port.
+        If Main IsNot Nothing Then Main.ContinueReadTimer.Stop() : Main.PortSetForm.Dispose() : Main.Dispose()
         For Each Id As String In IO.File.ReadAllText(Dir & "/pids").Trim.Split(" "c)
             Process.GetProcessById(CInt(Id)).Kill()
         Next
