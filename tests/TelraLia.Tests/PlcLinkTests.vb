@@ -401,7 +401,12 @@ Public Class PlcLinkTests
         ' running would tick on into the next test and ask for the closed port.
         If Main IsNot Nothing Then Main.ContinueReadTimer.Stop() : Main.PortSetForm.Dispose() : Main.Dispose()
         For Each Id As String In IO.File.ReadAllText(Dir & "/pids").Trim.Split(" "c)
-            Process.GetProcessById(CInt(Id)).Kill()
+            ' On a slow machine the pty pair may already have ended with the port's close.
+            Try
+                Process.GetProcessById(CInt(Id)).Kill()
+            Catch ex As ArgumentException
+            Catch ex As InvalidOperationException
+            End Try
         Next
         Dev.WaitForExit(5000)
         IO.Directory.Delete(Dir, True)
