@@ -80,7 +80,7 @@ Partial Public Class StatusGridForm
     ''' Closing is cancelled and the form is hidden instead, so the same instance keeps its rows and
     ''' can be shown again.
     ''' </summary>
-    Private Sub StatusGrid_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub StatusGridForm_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         e.Cancel = True
         MyBase.Hide()
     End Sub
@@ -927,7 +927,7 @@ Partial Public Class StatusGridForm
         End Set
     End Property
 
-    Private Sub DataGrid1_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusGrid.Scroll
+    Private Sub StatusGrid_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusGrid.Scroll
         Try
             MyCombo.Visible = False
             MyCombo.Width = 0
@@ -935,7 +935,7 @@ Partial Public Class StatusGridForm
         End Try
     End Sub
 
-    Private Sub DataGrid1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusGrid.Click
+    Private Sub StatusGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusGrid.Click
         Try
             MyCombo.Visible = False
             MyCombo.Width = 0
@@ -943,7 +943,7 @@ Partial Public Class StatusGridForm
         End Try
     End Sub
 
-    Private Sub DataGrid1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles StatusGrid.Paint
+    Private Sub StatusGrid_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles StatusGrid.Paint
         Try
             ' Keeps the drop-down as wide as the current format cell. It was left at width 0 when
             ' positioned.
