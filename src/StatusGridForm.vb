@@ -301,7 +301,7 @@ Partial Public Class StatusGridForm
             ' passed to GetValueInfo is already the new one, so it only decides bare decimal text.
             ' A word showing 4660, switched to 16进制值, is parsed as unsigned 0x1234 and becomes
             ' 16#_12_34.
-            Case 1
+            Case FormatColNum
                 Dim tmpvalue As ValueInfo
                 Dim tmpnow As ValueInfo
                 Select Case CheckAddrType(addrstr)
