@@ -518,7 +518,7 @@ Partial Public Class StatusGridForm
         Dim RV As New ValueInfo
         ReDim RV.BTS(BytesNum - 1)
         Dim TmpLong As Long = 0
-        Dim TmpSignal As Single = 0
+        Dim TmpSingle As Single = 0
         Try
             If tmpstr = "ON" Then
                 RV.FMT = "位"
@@ -568,9 +568,9 @@ Partial Public Class StatusGridForm
             tmpindex = tmpstr.IndexOf(".")
             If tmpindex > 0 OrElse OldFMT = "浮点数" Then
                 RV.FMT = "浮点数"
-                TmpSignal = Val(tmpstr)
+                TmpSingle = Val(tmpstr)
                 ' The low BytesNum bytes of a Single, so the value keeps the row's width.
-                Array.Copy(BitConverter.GetBytes(TmpSignal), RV.BTS, BytesNum)
+                Array.Copy(BitConverter.GetBytes(TmpSingle), RV.BTS, BytesNum)
                 Return RV
             End If
             Dim tmpsignalP, tmpSignalN As Integer
