@@ -315,13 +315,13 @@ Public Module A521_CommuRS
             TxBuf(2) = CByte(Rnd() * 255)
             ' Key byte zero is used by the unkeyed form, so a random zero becomes 1.
             If TxBuf(2) = 0 Then TxBuf(2) = 1
-            sMM = CByte(TxBuf(2) Xor cMMB Xor sMM)
+            sMM = TxBuf(2) Xor cMMB Xor sMM
         Else
             TxBuf(2) = 0
             sMM = cMMB
         End If
         For i = 3 To ByteCount
-            TxBuf(i) = CByte(TxBuf(i) Xor sMM)
+            TxBuf(i) = TxBuf(i) Xor sMM
         Next
         ICRC = CRC.cCRC(TxBuf, CByte(ByteCount))
         TxBuf(ByteCount) = ICRC.CRCH
@@ -349,9 +349,9 @@ Public Module A521_CommuRS
                 If (ICRC.CRCH = RcBuf(RcCounter - 2) AndAlso ICRC.CRCL = RcBuf(RcCounter - 1)) Then                    '正式开始逐步解码
                     ' CRC通过
                     '解码MM位
-                    sMM = CByte(RcBuf(2) Xor cMMB Xor sMM)
+                    sMM = RcBuf(2) Xor cMMB Xor sMM
                     For IReV = 3 To RcCounter - 2
-                        RcBuf(IReV) = CByte(RcBuf(IReV) Xor sMM)
+                        RcBuf(IReV) = RcBuf(IReV) Xor sMM
                     Next
                     Return True
                 End If
