@@ -192,7 +192,6 @@ Public Module A521_CommuRS
     Private Function CNRCV(ByVal stRcv As Int32, ByVal rcX As Int32) As Boolean
         ' 连续接收中在缓冲区特定位置读入n个字节
         ' RcCounter - stRcv 表示已经从stRcv 处读入字节数目
-        Dim rcvthd As Int32 = stRcv
         Hdt.Start()
         While (RcCounter - stRcv <> rcX) AndAlso Hdt.Timeout = False AndAlso (RcCounter - stRcv = 0 OrElse (RcCounter - stRcv > 0 AndAlso RcTbB.Timeout = False)) AndAlso Living
             If RCFlag Then
