@@ -265,7 +265,7 @@ Module A521_RWPLC
                 If (BK And MManager.BinKind.TB) = MManager.BinKind.TB OrElse (BK And MManager.BinKind.CB) = MManager.BinKind.CB Then
                     ' Bit number n is split into byte n >> 3 and bit n And 7: "13" gives byte 1,
                     ' bit 5, mask &H20, and the bit index goes into the upper three bits of nBK.
-                    nMask = 1 << (CByte(iStr) And 7 And 7)
+                    nMask = 1 << (CByte(iStr) And 7)
                     nBK = BK Or (((CByte(iStr) And 7) << 5))
                     Return BitConverter.GetBytes(CShort(CByte(iStr) >> 3))
                 Else
