@@ -273,9 +273,9 @@ Module A521_RWPLC
                     ' Dotted bit addresses such as "10.3" give byte 10 and bit 3, with mask &H08.
                     ' CInt rounds the fraction times ten, so 2.9999 from Single rounding still
                     ' becomes 3.
-                    Dim tStr = CSng(iStr)
-                    iInt = Convert.ToInt32(Decimal.Floor(tStr))
-                    iSng = tStr - iInt
+                    Dim tAdr = CSng(iStr)
+                    iInt = Convert.ToInt32(Decimal.Floor(tAdr))
+                    iSng = tAdr - iInt
                     nMask = 1 << (CInt(iSng * 10) And 7)
                     nBK = BK Or ((CInt(iSng * 10) << 5))
                     Return BitConverter.GetBytes(CShort(iInt))
