@@ -53,7 +53,7 @@ Public Class ForceIQ
     ''' example, B3 (&amp;H08) gives &amp;HF7. A value that is not a single enum member falls
     ''' through and returns 0, which would clear the whole byte.
     ''' </summary>
-    Private Function EnvBitPosition(ByVal atBit As BitPosition) As Byte
+    Private Function InvBitPosition(ByVal atBit As BitPosition) As Byte
 
         Select Case atBit
             Case BitPosition.B0
@@ -137,7 +137,7 @@ Public Class ForceIQ
                 If (I(atByte) And atBit) = atBit Then
                     ' Reading the bit before changing it makes each click a toggle, so the button
                     ' never holds a separate state.
-                    I(atByte) = I(atByte) And EnvBitPosition(atBit)
+                    I(atByte) = I(atByte) And InvBitPosition(atBit)
                     BT.BackColor = SystemColors.Control
                     BT.Text = "OFF"
                 Else
@@ -147,7 +147,7 @@ Public Class ForceIQ
                 End If
             Case IQKind.Q
                 If (Q(atByte) And atBit) = atBit Then
-                    Q(atByte) = Q(atByte) And EnvBitPosition(atBit)
+                    Q(atByte) = Q(atByte) And InvBitPosition(atBit)
                     BT.BackColor = SystemColors.Control
                     BT.Text = "OFF"
                 Else
@@ -171,7 +171,7 @@ Public Class ForceIQ
         Select Case IQKind
             Case IQKind.I
                 If (IForce(atByte) And atBit) = atBit Then
-                    IForce(atByte) = IForce(atByte) And EnvBitPosition(atBit)
+                    IForce(atByte) = IForce(atByte) And InvBitPosition(atBit)
                     CK.Parent.BackColor = SystemColors.Control
                 Else
                     IForce(atByte) = IForce(atByte) Or atBit
@@ -179,7 +179,7 @@ Public Class ForceIQ
                 End If
             Case IQKind.Q
                 If (QForce(atByte) And atBit) = atBit Then
-                    QForce(atByte) = QForce(atByte) And EnvBitPosition(atBit)
+                    QForce(atByte) = QForce(atByte) And InvBitPosition(atBit)
                     CK.Parent.BackColor = SystemColors.Control
                 Else
                     QForce(atByte) = QForce(atByte) Or atBit
