@@ -1,5 +1,5 @@
 ''' <summary>
-''' PLC jobs 16-23 from the program's menus against the device stand-in (stubs/PlcDevice) on a
+''' The program's PLC menu items against the device stand-in (stubs/PlcDevice) on a
 ''' socat pty pair, which each test starts through stubs/plc-device.sh and stops again.
 ''' </summary>
 Public Class PlcLinkTests
