@@ -109,9 +109,9 @@ Module PlcDevice
         If N < 6 OrElse Q(0) <> Slave OrElse Q(1) <> &H55 Then Return
         Dim R As Integer = Crc(Q, N - 2)
         If Q(N - 2) <> (R And &HFF) OrElse Q(N - 1) <> (R >> 8) Then Return
-        If Q(2) = 0 Then sMM = C Else sMM = CByte(Q(2) Xor C Xor sMM)
+        If Q(2) = 0 Then sMM = C Else sMM = Q(2) Xor C Xor sMM
         For i As Integer = 3 To N - 3
-            Q(i) = CByte(Q(i) Xor sMM)
+            Q(i) = Q(i) Xor sMM
         Next
         Dim Cmd As Byte = Q(3)
         Dim D As Byte() = New Byte(N - 7) {} ' the request's bytes after the command, without CRC
@@ -190,9 +190,9 @@ Module PlcDevice
         Dim F(Data.Length + 5) As Byte
         F(0) = Slave : F(1) = &H55 : F(2) = CByte(Rand.Next(1, 256)) : F(3) = Cmd
         Array.Copy(Data, 0, F, 4, Data.Length)
-        sMM = CByte(F(2) Xor C Xor sMM)
+        sMM = F(2) Xor C Xor sMM
         For i As Integer = 3 To F.Length - 3
-            F(i) = CByte(F(i) Xor sMM)
+            F(i) = F(i) Xor sMM
         Next
         Dim R As Integer = Crc(F, F.Length - 2)
         F(F.Length - 2) = CByte(R And &HFF) : F(F.Length - 1) = CByte(R >> 8)
