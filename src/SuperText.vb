@@ -330,20 +330,20 @@ Public Class SuperText
         Next
     End Function
 
-    Private Function uuLastCIndexByC(ByVal CharIndex As Integer) As Integer
+    Private Function LastCIndexByC(ByVal CharIndex As Integer) As Integer
         If CharIndex < 0 OrElse CharIndex > TextLength Then Return TextLength
-        For uuLastCIndexByC = CharIndex To TextLength - 1
-            If Me.Text.Chars(uuLastCIndexByC) = ControlChars.Lf Then Exit Function
+        For LastCIndexByC = CharIndex To TextLength - 1
+            If Me.Text.Chars(LastCIndexByC) = ControlChars.Lf Then Exit Function
         Next
     End Function
 
-    Private Function uuLastCIndexByLine(ByVal LineIndex As Integer) As Integer
+    Private Function LastCIndexByLine(ByVal LineIndex As Integer) As Integer
         Dim LineIndex_ As Integer
-        uuLastCIndexByLine = 0
+        LastCIndexByLine = 0
         For LineIndex_ = 0 To LineIndex - 1
-            uuLastCIndexByLine += Me(LineIndex_).Length + 1
+            LastCIndexByLine += Me(LineIndex_).Length + 1
         Next
-        uuLastCIndexByLine += Me(LineIndex).Length
+        LastCIndexByLine += Me(LineIndex).Length
     End Function
 
 #End Region
