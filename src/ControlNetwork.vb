@@ -1498,16 +1498,16 @@ lbl1:
 
     Private Sub NetWorkLabel_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NetWorkLabel.DoubleClick
         HostForm.NetworkChange(Me)
-        Call GetNetPromotion()
+        Call GetNetComment()
     End Sub
-    Private Sub GetNetPromotion()
+    Private Sub GetNetComment()
         Dim NComment As New FormGetText
         Me.NetWorkLabel.Text = NComment.GetText(NetName & " 注释", NetWorkLabel.Text)
         NComment.Dispose()
     End Sub
     Private Sub NetNameLabel_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NetNameLabel.DoubleClick
         HostForm.NetworkChange(Me)
-        Call GetNetPromotion()
+        Call GetNetComment()
     End Sub
 
 
