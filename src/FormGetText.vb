@@ -5,8 +5,8 @@ Public Class FormGetText
         InitializeComponent()
     End Sub
 
-    Public Function GetText(Optional ByVal PromotionString As String = "请输入注释内容", Optional ByVal OldString As String = "") As String
-        ProLabel.Text = PromotionString
+    Public Function GetText(Optional ByVal PromptString As String = "请输入注释内容", Optional ByVal OldString As String = "") As String
+        ProLabel.Text = PromptString
         TextBox1.Text = OldString
         ' Preset so that Cancel or closing the window returns OldString unchanged.
         Result = OldString
