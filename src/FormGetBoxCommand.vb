@@ -39,13 +39,13 @@ Public Class FormGetBoxCommand
                 '没有出现在Treeview1中的节点有两个原因
                 '1、原本就不在DB中，也不在代码中(说明指令集里面不希望这个指令出现于LAD中）
                 '2、DB中没有但是在代码中，
-                For Each tmpnode4mod As TreeNode In Me.TreeView1.Nodes
+                For Each kindNode As TreeNode In Me.TreeView1.Nodes
                     ' Only top-level nodes tagged as kind nodes group commands, so a match here
                     ' reuses the existing group.
-                    If CType(tmpnode4mod.Tag, String) = "种类节点" Then
-                        If tmpnode4mod.Text = tmpCMD.CmdGeneralKind Then
+                    If CType(kindNode.Tag, String) = "种类节点" Then
+                        If kindNode.Text = tmpCMD.CmdGeneralKind Then
                             TmpBool = True
-                            tmpNode = tmpnode4mod.Nodes.Add(tmpCMD.LADTreeStr)
+                            tmpNode = kindNode.Nodes.Add(tmpCMD.LADTreeStr)
                             tmpNode.Tag = "图形节点"
                             tmpNode2 = tmpNode.Nodes.Add(tmpCMD.LADRef)
                             tmpNode2.Tag = "说明节点"
