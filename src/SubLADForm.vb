@@ -112,7 +112,7 @@ Public Class SubLADForm
     ''' </summary>
     Private Sub EditFormInitialize()
         theNetworkArray = New ArrayNetwork(Me)
-        AddHandler theNetworkArray.OperANetwork, AddressOf NetOperRepeat
+        AddHandler theNetworkArray.OperANetwork, AddressOf OperANetworkHandler
         AddHandler theNetworkArray.NetworkChangeScale, AddressOf NetworkChangeScaleHandler
         AddHandler theNetworkArray.NetworkAskForLostOper, AddressOf NWAskFLOpHandler
         AddHandler theNetworkArray.NWReportError, AddressOf NWReportError
@@ -189,7 +189,7 @@ Public Class SubLADForm
     ''' network is the last one, a blank network is appended, so there is always one below the
     ''' network being edited.
     ''' </summary>
-    Private Sub NetOperRepeat(ByVal NetworkIndex As Integer)
+    Private Sub OperANetworkHandler(ByVal NetworkIndex As Integer)
         If Me.OperNetworkIndex <> NetworkIndex Then
             Me.theNetworkArray(Me.OperNetworkIndex).LostOper()
             Me.OperNetworkIndex = NetworkIndex
