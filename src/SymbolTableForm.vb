@@ -23,37 +23,37 @@ Public Class SymbolTableForm
     Public SymbolTable As New System.Data.DataTable("StatusTable")
 
     Private Sub DataGridInit()
-        Dim job As DataColumn
+        Dim col As DataColumn
         Me.DataGrid1.PreferredColumnWidth = 180
-        job = New DataColumn
-        job.DataType = System.Type.GetType("System.String")
-        job.ColumnName = "地址"
-        job.ReadOnly = False
+        col = New DataColumn
+        col.DataType = System.Type.GetType("System.String")
+        col.ColumnName = "地址"
+        col.ReadOnly = False
         ' Address is unique and defaults to "", so two rows left with a blank address, or two
         ' equal addresses, raise a ConstraintException.
-        job.Unique = True
-        job.DefaultValue = ""
-        job.AllowDBNull = False
-        SymbolTable.Columns.Add(job)
+        col.Unique = True
+        col.DefaultValue = ""
+        col.AllowDBNull = False
+        SymbolTable.Columns.Add(col)
 
         'NAME
-        job = New DataColumn
-        job.DataType = System.Type.GetType("System.String")
-        job.ColumnName = "名称"
-        job.AutoIncrement = False
-        job.ReadOnly = False
-        job.Unique = False
-        job.DefaultValue = ""
-        SymbolTable.Columns.Add(job)
+        col = New DataColumn
+        col.DataType = System.Type.GetType("System.String")
+        col.ColumnName = "名称"
+        col.AutoIncrement = False
+        col.ReadOnly = False
+        col.Unique = False
+        col.DefaultValue = ""
+        SymbolTable.Columns.Add(col)
 
-        job = New DataColumn
-        job.DataType = System.Type.GetType("System.String")
-        job.ColumnName = "备注"
-        job.AutoIncrement = False
-        job.ReadOnly = False
-        job.Unique = False
-        job.DefaultValue = ""
-        SymbolTable.Columns.Add(job)
+        col = New DataColumn
+        col.DataType = System.Type.GetType("System.String")
+        col.ColumnName = "备注"
+        col.AutoIncrement = False
+        col.ReadOnly = False
+        col.Unique = False
+        col.DefaultValue = ""
+        SymbolTable.Columns.Add(col)
 
         Me.DataGrid1.DataSource = SymbolTable
         Me.MyCombo.Name = "MyComBo"
