@@ -204,7 +204,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        PA = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer))
+                        PA = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer))
                         C = PA & "=" & C
                         '刷新颜色
 
@@ -245,7 +245,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        PB = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer))
+                        PB = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer))
                         C = PB & "=" & C
 
 
@@ -386,7 +386,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        Dim PA As String = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer))
+                        Dim PA As String = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer))
                         C = PA & "=" & C
 
                         '刷新颜色
@@ -432,7 +432,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
                     End If
                 End If
                 B = brushC
@@ -557,7 +557,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
@@ -629,7 +629,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
 
@@ -661,7 +661,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
@@ -735,7 +735,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
@@ -766,7 +766,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
@@ -796,7 +796,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(2), CType(IIf(Me.ESentence.CMD.PType(2) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(2) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(2), Me.ESentence.CMD.PType(2) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(2) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
