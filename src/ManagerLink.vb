@@ -135,7 +135,6 @@ Public Class ManagerLink
 
     Public Sub Clear()
         While theArray.Count > 0
-            Dim temp As ControlLink = theArray(1)
             theArray.Remove(1)
         End While
     End Sub
