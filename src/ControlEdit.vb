@@ -150,7 +150,7 @@ q:
     Private Sub DrawLD(ByVal g As System.Drawing.Graphics)
         '绘制图形
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -347,7 +347,7 @@ q:
 
     Private Sub DrawOut(ByVal g As System.Drawing.Graphics)
         '绘制图形
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -467,7 +467,7 @@ q:
         Dim rr As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 30, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim sf As New System.Drawing.StringFormat
@@ -497,7 +497,7 @@ q:
         Dim rr1 As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 45, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim sf As New System.Drawing.StringFormat
@@ -528,7 +528,7 @@ q:
         Dim rr2 As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 45, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -600,7 +600,7 @@ q:
         Dim rr3 As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 60, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -705,7 +705,7 @@ q:
         Dim rr4 As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 60, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
