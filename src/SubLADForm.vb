@@ -137,7 +137,7 @@ Public Class SubLADForm
     Private Sub SubLADForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
         ' A new program starts with seven empty networks.
-        For i = 1 To 7
+        For i = 1 To MManager.NetworkIniNum
             Me.theNetworkArray.InsertNewLine(Me.theNetworkArray.Count)
         Next i
         Me.ReArrange()
