@@ -114,7 +114,7 @@ Public Class SubLADForm
         theNetworkArray = New ArrayNetwork(Me)
         AddHandler theNetworkArray.OperANetwork, AddressOf OperANetworkHandler
         AddHandler theNetworkArray.NetworkChangeScale, AddressOf NetworkChangeScaleHandler
-        AddHandler theNetworkArray.NetworkAskForLostOper, AddressOf NWAskFLOpHandler
+        AddHandler theNetworkArray.NetworkAskForLostOper, AddressOf NetworkAskForLostOperHandler
         AddHandler theNetworkArray.NWReportError, AddressOf NWReportError
         FormLabel.Height = 32
     End Sub
@@ -126,7 +126,7 @@ Public Class SubLADForm
     ''' UD True moves to the previous network and does nothing for network 0. UD False moves to the
     ''' next network.
     ''' </summary>
-    Private Sub NWAskFLOpHandler(ByVal NWIndex As Integer, ByVal OperXIndex As Integer, ByVal UD As Boolean)
+    Private Sub NetworkAskForLostOperHandler(ByVal NWIndex As Integer, ByVal OperXIndex As Integer, ByVal UD As Boolean)
         If UD AndAlso NWIndex > 0 Then
             theNetworkArray(NWIndex).LostOper()
             theNetworkArray(NWIndex - 1).OperControl(0, OperXIndex)
