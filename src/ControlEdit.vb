@@ -150,7 +150,7 @@ q:
     Private Sub DrawLD(ByVal g As System.Drawing.Graphics)
         '绘制图形
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -204,7 +204,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        PA = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer))
+                        PA = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer))
                         C = PA & "=" & C
                         '刷新颜色
 
@@ -245,7 +245,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        PB = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer))
+                        PB = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer))
                         C = PB & "=" & C
 
 
@@ -347,7 +347,7 @@ q:
 
     Private Sub DrawOut(ByVal g As System.Drawing.Graphics)
         '绘制图形
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -386,7 +386,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        Dim PA As String = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer))
+                        Dim PA As String = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer))
                         C = PA & "=" & C
 
                         '刷新颜色
@@ -432,7 +432,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
                     End If
                 End If
                 B = brushC
@@ -467,7 +467,7 @@ q:
         Dim rr As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 30, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim sf As New System.Drawing.StringFormat
@@ -497,7 +497,7 @@ q:
         Dim rr1 As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 45, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim sf As New System.Drawing.StringFormat
@@ -528,7 +528,7 @@ q:
         Dim rr2 As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 45, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -557,7 +557,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
@@ -600,7 +600,7 @@ q:
         Dim rr3 As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 60, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -629,7 +629,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
 
@@ -661,7 +661,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
@@ -705,7 +705,7 @@ q:
         Dim rr4 As New System.Drawing.Rectangle(Me.Left + 9, Me.Top + 60, 90, 15)
         Dim pen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
-        Dim tfont As New System.Drawing.Font("宋体", 9, System.Drawing.FontStyle.Regular)
+        Dim tfont As New System.Drawing.Font("宋体", MManager.LadFontSize, System.Drawing.FontStyle.Regular)
         Dim tfont1 As New System.Drawing.Font("宋体", 8, System.Drawing.FontStyle.Regular)
         Dim brush As New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim brushB As New System.Drawing.SolidBrush(System.Drawing.Color.Red)
@@ -735,7 +735,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(0), Me.ESentence.CMD.PType(0) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(0) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
@@ -766,7 +766,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(1), Me.ESentence.CMD.PType(1) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(1) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If
@@ -796,7 +796,7 @@ q:
                     '未通过常量检测
                     If C <> "" Then
                         '读取数值
-                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(2), CType(IIf(Me.ESentence.CMD.PType(2) = MManager.NumType.TREAL, True, False), Boolean), CType(IIf(Me.ESentence.CMD.PType(2) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
+                        C = A521_RWPLC.ReadPLCReg(Me.ESentence.Para(2), Me.ESentence.CMD.PType(2) = MManager.NumType.TREAL, CType(IIf(Me.ESentence.CMD.PType(2) = MManager.NumType.TBOOL, 0, 1), Integer)) & "=" & C
 
                     End If
                 End If

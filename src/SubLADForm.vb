@@ -112,9 +112,9 @@ Public Class SubLADForm
     ''' </summary>
     Private Sub EditFormInitialize()
         theNetworkArray = New ArrayNetwork(Me)
-        AddHandler theNetworkArray.OperANetwork, AddressOf NetOperRepeat
+        AddHandler theNetworkArray.OperANetwork, AddressOf OperANetworkHandler
         AddHandler theNetworkArray.NetworkChangeScale, AddressOf NetworkChangeScaleHandler
-        AddHandler theNetworkArray.NetworkAskForLostOper, AddressOf NWAskFLOpHandler
+        AddHandler theNetworkArray.NetworkAskForLostOper, AddressOf NetworkAskForLostOperHandler
         AddHandler theNetworkArray.NWReportError, AddressOf NWReportError
         FormLabel.Height = 32
     End Sub
@@ -126,7 +126,7 @@ Public Class SubLADForm
     ''' UD True moves to the previous network and does nothing for network 0. UD False moves to the
     ''' next network.
     ''' </summary>
-    Private Sub NWAskFLOpHandler(ByVal NWIndex As Integer, ByVal OperXIndex As Integer, ByVal UD As Boolean)
+    Private Sub NetworkAskForLostOperHandler(ByVal NWIndex As Integer, ByVal OperXIndex As Integer, ByVal UD As Boolean)
         If UD AndAlso NWIndex > 0 Then
             theNetworkArray(NWIndex).LostOper()
             theNetworkArray(NWIndex - 1).OperControl(0, OperXIndex)
@@ -137,7 +137,7 @@ Public Class SubLADForm
     Private Sub SubLADForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
         ' A new program starts with seven empty networks.
-        For i = 1 To 7
+        For i = 1 To MManager.NetworkIniNum
             Me.theNetworkArray.InsertNewLine(Me.theNetworkArray.Count)
         Next i
         Me.ReArrange()
@@ -189,7 +189,7 @@ Public Class SubLADForm
     ''' network is the last one, a blank network is appended, so there is always one below the
     ''' network being edited.
     ''' </summary>
-    Private Sub NetOperRepeat(ByVal NetworkIndex As Integer)
+    Private Sub OperANetworkHandler(ByVal NetworkIndex As Integer)
         If Me.OperNetworkIndex <> NetworkIndex Then
             Me.theNetworkArray(Me.OperNetworkIndex).LostOper()
             Me.OperNetworkIndex = NetworkIndex
