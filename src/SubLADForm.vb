@@ -361,8 +361,6 @@ Public Class SubLADForm
 
                     Me.theNetworkArray.InsertNetwork(tempinfo.Index, tempinfo.OldNetwork)
                 Case NetworkOpeaInfo.OpeaKind.Change
-                    ' Entries go straight onto the undo stack instead of through Savedo, so
-                    ' redoing does not clear the rest of the redo stack.
                     OpInfo = New NetworkOpeaInfo(NetworkOpeaInfo.OpeaKind.Change, _
                                                     tempinfo.Index, Me.theNetworkArray(tempinfo.Index))
                     Me.SaveNow(OpInfo)
@@ -388,6 +386,8 @@ Public Class SubLADForm
                                                         tempinfo.Index, theNetworkArray(tempinfo.Index)))
                     Me.theNetworkArray.Remove(tempinfo.Index)
                 Case NetworkOpeaInfo.OpeaKind.Change
+                    ' Entries go straight onto the undo stack instead of through Savedo, so
+                    ' redoing does not clear the rest of the redo stack.
                     Me.UndoLIFO.Add(New NetworkOpeaInfo(NetworkOpeaInfo.OpeaKind.Change, _
                                                         tempinfo.Index, theNetworkArray(tempinfo.Index)))
                     Me.theNetworkArray.Remove(tempinfo.Index)
