@@ -1,4 +1,0 @@
-Partial Public Class xMainForm
-    Inherits System.Windows.Forms.Form
-
-End Class
