@@ -114,9 +114,9 @@ Partial Class xMainForm
         Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator
         Me.LadModeToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.TextModeToolStripButton = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripSeparator31 = New System.Windows.Forms.ToolStripSeparator
         Me.RefTableToolStripButton = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton21 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripSeparator32 = New System.Windows.Forms.ToolStripSeparator
         Me.连接PLCToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.RunToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.StopToolStripButton = New System.Windows.Forms.ToolStripButton
@@ -129,17 +129,17 @@ Partial Class xMainForm
         Me.DownloadToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator15 = New System.Windows.Forms.ToolStripSeparator
         Me.LadWatchToolStripButton = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripSplitButton1 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripSeparator33 = New System.Windows.Forms.ToolStripSeparator
         Me.WatchToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.ReadToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.ContinueReadToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.WriteToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator29 = New System.Windows.Forms.ToolStripSeparator
         Me.ForceToolStripButton = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton22 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripSeparator34 = New System.Windows.Forms.ToolStripSeparator
         Me.ScanToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.MutiScanToolStripButton = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton33 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripSeparator35 = New System.Windows.Forms.ToolStripSeparator
         Me.HelpToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.Testbut = New System.Windows.Forms.ToolStripButton
         Me.StatusStrip = New System.Windows.Forms.StatusStrip
@@ -159,7 +159,7 @@ Partial Class xMainForm
         Me.输出线圈ToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator9 = New System.Windows.Forms.ToolStripSeparator
         Me.指令盒ToolStripButton = New System.Windows.Forms.ToolStripButton
-        Me.ToolStripButton7 = New System.Windows.Forms.ToolStripSeparator
+        Me.ToolStripSeparator36 = New System.Windows.Forms.ToolStripSeparator
         Me.删除节点ToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator28 = New System.Windows.Forms.ToolStripSeparator
         Me.右下连线ToolStripButton = New System.Windows.Forms.ToolStripButton
@@ -801,7 +801,7 @@ Partial Class xMainForm
         '
         'ToolStrip
         '
-        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpenToolStripButton, Me.SaveToolStripButton, Me.ToolStripSeparator1, Me.PrintToolStripButton, Me.PrintPreviewToolStripButton, Me.ToolStripSeparator2, Me.UndoToolStripButton, Me.RedoToolStripButton, Me.ToolStripSeparator16, Me.NewSubToolStripButton, Me.ToolStripSeparator12, Me.LadModeToolStripButton, Me.TextModeToolStripButton, Me.ToolStripButton1, Me.RefTableToolStripButton, Me.ToolStripButton21, Me.连接PLCToolStripButton, Me.RunToolStripButton, Me.StopToolStripButton, Me.ResetToolStripButton, Me.ToolStripSeparator13, Me.CompileToolStripButton, Me.SeptToolStripButton, Me.ToolStripSeparator14, Me.UploadToolStripButton, Me.DownloadToolStripButton, Me.ToolStripSeparator15, Me.LadWatchToolStripButton, Me.ToolStripSplitButton1, Me.WatchToolStripButton, Me.ReadToolStripButton, Me.ContinueReadToolStripButton, Me.WriteToolStripButton, Me.ToolStripSeparator29, Me.ForceToolStripButton, Me.ToolStripButton22, Me.ScanToolStripButton, Me.MutiScanToolStripButton, Me.ToolStripButton33, Me.HelpToolStripButton, Me.Testbut})
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OpenToolStripButton, Me.SaveToolStripButton, Me.ToolStripSeparator1, Me.PrintToolStripButton, Me.PrintPreviewToolStripButton, Me.ToolStripSeparator2, Me.UndoToolStripButton, Me.RedoToolStripButton, Me.ToolStripSeparator16, Me.NewSubToolStripButton, Me.ToolStripSeparator12, Me.LadModeToolStripButton, Me.TextModeToolStripButton, Me.ToolStripSeparator31, Me.RefTableToolStripButton, Me.ToolStripSeparator32, Me.连接PLCToolStripButton, Me.RunToolStripButton, Me.StopToolStripButton, Me.ResetToolStripButton, Me.ToolStripSeparator13, Me.CompileToolStripButton, Me.SeptToolStripButton, Me.ToolStripSeparator14, Me.UploadToolStripButton, Me.DownloadToolStripButton, Me.ToolStripSeparator15, Me.LadWatchToolStripButton, Me.ToolStripSeparator33, Me.WatchToolStripButton, Me.ReadToolStripButton, Me.ContinueReadToolStripButton, Me.WriteToolStripButton, Me.ToolStripSeparator29, Me.ForceToolStripButton, Me.ToolStripSeparator34, Me.ScanToolStripButton, Me.MutiScanToolStripButton, Me.ToolStripSeparator35, Me.HelpToolStripButton, Me.Testbut})
         Me.ToolStrip.Location = New System.Drawing.Point(0, 24)
         Me.ToolStrip.Name = "ToolStrip"
         Me.ToolStrip.Size = New System.Drawing.Size(737, 25)
@@ -909,10 +909,10 @@ Partial Class xMainForm
         Me.TextModeToolStripButton.Size = New System.Drawing.Size(23, 22)
         Me.TextModeToolStripButton.Text = "语句表模式"
         '
-        'ToolStripButton1
+        'ToolStripSeparator31
         '
-        Me.ToolStripButton1.Name = "ToolStripButton1"
-        Me.ToolStripButton1.Size = New System.Drawing.Size(6, 25)
+        Me.ToolStripSeparator31.Name = "ToolStripSeparator31"
+        Me.ToolStripSeparator31.Size = New System.Drawing.Size(6, 25)
         '
         'RefTableToolStripButton
         '
@@ -923,10 +923,10 @@ Partial Class xMainForm
         Me.RefTableToolStripButton.Size = New System.Drawing.Size(23, 22)
         Me.RefTableToolStripButton.Text = "原件注释表"
         '
-        'ToolStripButton21
+        'ToolStripSeparator32
         '
-        Me.ToolStripButton21.Name = "ToolStripButton21"
-        Me.ToolStripButton21.Size = New System.Drawing.Size(6, 25)
+        Me.ToolStripSeparator32.Name = "ToolStripSeparator32"
+        Me.ToolStripSeparator32.Size = New System.Drawing.Size(6, 25)
         '
         '连接PLCToolStripButton
         '
@@ -1026,10 +1026,10 @@ Partial Class xMainForm
         Me.LadWatchToolStripButton.Text = "ToolStripButton2"
         Me.LadWatchToolStripButton.ToolTipText = "梯形图监控"
         '
-        'ToolStripSplitButton1
+        'ToolStripSeparator33
         '
-        Me.ToolStripSplitButton1.Name = "ToolStripSplitButton1"
-        Me.ToolStripSplitButton1.Size = New System.Drawing.Size(6, 25)
+        Me.ToolStripSeparator33.Name = "ToolStripSeparator33"
+        Me.ToolStripSeparator33.Size = New System.Drawing.Size(6, 25)
         '
         'WatchToolStripButton
         '
@@ -1082,10 +1082,10 @@ Partial Class xMainForm
         Me.ForceToolStripButton.Size = New System.Drawing.Size(23, 22)
         Me.ForceToolStripButton.Text = "输入输出强制"
         '
-        'ToolStripButton22
+        'ToolStripSeparator34
         '
-        Me.ToolStripButton22.Name = "ToolStripButton22"
-        Me.ToolStripButton22.Size = New System.Drawing.Size(6, 25)
+        Me.ToolStripSeparator34.Name = "ToolStripSeparator34"
+        Me.ToolStripSeparator34.Size = New System.Drawing.Size(6, 25)
         '
         'ScanToolStripButton
         '
@@ -1106,10 +1106,10 @@ Partial Class xMainForm
         Me.MutiScanToolStripButton.Text = "多周期扫描"
         Me.MutiScanToolStripButton.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'ToolStripButton33
+        'ToolStripSeparator35
         '
-        Me.ToolStripButton33.Name = "ToolStripButton33"
-        Me.ToolStripButton33.Size = New System.Drawing.Size(6, 25)
+        Me.ToolStripSeparator35.Name = "ToolStripSeparator35"
+        Me.ToolStripSeparator35.Size = New System.Drawing.Size(6, 25)
         '
         'HelpToolStripButton
         '
@@ -1223,7 +1223,7 @@ Partial Class xMainForm
         'LADDrawToolStrip
         '
         Me.LADDrawToolStrip.BackColor = System.Drawing.SystemColors.ControlLight
-        Me.LADDrawToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.常开节点ToolStripButton, Me.常闭节点ToolStripButton, Me.输出线圈ToolStripButton, Me.ToolStripSeparator9, Me.指令盒ToolStripButton, Me.ToolStripButton7, Me.删除节点ToolStripButton, Me.ToolStripSeparator28, Me.右下连线ToolStripButton, Me.左下连线ToolStripButton, Me.右上连线ToolStripButton, Me.左上连线ToolStripButton, Me.横连线ToolStripButton, Me.ToolStripSeparator10, Me.插入一行ToolStripButton, Me.插入一列ToolStripButton, Me.ToolStripSeparator11, Me.插入NetWorkToolStripButton, Me.删除NetWorkToolStripButton})
+        Me.LADDrawToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.常开节点ToolStripButton, Me.常闭节点ToolStripButton, Me.输出线圈ToolStripButton, Me.ToolStripSeparator9, Me.指令盒ToolStripButton, Me.ToolStripSeparator36, Me.删除节点ToolStripButton, Me.ToolStripSeparator28, Me.右下连线ToolStripButton, Me.左下连线ToolStripButton, Me.右上连线ToolStripButton, Me.左上连线ToolStripButton, Me.横连线ToolStripButton, Me.ToolStripSeparator10, Me.插入一行ToolStripButton, Me.插入一列ToolStripButton, Me.ToolStripSeparator11, Me.插入NetWorkToolStripButton, Me.删除NetWorkToolStripButton})
         Me.LADDrawToolStrip.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.HorizontalStackWithOverflow
         Me.LADDrawToolStrip.Location = New System.Drawing.Point(0, 49)
         Me.LADDrawToolStrip.Name = "LADDrawToolStrip"
@@ -1272,10 +1272,10 @@ Partial Class xMainForm
         Me.指令盒ToolStripButton.Size = New System.Drawing.Size(23, 22)
         Me.指令盒ToolStripButton.Text = "指令盒  F4"
         '
-        'ToolStripButton7
+        'ToolStripSeparator36
         '
-        Me.ToolStripButton7.Name = "ToolStripButton7"
-        Me.ToolStripButton7.Size = New System.Drawing.Size(6, 25)
+        Me.ToolStripSeparator36.Name = "ToolStripSeparator36"
+        Me.ToolStripSeparator36.Size = New System.Drawing.Size(6, 25)
         '
         '删除节点ToolStripButton
         '

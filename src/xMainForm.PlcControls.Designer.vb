@@ -39,7 +39,7 @@ Partial Class xMainForm
     Friend WithEvents 删除子程序DToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 删除节点ToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator28 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator31 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripSeparator29 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents PrtDoc As System.Drawing.Printing.PrintDocument
     Friend WithEvents ContinueReadTimer As System.Windows.Forms.Timer
@@ -50,7 +50,7 @@ Partial Class xMainForm
     Friend WithEvents FileManagerImageList As System.Windows.Forms.ImageList
     Friend WithEvents LadWatchClk As System.Windows.Forms.Timer
     Friend WithEvents LadWatchToolStripButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripSplitButton1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator33 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripSeparator30 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents 梯形图监控LToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 新建ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -9,10 +9,7 @@ Partial Public Class xMainForm
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' Despite its name, this is typed as a separator, not a button.
-    ''' </summary>
-    Friend WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator36 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents 右下连线ToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents 左下连线ToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents 右上连线ToolStripButton As System.Windows.Forms.ToolStripButton
@@ -38,21 +35,12 @@ Partial Public Class xMainForm
     Friend WithEvents ReadToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents ContinueReadToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents ScanToolStripButton As System.Windows.Forms.ToolStripButton
-    ''' <summary>
-    ''' Despite its name, this is typed as a separator, not a button.
-    ''' </summary>
-    Friend WithEvents ToolStripButton21 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator32 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents WriteToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents ForceToolStripButton As System.Windows.Forms.ToolStripButton
-    ''' <summary>
-    ''' Despite its name, this is typed as a separator, not a button.
-    ''' </summary>
-    Friend WithEvents ToolStripButton22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator34 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents MutiScanToolStripButton As System.Windows.Forms.ToolStripButton
-    ''' <summary>
-    ''' Despite its name, this is typed as a separator, not a button.
-    ''' </summary>
-    Friend WithEvents ToolStripButton33 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator35 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents RunToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents StopToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents ResetToolStripButton As System.Windows.Forms.ToolStripButton
