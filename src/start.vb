@@ -1,14 +1,14 @@
 Imports System.Windows.Forms
 Module start
     Private theMainform As xMainForm
-    Private EC As Boolean
+    Private ShowAgain As Boolean
     Private xNewWindow As Boolean = False
     Public Function NewWindows(Optional ByVal Want As Boolean = True) As Boolean
         xNewWindow = Want
     End Function
 
     Public Sub main()
-        EC = True
+        ShowAgain = True
         Dim args As String() = System.Environment.GetCommandLineArgs()
         If args.Length >= 2 Then
             theMainform = New xMainForm(args(1))
@@ -16,14 +16,14 @@ Module start
             theMainform = New xMainForm("")
         End If
 
-        Do While EC
+        Do While ShowAgain
             Try
                 ' Cleared first so a normal close ends the loop; an exception sets it again and
                 ' the same form is shown anew.
-                EC = False
+                ShowAgain = False
                 theMainform.ShowDialog()
             Catch ex As Exception
-                EC = True
+                ShowAgain = True
             End Try
         Loop
 
@@ -31,13 +31,13 @@ Module start
         Do While xNewWindow
             xNewWindow = False
             theMainform = New xMainForm("")
-            EC = True
-            Do While EC
+            ShowAgain = True
+            Do While ShowAgain
                 Try
-                    EC = False
+                    ShowAgain = False
                     theMainform.ShowDialog()
                 Catch ex As Exception
-                    EC = True
+                    ShowAgain = True
                 End Try
             Loop
         Loop
