@@ -185,7 +185,7 @@ Partial Public Class xMainForm
     ''' confirmation, build the download, stop the controller, program it, then record the password
     ''' state. Nothing is sent before the user confirms.
     ''' </summary>
-    Private Function DownLoadProg(ByVal umm As Boolean) As Boolean
+    Private Function DownLoadProg(ByVal WithPassword As Boolean) As Boolean
         If CompileAll() Then
         Else
             MsgBox("编译错误")
@@ -198,9 +198,9 @@ Partial Public Class xMainForm
         Dim col As New Collection
         ' For the password download this record goes into col before CompileASM is called. The
         ' plain download goes without it.
-        If umm Then
-            Dim bbb() As Byte = {&H3, &H3, &H0, &H0, &H5, &HEA, &H3, &HFF, 0, &H12}
-            col.Add(bbb)
+        If WithPassword Then
+            Dim PasswordRecord() As Byte = {&H3, &H3, &H0, &H0, &H5, &HEA, &H3, &HFF, 0, &H12}
+            col.Add(PasswordRecord)
         End If
         If CompileASM(col) Then
         Else
@@ -220,7 +220,7 @@ Partial Public Class xMainForm
         End If
         ' The password state is recorded only after Prog succeeded, so a failed download leaves it
         ' unchanged.
-        If umm Then
+        If WithPassword Then
             UserPrgInfoManager.SetPassword()
         Else
             UserPrgInfoManager.ClearPassword()
