@@ -385,28 +385,28 @@ Partial Public Class xMainForm
     End Function
 
     Public Function LadCompile() As Boolean
-        Dim Same As Boolean = True
+        Dim AllCompiled As Boolean = True
         ' Every section is compiled even after a failure, so all errors are reported in one pass;
         ' only the main program gets True.
         For Each xLADForm As SubLADForm In LadFormCollection
             If (xLADForm Is MainLadForm) Then
-                If xLADForm.Compile(True) = False Then Same = False    '主程序 
+                If xLADForm.Compile(True) = False Then AllCompiled = False    '主程序 
             Else
-                If xLADForm.Compile(False) = False Then Same = False
+                If xLADForm.Compile(False) = False Then AllCompiled = False
             End If
         Next
-        Return Same
+        Return AllCompiled
     End Function
     Public Function TextCompile() As Boolean
-        Dim Same As Boolean = True
+        Dim AllCompiled As Boolean = True
         For Each xTextForm As SubTextForm In TextFormCollection
             If (xTextForm Is MainTextForm) Then
-                If xTextForm.Compile(True) = False Then Same = False
+                If xTextForm.Compile(True) = False Then AllCompiled = False
             Else
-                If xTextForm.Compile(False) = False Then Same = False
+                If xTextForm.Compile(False) = False Then AllCompiled = False
             End If
         Next
-        Return Same
+        Return AllCompiled
     End Function
 
 #End Region
