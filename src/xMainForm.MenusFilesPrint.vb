@@ -490,15 +490,15 @@ Partial Public Class xMainForm
                     ' except the main one is preceded by its own SUBRT line.
                     SaveString(True, False, "")
                     SaveString(False, False, SymbolForm.GetInfoStr())
-                    For Each objMainForm As SubTextForm In TextFormCollection
-                        If objMainForm.Name <> "主程序" Then
+                    For Each xTextForm As SubTextForm In TextFormCollection
+                        If xTextForm.Name <> "主程序" Then
                             ' Drops the first three characters of the form name and keeps the rest
                             ' as the subroutine number, so every non-main form name must be at
                             ' least three characters long.
-                            Dim subname As String = "SUBRT  " & objMainForm.Name.Substring(3)
+                            Dim subname As String = "SUBRT  " & xTextForm.Name.Substring(3)
                             SaveString(False, False, subname & vbNewLine)
                         End If
-                        SaveString(False, False, objMainForm.LText.Text & vbNewLine)
+                        SaveString(False, False, xTextForm.LText.Text & vbNewLine)
                     Next
                     SaveString(False, True, "")
                 Case EditMode.LadMode
