@@ -177,9 +177,9 @@ Partial Public Class xMainForm
         ' Subroutine numbers of the current edit mode's forms are registered before compiling so
         ' calls can be matched against existing subroutines.
         CMDCoupleManager.Init()
-        For Each xLADForm As Form In If(Emode = MManager.EditMode.LadMode, LadFormCollection, TextFormCollection)
-            If xLADForm.Name = "主程序" = False Then
-                CMDCoupleManager.AddSub(xLADForm.Name.Substring(3))
+        For Each xForm As Form In If(Emode = MManager.EditMode.LadMode, LadFormCollection, TextFormCollection)
+            If xForm.Name = "主程序" = False Then
+                CMDCoupleManager.AddSub(xForm.Name.Substring(3))
             End If
         Next
         ' True clears the list, so each compile starts with a fresh list headed by its time.
