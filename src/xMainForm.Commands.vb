@@ -414,13 +414,13 @@ Partial Public Class xMainForm
         ChangeToStatusMode()
         Dim ts As String
         ts = InputBox("请输入需要扫描的次数：" + vbCr + "应该在大于等于1，小于等于127的范围内", "扫描次数", "1")
-        Dim temp As Integer
+        Dim Times As Integer
         Dim dat() As Byte
         Try
             ' Non-numeric input makes CType throw and is reported below; nothing is sent to the
             ' controller.
-            temp = CType(ts, Integer)
-            If temp > 127 OrElse temp < 1 Then
+            Times = CType(ts, Integer)
+            If Times > 127 OrElse Times < 1 Then
                 MsgBox("输入数字超出范围")
                 Exit Sub
             End If
@@ -429,7 +429,7 @@ Partial Public Class xMainForm
             Exit Sub
         End Try
         dat = StatusForm.Item(False)
-        If A521_CommuRS.ScanTimes(temp) Then
+        If A521_CommuRS.ScanTimes(Times) Then
             If A521_CommuRS.ReadWrite(False, dat) Then
                 StatusForm.Item(False) = dat
             End If
