@@ -619,16 +619,16 @@ Partial Public Class xMainForm
         Next LadCh
     End Sub
     Private Sub TextHide()
-        Dim LadCh As SubTextForm
-        For Each LadCh In TextFormCollection
-            LadCh.Hide()
-        Next LadCh
+        Dim TextCh As SubTextForm
+        For Each TextCh In TextFormCollection
+            TextCh.Hide()
+        Next TextCh
     End Sub
     Private Sub TextShow()
-        Dim LadCh As SubTextForm
-        For Each LadCh In TextFormCollection
-            LadCh.Show()
-        Next LadCh
+        Dim TextCh As SubTextForm
+        For Each TextCh In TextFormCollection
+            TextCh.Show()
+        Next TextCh
     End Sub
     Private Sub LADFormErrorMsgHandler(ByVal LADName As String, ByVal NWIndex As Integer, ByVal ErrorMsg As String)
         ' Example: LADName "Main" and NWIndex 3 give "Main中的NETWORK3存在错误:" followed by ErrorMsg.
