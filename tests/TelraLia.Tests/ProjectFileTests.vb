@@ -1,5 +1,5 @@
 ''' <summary>
-''' Project files and the main window (issue 3): new, open, save / save as, exit prompt,
+''' Project files and the main window: new, open, save / save as, exit prompt,
 ''' subroutines, view and window menus, About and 注册用户.
 ''' </summary>
 Public Class ProjectFileTests
