@@ -185,7 +185,7 @@ Partial Public Class xMainForm
     ''' confirmation, build the download, stop the controller, program it, then record the password
     ''' state. Nothing is sent before the user confirms.
     ''' </summary>
-    Private Function DownLoadProg(ByVal umm As Boolean) As Boolean
+    Private Function DownLoadProg(ByVal WithPassword As Boolean) As Boolean
         If CompileAll() Then
         Else
             MsgBox("编译错误")
@@ -198,9 +198,9 @@ Partial Public Class xMainForm
         Dim col As New Collection
         ' For the password download this record goes into col before CompileASM is called. The
         ' plain download goes without it.
-        If umm Then
-            Dim bbb() As Byte = {&H3, &H3, &H0, &H0, &H5, &HEA, &H3, &HFF, 0, &H12}
-            col.Add(bbb)
+        If WithPassword Then
+            Dim PasswordRecord() As Byte = {&H3, &H3, &H0, &H0, &H5, &HEA, &H3, &HFF, 0, &H12}
+            col.Add(PasswordRecord)
         End If
         If CompileASM(col) Then
         Else
@@ -220,7 +220,7 @@ Partial Public Class xMainForm
         End If
         ' The password state is recorded only after Prog succeeded, so a failed download leaves it
         ' unchanged.
-        If umm Then
+        If WithPassword Then
             UserPrgInfoManager.SetPassword()
         Else
             UserPrgInfoManager.ClearPassword()
@@ -414,13 +414,13 @@ Partial Public Class xMainForm
         ChangeToStatusMode()
         Dim ts As String
         ts = InputBox("请输入需要扫描的次数：" + vbCr + "应该在大于等于1，小于等于127的范围内", "扫描次数", "1")
-        Dim temp As Integer
+        Dim Times As Integer
         Dim dat() As Byte
         Try
             ' Non-numeric input makes CType throw and is reported below; nothing is sent to the
             ' controller.
-            temp = CType(ts, Integer)
-            If temp > 127 OrElse temp < 1 Then
+            Times = CType(ts, Integer)
+            If Times > 127 OrElse Times < 1 Then
                 MsgBox("输入数字超出范围")
                 Exit Sub
             End If
@@ -429,7 +429,7 @@ Partial Public Class xMainForm
             Exit Sub
         End Try
         dat = StatusForm.Item(False)
-        If A521_CommuRS.ScanTimes(temp) Then
+        If A521_CommuRS.ScanTimes(Times) Then
             If A521_CommuRS.ReadWrite(False, dat) Then
                 StatusForm.Item(False) = dat
             End If
@@ -619,16 +619,16 @@ Partial Public Class xMainForm
         Next LadCh
     End Sub
     Private Sub TextHide()
-        Dim LadCh As SubTextForm
-        For Each LadCh In TextFormCollection
-            LadCh.Hide()
-        Next LadCh
+        Dim TextCh As SubTextForm
+        For Each TextCh In TextFormCollection
+            TextCh.Hide()
+        Next TextCh
     End Sub
     Private Sub TextShow()
-        Dim LadCh As SubTextForm
-        For Each LadCh In TextFormCollection
-            LadCh.Show()
-        Next LadCh
+        Dim TextCh As SubTextForm
+        For Each TextCh In TextFormCollection
+            TextCh.Show()
+        Next TextCh
     End Sub
     Private Sub LADFormErrorMsgHandler(ByVal LADName As String, ByVal NWIndex As Integer, ByVal ErrorMsg As String)
         ' Example: LADName "Main" and NWIndex 3 give "Main中的NETWORK3存在错误:" followed by ErrorMsg.
