@@ -99,12 +99,12 @@ Public Class ClassCompile
 
         ' 変換の主な部分
         IsFound = 1 ' 追加が行われたか判断する判断子
-        ' Decoding stops at the first offset no matcher recognises (IsFoo returns 0), and every
+        ' Decoding stops at the first offset no matcher recognises (DecodeAt returns 0), and every
         ' byte after it is dropped. IsFound starts at 1 only so that the loop is entered.
         Do While (index < iBinInfo.Length AndAlso IsFound > 0)
             ' Each record is keyed by its byte offset in the image. The label pass below relies on
             ' these keys to place labels.
-            IsFound = Me.IsFoo(index, asmcoll)
+            IsFound = Me.DecodeAt(index, asmcoll)
             If IsFound > 0 Then
                 index += IsFound
             End If
@@ -333,7 +333,7 @@ Public Class ClassCompile
     End Function
     '=====================================================================
 
-    Private Function IsFoo(ByVal index As Integer, _
+    Private Function DecodeAt(ByVal index As Integer, _
                            ByVal asmcoll As Collection) As Integer
         Dim i As Integer
 
@@ -1050,7 +1050,7 @@ Public Class ClassCompile
         Dim GoToBottonPos As Integer
         ' The call must land in the subroutine goto table, and the subroutine number is (target
         ' minus table start)/4. A target far enough outside the table gives a value that does not
-        ' fit in a Byte, so the conversion throws and IsFoo ends decoding.
+        ' fit in a Byte, so the conversion throws and DecodeAt ends decoding.
         GoToBottonPos = call_GetAddr(index + len1 + len1_1)
         len2 = Me.call_Addr(index + len1 + len1_1, GoToBottonPos)
         If len2 = 0 Then Return 0
@@ -1553,7 +1553,7 @@ Public Class ClassCompile
     End Function
     ''' <summary>
     ''' Reads iBinInfo directly rather than through BinInfo, so a length running past the image end
-    ''' throws, and IsFoo turns that into no match.
+    ''' throws, and DecodeAt turns that into no match.
     ''' </summary>
     Private Function GetPa(ByVal index As Integer, ByVal Length As Integer) As Byte()
         Dim Pa() As Byte
