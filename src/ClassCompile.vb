@@ -1047,17 +1047,17 @@ Public Class ClassCompile
         If len1 = 0 Then Return 0
         len1_1 = bra_k(index + len1, &H4)
         If len1_1 = 0 Then Return 0
-        Dim GoToBottonPos As Integer
+        Dim CallPos As Integer
         ' The call must land in the subroutine goto table, and the subroutine number is (target
         ' minus table start)/4. A target far enough outside the table gives a value that does not
         ' fit in a Byte, so the conversion throws and DecodeAt ends decoding.
-        GoToBottonPos = call_GetAddr(index + len1 + len1_1)
-        len2 = Me.call_Addr(index + len1 + len1_1, GoToBottonPos)
+        CallPos = call_GetAddr(index + len1 + len1_1)
+        len2 = Me.call_Addr(index + len1 + len1_1, CallPos)
         If len2 = 0 Then Return 0
 
         ReDim CompB(4)
         CompB(0) = CmdCC.CM("CALL").CodeNum : CompB(1) = 3
-        CompB(2) = CType((GoToBottonPos - Me.iSubRtArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = &H12
+        CompB(2) = CType((CallPos - Me.iSubRtArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = &H12
         AsmColl.Add(CompB, index.ToString, Nothing)
 
         Return len1 + len1_1 + len2
