@@ -56,10 +56,10 @@ Public Class ClassCompile
     ''' </summary>
     Public Sub New()
         ReDim iRAddr(63)
-        ReDim iNextAddrArray(255)
-        ReDim iLabelAddrArray(255)
-        ReDim iSCRArray(512)
-        ReDim iSubRtArray(512)
+        ReDim iNextAddrArray(iNextAddrArrayBound)
+        ReDim iLabelAddrArray(iLabelAddrArrayBound)
+        ReDim iSCRArray(iSCRArrayBound)
+        ReDim iSubRtArray(iSubRtArrayBound)
     End Sub
 
     ''' <summary>
@@ -115,7 +115,7 @@ Public Class ClassCompile
         Dim CompB() As Byte
         ' An entry counts as a label only if its second and fourth bytes are &HEF and &HF0, the
         ' goto shape. Any other entry is skipped.
-        For index = 0 To 255 Step 4
+        For index = 0 To iLabelAddrArrayBound Step 4
             If Me.iLabelAddrArray(index + 1) = &HEF AndAlso Me.iLabelAddrArray(index + 3) = &HF0 Then
                 ' The target is a word address. Doubling it gives a byte address, and subtracting
                 ' StAddr gives the image offset. For example, bytes 34 EF 12 F0 with StAddr 0 give
@@ -924,7 +924,7 @@ Public Class ClassCompile
         ' Only gotos into the label table count as JMP. The label number is the offset into the
         ' table divided by 4, so table start + 12 gives label 3.
         If JmpPos < Me.iLabelAddrArraySTAdr Then Return 0
-        If JmpPos > Me.iLabelAddrArraySTAdr + 255 Then Return 0
+        If JmpPos > Me.iLabelAddrArraySTAdr + iLabelAddrArrayBound Then Return 0
         len2 = goto_k(index + len1, JmpPos)
         If len2 = 0 Then Return 0
 
@@ -1006,7 +1006,7 @@ Public Class ClassCompile
         Dim SCREPos As Integer
         SCREPos = goto_Getk(index + len1)
         If SCREPos < Me.iSCRArraySTAdr Then Return 0
-        If SCREPos > Me.iSCRArraySTAdr + 512 Then Return 0
+        If SCREPos > Me.iSCRArraySTAdr + iSCRArrayBound Then Return 0
         len2 = goto_k(index + len1, SCREPos)
         If len2 = 0 Then Return 0
         ReDim CompB(1)
@@ -1024,7 +1024,7 @@ Public Class ClassCompile
         Dim SCREPos As Integer
         SCREPos = goto_Getk(index)
         If SCREPos < Me.iSCRArraySTAdr Then Return 0
-        If SCREPos > Me.iSCRArraySTAdr + 512 Then Return 0
+        If SCREPos > Me.iSCRArraySTAdr + iSCRArrayBound Then Return 0
         len2 = goto_k(index, SCREPos)
         If len2 = 0 Then Return 0
 
@@ -1140,7 +1140,7 @@ Public Class ClassCompile
         Dim iADB() As Byte
         iADB = System.BitConverter.GetBytes(iADD)
         Dim i As Integer
-        For i = 0 To 512 Step 4
+        For i = 0 To iSubRtArrayBound Step 4
             If Me.SubRtArray(i) = iADB(0) AndAlso _
                Me.SubRtArray(i + 1) = &HEF AndAlso _
                Me.SubRtArray(i + 2) = iADB(1) AndAlso _
