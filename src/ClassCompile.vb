@@ -129,7 +129,7 @@ Public Class ClassCompile
                 CompB(1) = 3
                 CompB(2) = iLBL
                 CompB(3) = 0
-                CompB(4) = &H12
+                CompB(4) = MManager.BinKind.ConstantB2
                 Try
                     ' The before-key is the offset of the decoded instruction at the target, so
                     ' the label lands just ahead of it. If no record has that key, Add throws and
@@ -930,7 +930,7 @@ Public Class ClassCompile
 
         ReDim CompB(4)
         CompB(0) = CmdCC.CM("JMP").CodeNum : CompB(1) = 3
-        CompB(2) = CType((JmpPos - Me.iLabelAddrArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = &H12
+        CompB(2) = CType((JmpPos - Me.iLabelAddrArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = MManager.BinKind.ConstantB2
         AsmColl.Add(CompB, index.ToString, Nothing)
 
         Return len1 + len2
@@ -1057,7 +1057,7 @@ Public Class ClassCompile
 
         ReDim CompB(4)
         CompB(0) = CmdCC.CM("CALL").CodeNum : CompB(1) = 3
-        CompB(2) = CType((CallPos - Me.iSubRtArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = &H12
+        CompB(2) = CType((CallPos - Me.iSubRtArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = MManager.BinKind.ConstantB2
         AsmColl.Add(CompB, index.ToString, Nothing)
 
         Return len1 + len1_1 + len2
@@ -1145,7 +1145,7 @@ Public Class ClassCompile
                Me.SubRtArray(i + 1) = &HEF AndAlso _
                Me.SubRtArray(i + 2) = iADB(1) AndAlso _
                Me.SubRtArray(i + 3) = &HF0 Then
-                CompB(2) = CType(i / 4, Byte) : CompB(3) = 0 : CompB(4) = &H12
+                CompB(2) = CType(i / 4, Byte) : CompB(3) = 0 : CompB(4) = MManager.BinKind.ConstantB2
                 AsmColl.Add(CompB, index.ToString, Nothing)
                 Return len1
             End If
