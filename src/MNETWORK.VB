@@ -346,7 +346,7 @@ Public Class ClassCMD
         End Get
     End Property
 
-    ReadOnly Property P0IOType() As MManager.IOType()
+    ReadOnly Property PIOType() As MManager.IOType()
         Get
             Return CPIOType
         End Get
