@@ -744,11 +744,11 @@ Module MTransInput
         '进制符号位置
         Dim Sign As Integer
         '进制序数
-        Dim HolosysOrder As String
+        Dim RadixText As String
         '进制S
-        Dim HolosysBase As Integer
+        Dim Radix As Integer
         '进制内容
-        Dim Holosys As String
+        Dim Digits As String
         Dim k As Integer
         Dim j As Integer
 
@@ -779,16 +779,16 @@ Module MTransInput
             '存在进制符号
             If Sign > 0 Then
                 '序数
-                HolosysOrder = s.Substring(0, Sign)
+                RadixText = s.Substring(0, Sign)
                 '进制
-                HolosysBase = CInt(HolosysOrder)
+                Radix = CInt(RadixText)
                 '进制修饰 不包括进制标识符
-                Holosys = s.Substring(Sign + 1)
+                Digits = s.Substring(Sign + 1)
                 ' Underscores are digit-group separators and are removed before parsing. Example:
                 ' 2#1010_0101 becomes 10100101.
-                Holosys = Holosys.Replace("_", "")
+                Digits = Digits.Replace("_", "")
 
-                Select Case HolosysBase
+                Select Case Radix
                     Case 2
                         '二进制
 
@@ -796,33 +796,33 @@ Module MTransInput
                         If Type = MManager.NumType.TINT OrElse Type = MManager.NumType.TDINT Then                           '检查每一位是否符合二进制要求
 
                             '会影响到符号位为零的情况
-                            For j = 1 To Holosys.Length - 1
-                                If (Holosys.Chars(j) = "0"c OrElse Holosys.Chars(j) = "1"c) Then
+                            For j = 1 To Digits.Length - 1
+                                If (Digits.Chars(j) = "0"c OrElse Digits.Chars(j) = "1"c) Then
 
-                                    NewValue = NewValue * HolosysBase
-                                    NewValue = NewValue + Val(Holosys.Chars(j))
+                                    NewValue = NewValue * Radix
+                                    NewValue = NewValue + Val(Digits.Chars(j))
                                 Else
                                     Throw New Exception("二进制值输入错误，带有无法辨识的字符")
                                 End If
                             Next
                             '计算符号位二进制
 
-                            If Holosys.Chars(0) = "0"c Then
+                            If Digits.Chars(0) = "0"c Then
                                 '正数
-                            ElseIf Holosys.Chars(0) = "1"c Then
+                            ElseIf Digits.Chars(0) = "1"c Then
                                 '负数,禁止输入1#1这样的负数
-                                NewValue = NewValue - (1L << (Holosys.Length - 1))
+                                NewValue = NewValue - (1L << (Digits.Length - 1))
                             End If
 
                         Else
-                            For k = 0 To Holosys.Length - 1
-                                If (Holosys.Chars(k) = "0"c OrElse Holosys.Chars(k) = "1"c) Then
+                            For k = 0 To Digits.Length - 1
+                                If (Digits.Chars(k) = "0"c OrElse Digits.Chars(k) = "1"c) Then
 
                                     ' Most significant digit first. Example: 2#101 gives ((1 * 2 +
                                     ' 0) * 2) + 1 = 5. Too many digits overflow the Long, and the
                                     ' Catch reports that as a failure.
-                                    NewValue = NewValue * HolosysBase
-                                    NewValue = NewValue + Val(Holosys.Chars(k))
+                                    NewValue = NewValue * Radix
+                                    NewValue = NewValue + Val(Digits.Chars(k))
                                 Else
                                     Throw New Exception("二进制值输入错误，带有无法辨识的字符")
                                 End If
@@ -835,14 +835,14 @@ Module MTransInput
                         ' Only uppercase hex digits are accepted. A lowercase or otherwise
                         ' mismatched string leaves s holding '#', so it fails at the decimal
                         ' patterns below.
-                        Holosys = s.Substring(Sign + 1)
-                        Holosys = Holosys.Replace("_", "")
+                        Digits = s.Substring(Sign + 1)
+                        Digits = Digits.Replace("_", "")
 
                         Dim r As Regex
                         '正则匹配 从头到结尾的一个或多个十六进制数
                         r = New Regex("^[0123456789ABCDEF]+$")
-                        If r.Match(Holosys).Success Then
-                            NewValue = CLng("&H" + Holosys)
+                        If r.Match(Digits).Success Then
+                            NewValue = CLng("&H" + Digits)
                             ' Hex for signed types is read as a two's complement bit pattern of
                             ' the type's width. Example: 16#FFFF as TINT gives 65535 - 65536 = -1,
                             ' and 16#80000000 as TDINT gives -2147483648. Values too large even
