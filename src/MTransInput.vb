@@ -755,7 +755,6 @@ Module MTransInput
 
         '转换后的值  
         Dim NewValue As Long = 0
-        Dim FloNewValue As Single = 0
 
         Try
 
