@@ -161,48 +161,48 @@ Module MTransInput
         ' 160 And 31 = 0, so input area I. Other operands use the whole byte, as &T is 35. Codes
         ' not listed leave Para empty, and the pointer still moves on by three.
         Select Case BS(IndexPointer + 2) And If(Type = MManager.NumType.TBOOL, 31, 255)
-            Case 0
+            Case MManager.BinKind.I
                 ' Little-endian 16-bit number. Example: bytes 10 and 1 give 10 + 1 * 256 = 266.
                 Para = "I" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 1
+            Case MManager.BinKind.Q
                 Para = "Q" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 2
+            Case MManager.BinKind.M
                 Para = "M" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 3
+            Case MManager.BinKind.V
                 Para = "V" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 4
+            Case MManager.BinKind.S
                 Para = "S" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 5
+            Case MManager.BinKind.SM
                 Para = "SM" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 6
+            Case MManager.BinKind.L
                 Para = "L" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 7
+            Case MManager.BinKind.TB
                 ' Bit-form timer: the stored number is the timer number shifted right by 3, and
                 ' the kind byte's high bits hold the low 3 bits. Example: stored 1 with bit 5
                 ' gives (1 << 3) + 5 = T13.
                 Para = "T" & (((BS(IndexPointer) + BS(IndexPointer + 1) * 256) << 3) + ((BS(IndexPointer + 2) And 224) >> 5)).ToString
-            Case 8
+            Case MManager.BinKind.CB
                 ' Same split as the bit-form timer. Example: stored 2 with bit 4 gives (2 << 3) +
                 ' 4 = C20.
                 Para = "C" & (((BS(IndexPointer) + BS(IndexPointer + 1) * 256) << 3) + ((BS(IndexPointer + 2) And 224) >> 5)).ToString
-            Case 9
+            Case MManager.BinKind.AIW
                 Para = "AI" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 10
+            Case MManager.BinKind.AQW
                 Para = "AQ" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 11
+            Case MManager.BinKind.T
                 ' Non-bit timer: the 16-bit number is the timer number itself, with no shift.
                 Para = "T" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 12
+            Case MManager.BinKind.C
                 Para = "C" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 13
+            Case MManager.BinKind.AC
                 Para = "AC" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 14
+            Case MManager.BinKind.HC
                 Para = "HC" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 16
+            Case MManager.BinKind.D
                 Para = "D" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
             ' For TBOOL and TBYTE only the low byte is read, because the value never exceeds 255.
             ' TWORD reads both bytes as unsigned.
-            Case 18
+            Case MManager.BinKind.ConstantB2
                 '常数 两字节
                 Select Case Type
                     Case MManager.NumType.TBOOL
@@ -216,7 +216,7 @@ Module MTransInput
                         ' give -1, not 65535.
                         Para = BitConverter.ToInt16(BS, IndexPointer).ToString
                 End Select
-            Case 19
+            Case MManager.BinKind.ConstantB4
                 '常数 四字节
                 Buf = New Byte(3) {}
                 Array.Copy(BS, IndexPointer, Buf, 0, 2)
@@ -233,27 +233,27 @@ Module MTransInput
                 ' Together with the three bytes added below, this moves past all five bytes of the
                 ' 4-byte constant.
                 IndexPointer = IndexPointer + 2
-            Case 21
+            Case MManager.BinKind.ptVD
                 Para = "*VD" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 22
+            Case MManager.BinKind.ptAC
                 Para = "*AC" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 23
+            Case MManager.BinKind.ptLD
                 Para = "*LD" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 24
+            Case MManager.BinKind.adrIB
                 Para = "&IB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 25
+            Case MManager.BinKind.adrQB
                 Para = "&QB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 26
+            Case MManager.BinKind.adrMB
                 Para = "&MB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 27
+            Case MManager.BinKind.adrVB
                 Para = "&VB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 28
+            Case MManager.BinKind.adrSB
                 Para = "&SB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 29
+            Case MManager.BinKind.adrSMB
                 Para = "&SMB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 35
+            Case MManager.BinKind.adrT
                 Para = "&T" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 36
+            Case MManager.BinKind.adrC
                 Para = "&C" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
         End Select
 
