@@ -1077,7 +1077,7 @@ NumLabel:
             Dim Cnum As Single = CSng(num)
             ' The check is on the whole "byte.bit" value, so I15.7 passes and I16.0 does not. This
             ' allows bytes 0..15.
-            If Cnum >= 0 And Cnum < 16 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.I_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1105,7 +1105,7 @@ NumLabel:
         r = New Regex("^IB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "IB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.I_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1130,7 +1130,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "IW", "")
             ' The upper bound 14 keeps the two bytes of the word inside IB0..IB15.
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.I_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1156,7 +1156,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "ID", "")
             ' The upper bound 12 keeps all four bytes of the double word inside IB0..IB15.
-            If Val(num) >= 0 And Val(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.I_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1182,7 +1182,7 @@ NumLabel:
         r = New Regex("^&IB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&IB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.I_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1210,7 +1210,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "Q", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..15, with the same whole-value comparison as CheckI.
-            If Cnum >= 0 And Cnum < 16 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.Q_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1235,7 +1235,7 @@ NumLabel:
         r = New Regex("^QB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.Q_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1260,7 +1260,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QW", "")
             ' The upper bound 14 keeps the word inside QB0..QB15.
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.Q_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1285,7 +1285,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QD", "")
             ' The upper bound 12 keeps the double word inside QB0..QB15.
-            If Val(num) >= 0 And Val(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.Q_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1308,7 +1308,7 @@ NumLabel:
         r = New Regex("^&QB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&QB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.Q_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1336,7 +1336,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "V", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..2559, matching the VB range. V2559.7 still passes.
-            If Cnum >= 0 And Cnum < 2560 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.V_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1362,7 +1362,7 @@ NumLabel:
         r = New Regex("^VB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VB", "")
-            If Val(num) >= 0 And Val(num) <= 2559 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1388,7 +1388,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VW", "")
             ' The upper bound 2558 keeps the word inside VB0..VB2559.
-            If Val(num) >= 0 And Val(num) <= 2558 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1415,7 +1415,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VD", "")
             ' The upper bound 2556 keeps the four bytes inside VB0..VB2559. Example: VD2556 covers
             ' VB2556..VB2559.
-            If Val(num) >= 0 And Val(num) <= 2556 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1440,7 +1440,7 @@ NumLabel:
         r = New Regex("^&VB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&VB", "")
-            If Val(num) >= 0 And Val(num) <= 2559 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1466,7 +1466,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*VD", "")
             ' The pointer must name a double word, so it uses the same bound as CheckVD.
-            If Val(num) >= 0 And Val(num) <= 2556 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1490,7 +1490,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "M", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..31, matching the MB range.
-            If Cnum >= 0 And Cnum < 32 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.M_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1516,7 +1516,7 @@ NumLabel:
         r = New Regex("^MB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MB", "")
-            If Val(num) >= 0 And Val(num) <= 31 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.M_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1543,7 +1543,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MW", "")
             ' The upper bound 30 keeps the word inside MB0..MB31.
-            If Val(num) >= 0 And Val(num) <= 30 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.M_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1569,7 +1569,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MD", "")
             ' The upper bound 28 keeps the double word inside MB0..MB31.
-            If Val(num) >= 0 And Val(num) <= 28 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.M_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1595,7 +1595,7 @@ NumLabel:
         r = New Regex("^&MB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&MB", "")
-            If Val(num) >= 0 And Val(num) <= 31 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.M_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1623,7 +1623,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "S", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..15, matching the SB range.
-            If Cnum >= 0 And Cnum < 16 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.S_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1648,7 +1648,7 @@ NumLabel:
         r = New Regex("^SB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.S_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1674,7 +1674,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SW", "")
             ' The upper bound 14 keeps the word inside SB0..SB15.
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.S_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1701,7 +1701,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SD", "")
             ' The upper bound 12 keeps the double word inside SB0..SB15.
-            If Val(num) >= 0 And Val(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.S_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1725,7 +1725,7 @@ NumLabel:
         r = New Regex("^&SB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&SB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.S_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1752,7 +1752,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SM", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..199, matching the SMB range.
-            If Cnum >= 0 And Cnum < 200 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.SM_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1776,7 +1776,7 @@ NumLabel:
         r = New Regex("^SMB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMB", "")
-            If Val(num) >= 0 And Val(num) <= 199 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.SM_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1802,7 +1802,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMW", "")
             ' The upper bound 198 keeps the word inside SMB0..SMB199.
-            If Val(num) >= 0 And Val(num) <= 198 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.SM_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1828,7 +1828,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMD", "")
             ' The upper bound 196 keeps the double word inside SMB0..SMB199.
-            If Val(num) >= 0 And Val(num) <= 196 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.SM_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1853,7 +1853,7 @@ NumLabel:
         r = New Regex("^&SMB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&SMB", "")
-            If Val(num) >= 0 And Val(num) <= 199 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.SM_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1878,7 +1878,7 @@ NumLabel:
         r = New Regex("^&AIW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&AIW", "")
-            If Val(num) >= 0 And Val(num) <= 23 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AIW_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1903,7 +1903,7 @@ NumLabel:
         r = New Regex("^&AQW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&AQW", "")
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AQW_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1952,7 +1952,7 @@ NumLabel:
         r = New Regex("^LB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LB", "")
-            If Val(num) >= 0 And Val(num) <= 4 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.L_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1976,7 +1976,7 @@ NumLabel:
         r = New Regex("^LW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LW", "")
-            If Val(num) >= 0 And Val(num) <= 3 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.L_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2001,7 +2001,7 @@ NumLabel:
         r = New Regex("^LD\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LD", "")
-            If Val(num) >= 0 And Val(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.L_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2025,7 +2025,7 @@ NumLabel:
 
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*LD", "")
-            If Val(num) >= 0 And Val(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.L_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2049,7 +2049,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AC", "")
             ' Only AC0 is accepted.
-            If Val(num) >= 0 And Val(num) <= 0 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AC_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2076,7 +2076,7 @@ NumLabel:
         r = New Regex("^\*AC\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*AC", "")
-            If Val(num) >= 0 And Val(num) <= 0 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AC_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2101,7 +2101,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AIW", "")
             ' AIW numbers 0..23.
-            If Val(num) >= 0 And Val(num) <= 23 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AIW_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2126,7 +2126,7 @@ NumLabel:
         r = New Regex("^AQW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AQW", "")
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AQW_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2152,7 +2152,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "HC", "")
             ' HC numbers 0..1.
-            If Val(num) >= 0 And Val(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.HC_To Then
                 Return New CheckResult(True, num)
             End If
         End If
