@@ -880,7 +880,7 @@ NumLabel:
             ' through to the decimal-point check below.
             Select Case Type
                 Case MManager.NumType.TBOOL
-                    If Val(s) >= 0 And Val(s) <= 1 Then
+                    If Val(s) >= 0 And Val(s) <= MManager.MemoRange.ConstantBOOL_To Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TBYTE
@@ -888,7 +888,7 @@ NumLabel:
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TWORD
-                    If Val(s) >= 0 And Val(s) <= 65535 Then
+                    If Val(s) >= 0 And Val(s) <= MManager.MemoRange.ConstantWORD_To Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TDWORD
