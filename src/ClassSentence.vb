@@ -140,17 +140,17 @@ Public Class ClassSentence
                 Case MManager.InitMessage.CMDError : Return SInitSave
                 Case MManager.InitMessage.ParaNumError
                     If SExpl = "" Then
-                        Return SCMD.STL.PadRight(10) + SInitSave
+                        Return SCMD.STL.PadRight(MManager.PadLength.CmdL) + SInitSave
                     End If
                     ' Command is padded to 10 columns and parameters to 30, so the comment starts
                     ' at column 40. Without a comment nothing is padded after the parameters.
-                    Return SCMD.STL.PadRight(10) + SInitSave.PadRight(30) + SExpl
+                    Return SCMD.STL.PadRight(MManager.PadLength.CmdL) + SInitSave.PadRight(MManager.PadLength.ParaL) + SExpl
                 Case MManager.InitMessage.InitComplete
                     Dim tStr As String = String.Join(",", ParaArray)
                     If SExpl = "" Then
-                        Return SCMD.STL.PadRight(10) + tStr
+                        Return SCMD.STL.PadRight(MManager.PadLength.CmdL) + tStr
                     End If
-                    Return SCMD.STL.PadRight(10) + tStr.PadRight(30) + SExpl
+                    Return SCMD.STL.PadRight(MManager.PadLength.CmdL) + tStr.PadRight(MManager.PadLength.ParaL) + SExpl
                 Case Else : Return ""
             End Select
         End Get
