@@ -10,9 +10,9 @@ Public Class ClassSentence
     '克隆
     Public ReadOnly Property clone() As ClassSentence
         Get
-            Dim Childat As ClassSentence = CType(MemberwiseClone(), ClassSentence)
-            Childat.SPara = CType(SPara.Clone(), String())
-            Return Childat
+            Dim Copy As ClassSentence = CType(MemberwiseClone(), ClassSentence)
+            Copy.SPara = CType(SPara.Clone(), String())
+            Return Copy
         End Get
     End Property
     'Ctor======================================================================================================
