@@ -229,12 +229,12 @@ Public Class ClassSentence
             bytes(1) = bLenByte
             bLen = bLen + 1
             For i As Integer = 0 To SCMD.ParaNum - 1
-                Dim epylen As Integer = bPara(i).Length
+                Dim ParaLen As Integer = bPara(i).Length
                 ' Each encoded parameter must be at least two bytes long, or this copy throws.
                 Array.Copy(bPara(i), 0, bytes, bLen, 2) : bLen = bLen + 2
                 bytes(bLen) = bParaK(i) : bLen = bLen + 1
-                If epylen > 2 Then
-                    Array.Copy(bPara(i), 2, bytes, bLen, epylen - 2) : bLen = bLen + epylen - 2
+                If ParaLen > 2 Then
+                    Array.Copy(bPara(i), 2, bytes, bLen, ParaLen - 2) : bLen = bLen + ParaLen - 2
                 End If
             Next
             Return bytes
