@@ -706,7 +706,7 @@ Public Class ASMBIN
         ' The low byte of the first word holds the FSR number in bits 4-5 and bits 8-11 of k in
         ' bits 0-3. The second word is 0xF000 plus the low byte of k. For example, fsr1 with k =
         ' 0x2AB gives {0x12, 0xEE, 0xAB, 0xF0}.
-        JES(0) = CType(CByte(fx), Byte) + CType(lh(1), Byte)
+        JES(0) = CByte(fx) + lh(1)
         JES(3) = &HF0
         JES(2) = lh(0)
         cmd_LFSR = JES
