@@ -56,10 +56,10 @@ Public Class ClassCompile
     ''' </summary>
     Public Sub New()
         ReDim iRAddr(63)
-        ReDim iNextAddrArray(255)
-        ReDim iLabelAddrArray(255)
-        ReDim iSCRArray(512)
-        ReDim iSubRtArray(512)
+        ReDim iNextAddrArray(iNextAddrArrayBound)
+        ReDim iLabelAddrArray(iLabelAddrArrayBound)
+        ReDim iSCRArray(iSCRArrayBound)
+        ReDim iSubRtArray(iSubRtArrayBound)
     End Sub
 
     ''' <summary>
@@ -99,12 +99,12 @@ Public Class ClassCompile
 
         ' 変換の主な部分
         IsFound = 1 ' 追加が行われたか判断する判断子
-        ' Decoding stops at the first offset no matcher recognises (IsFoo returns 0), and every
+        ' Decoding stops at the first offset no matcher recognises (DecodeAt returns 0), and every
         ' byte after it is dropped. IsFound starts at 1 only so that the loop is entered.
         Do While (index < iBinInfo.Length AndAlso IsFound > 0)
             ' Each record is keyed by its byte offset in the image. The label pass below relies on
             ' these keys to place labels.
-            IsFound = Me.IsFoo(index, asmcoll)
+            IsFound = Me.DecodeAt(index, asmcoll)
             If IsFound > 0 Then
                 index += IsFound
             End If
@@ -115,7 +115,7 @@ Public Class ClassCompile
         Dim CompB() As Byte
         ' An entry counts as a label only if its second and fourth bytes are &HEF and &HF0, the
         ' goto shape. Any other entry is skipped.
-        For index = 0 To 255 Step 4
+        For index = 0 To iLabelAddrArrayBound Step 4
             If Me.iLabelAddrArray(index + 1) = &HEF AndAlso Me.iLabelAddrArray(index + 3) = &HF0 Then
                 ' The target is a word address. Doubling it gives a byte address, and subtracting
                 ' StAddr gives the image offset. For example, bytes 34 EF 12 F0 with StAddr 0 give
@@ -129,7 +129,7 @@ Public Class ClassCompile
                 CompB(1) = 3
                 CompB(2) = iLBL
                 CompB(3) = 0
-                CompB(4) = &H12
+                CompB(4) = MManager.BinKind.ConstantB2
                 Try
                     ' The before-key is the offset of the decoded instruction at the target, so
                     ' the label lands just ahead of it. If no record has that key, Add throws and
@@ -333,7 +333,7 @@ Public Class ClassCompile
     End Function
     '=====================================================================
 
-    Private Function IsFoo(ByVal index As Integer, _
+    Private Function DecodeAt(ByVal index As Integer, _
                            ByVal asmcoll As Collection) As Integer
         Dim i As Integer
 
@@ -924,13 +924,13 @@ Public Class ClassCompile
         ' Only gotos into the label table count as JMP. The label number is the offset into the
         ' table divided by 4, so table start + 12 gives label 3.
         If JmpPos < Me.iLabelAddrArraySTAdr Then Return 0
-        If JmpPos > Me.iLabelAddrArraySTAdr + 255 Then Return 0
+        If JmpPos > Me.iLabelAddrArraySTAdr + iLabelAddrArrayBound Then Return 0
         len2 = goto_k(index + len1, JmpPos)
         If len2 = 0 Then Return 0
 
         ReDim CompB(4)
         CompB(0) = CmdCC.CM("JMP").CodeNum : CompB(1) = 3
-        CompB(2) = CType((JmpPos - Me.iLabelAddrArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = &H12
+        CompB(2) = CType((JmpPos - Me.iLabelAddrArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = MManager.BinKind.ConstantB2
         AsmColl.Add(CompB, index.ToString, Nothing)
 
         Return len1 + len2
@@ -1006,7 +1006,7 @@ Public Class ClassCompile
         Dim SCREPos As Integer
         SCREPos = goto_Getk(index + len1)
         If SCREPos < Me.iSCRArraySTAdr Then Return 0
-        If SCREPos > Me.iSCRArraySTAdr + 512 Then Return 0
+        If SCREPos > Me.iSCRArraySTAdr + iSCRArrayBound Then Return 0
         len2 = goto_k(index + len1, SCREPos)
         If len2 = 0 Then Return 0
         ReDim CompB(1)
@@ -1024,7 +1024,7 @@ Public Class ClassCompile
         Dim SCREPos As Integer
         SCREPos = goto_Getk(index)
         If SCREPos < Me.iSCRArraySTAdr Then Return 0
-        If SCREPos > Me.iSCRArraySTAdr + 512 Then Return 0
+        If SCREPos > Me.iSCRArraySTAdr + iSCRArrayBound Then Return 0
         len2 = goto_k(index, SCREPos)
         If len2 = 0 Then Return 0
 
@@ -1047,17 +1047,17 @@ Public Class ClassCompile
         If len1 = 0 Then Return 0
         len1_1 = bra_k(index + len1, &H4)
         If len1_1 = 0 Then Return 0
-        Dim GoToBottonPos As Integer
+        Dim CallPos As Integer
         ' The call must land in the subroutine goto table, and the subroutine number is (target
         ' minus table start)/4. A target far enough outside the table gives a value that does not
-        ' fit in a Byte, so the conversion throws and IsFoo ends decoding.
-        GoToBottonPos = call_GetAddr(index + len1 + len1_1)
-        len2 = Me.call_Addr(index + len1 + len1_1, GoToBottonPos)
+        ' fit in a Byte, so the conversion throws and DecodeAt ends decoding.
+        CallPos = call_GetAddr(index + len1 + len1_1)
+        len2 = Me.call_Addr(index + len1 + len1_1, CallPos)
         If len2 = 0 Then Return 0
 
         ReDim CompB(4)
         CompB(0) = CmdCC.CM("CALL").CodeNum : CompB(1) = 3
-        CompB(2) = CType((GoToBottonPos - Me.iSubRtArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = &H12
+        CompB(2) = CType((CallPos - Me.iSubRtArraySTAdr) / 4, Byte) : CompB(3) = 0 : CompB(4) = MManager.BinKind.ConstantB2
         AsmColl.Add(CompB, index.ToString, Nothing)
 
         Return len1 + len1_1 + len2
@@ -1140,12 +1140,12 @@ Public Class ClassCompile
         Dim iADB() As Byte
         iADB = System.BitConverter.GetBytes(iADD)
         Dim i As Integer
-        For i = 0 To 512 Step 4
+        For i = 0 To iSubRtArrayBound Step 4
             If Me.SubRtArray(i) = iADB(0) AndAlso _
                Me.SubRtArray(i + 1) = &HEF AndAlso _
                Me.SubRtArray(i + 2) = iADB(1) AndAlso _
                Me.SubRtArray(i + 3) = &HF0 Then
-                CompB(2) = CType(i / 4, Byte) : CompB(3) = 0 : CompB(4) = &H12
+                CompB(2) = CType(i / 4, Byte) : CompB(3) = 0 : CompB(4) = MManager.BinKind.ConstantB2
                 AsmColl.Add(CompB, index.ToString, Nothing)
                 Return len1
             End If
@@ -1553,7 +1553,7 @@ Public Class ClassCompile
     End Function
     ''' <summary>
     ''' Reads iBinInfo directly rather than through BinInfo, so a length running past the image end
-    ''' throws, and IsFoo turns that into no match.
+    ''' throws, and DecodeAt turns that into no match.
     ''' </summary>
     Private Function GetPa(ByVal index As Integer, ByVal Length As Integer) As Byte()
         Dim Pa() As Byte

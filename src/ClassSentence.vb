@@ -10,9 +10,9 @@ Public Class ClassSentence
     '克隆
     Public ReadOnly Property clone() As ClassSentence
         Get
-            Dim Childat As ClassSentence = CType(MemberwiseClone(), ClassSentence)
-            Childat.SPara = CType(SPara.Clone(), String())
-            Return Childat
+            Dim Copy As ClassSentence = CType(MemberwiseClone(), ClassSentence)
+            Copy.SPara = CType(SPara.Clone(), String())
+            Return Copy
         End Get
     End Property
     'Ctor======================================================================================================
@@ -140,17 +140,17 @@ Public Class ClassSentence
                 Case MManager.InitMessage.CMDError : Return SInitSave
                 Case MManager.InitMessage.ParaNumError
                     If SExpl = "" Then
-                        Return SCMD.STL.PadRight(10) + SInitSave
+                        Return SCMD.STL.PadRight(MManager.PadLength.CmdL) + SInitSave
                     End If
                     ' Command is padded to 10 columns and parameters to 30, so the comment starts
                     ' at column 40. Without a comment nothing is padded after the parameters.
-                    Return SCMD.STL.PadRight(10) + SInitSave.PadRight(30) + SExpl
+                    Return SCMD.STL.PadRight(MManager.PadLength.CmdL) + SInitSave.PadRight(MManager.PadLength.ParaL) + SExpl
                 Case MManager.InitMessage.InitComplete
                     Dim tStr As String = String.Join(",", ParaArray)
                     If SExpl = "" Then
-                        Return SCMD.STL.PadRight(10) + tStr
+                        Return SCMD.STL.PadRight(MManager.PadLength.CmdL) + tStr
                     End If
-                    Return SCMD.STL.PadRight(10) + tStr.PadRight(30) + SExpl
+                    Return SCMD.STL.PadRight(MManager.PadLength.CmdL) + tStr.PadRight(MManager.PadLength.ParaL) + SExpl
                 Case Else : Return ""
             End Select
         End Get
@@ -229,12 +229,12 @@ Public Class ClassSentence
             bytes(1) = bLenByte
             bLen = bLen + 1
             For i As Integer = 0 To SCMD.ParaNum - 1
-                Dim epylen As Integer = bPara(i).Length
+                Dim ParaLen As Integer = bPara(i).Length
                 ' Each encoded parameter must be at least two bytes long, or this copy throws.
                 Array.Copy(bPara(i), 0, bytes, bLen, 2) : bLen = bLen + 2
                 bytes(bLen) = bParaK(i) : bLen = bLen + 1
-                If epylen > 2 Then
-                    Array.Copy(bPara(i), 2, bytes, bLen, epylen - 2) : bLen = bLen + epylen - 2
+                If ParaLen > 2 Then
+                    Array.Copy(bPara(i), 2, bytes, bLen, ParaLen - 2) : bLen = bLen + ParaLen - 2
                 End If
             Next
             Return bytes

@@ -161,48 +161,48 @@ Module MTransInput
         ' 160 And 31 = 0, so input area I. Other operands use the whole byte, as &T is 35. Codes
         ' not listed leave Para empty, and the pointer still moves on by three.
         Select Case BS(IndexPointer + 2) And If(Type = MManager.NumType.TBOOL, 31, 255)
-            Case 0
+            Case MManager.BinKind.I
                 ' Little-endian 16-bit number. Example: bytes 10 and 1 give 10 + 1 * 256 = 266.
                 Para = "I" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 1
+            Case MManager.BinKind.Q
                 Para = "Q" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 2
+            Case MManager.BinKind.M
                 Para = "M" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 3
+            Case MManager.BinKind.V
                 Para = "V" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 4
+            Case MManager.BinKind.S
                 Para = "S" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 5
+            Case MManager.BinKind.SM
                 Para = "SM" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 6
+            Case MManager.BinKind.L
                 Para = "L" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 7
+            Case MManager.BinKind.TB
                 ' Bit-form timer: the stored number is the timer number shifted right by 3, and
                 ' the kind byte's high bits hold the low 3 bits. Example: stored 1 with bit 5
                 ' gives (1 << 3) + 5 = T13.
                 Para = "T" & (((BS(IndexPointer) + BS(IndexPointer + 1) * 256) << 3) + ((BS(IndexPointer + 2) And 224) >> 5)).ToString
-            Case 8
+            Case MManager.BinKind.CB
                 ' Same split as the bit-form timer. Example: stored 2 with bit 4 gives (2 << 3) +
                 ' 4 = C20.
                 Para = "C" & (((BS(IndexPointer) + BS(IndexPointer + 1) * 256) << 3) + ((BS(IndexPointer + 2) And 224) >> 5)).ToString
-            Case 9
+            Case MManager.BinKind.AIW
                 Para = "AI" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 10
+            Case MManager.BinKind.AQW
                 Para = "AQ" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
-            Case 11
+            Case MManager.BinKind.T
                 ' Non-bit timer: the 16-bit number is the timer number itself, with no shift.
                 Para = "T" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 12
+            Case MManager.BinKind.C
                 Para = "C" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 13
+            Case MManager.BinKind.AC
                 Para = "AC" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 14
+            Case MManager.BinKind.HC
                 Para = "HC" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 16
+            Case MManager.BinKind.D
                 Para = "D" & SizeSign & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString & BitSign
             ' For TBOOL and TBYTE only the low byte is read, because the value never exceeds 255.
             ' TWORD reads both bytes as unsigned.
-            Case 18
+            Case MManager.BinKind.ConstantB2
                 '常数 两字节
                 Select Case Type
                     Case MManager.NumType.TBOOL
@@ -216,7 +216,7 @@ Module MTransInput
                         ' give -1, not 65535.
                         Para = BitConverter.ToInt16(BS, IndexPointer).ToString
                 End Select
-            Case 19
+            Case MManager.BinKind.ConstantB4
                 '常数 四字节
                 Buf = New Byte(3) {}
                 Array.Copy(BS, IndexPointer, Buf, 0, 2)
@@ -233,27 +233,27 @@ Module MTransInput
                 ' Together with the three bytes added below, this moves past all five bytes of the
                 ' 4-byte constant.
                 IndexPointer = IndexPointer + 2
-            Case 21
+            Case MManager.BinKind.ptVD
                 Para = "*VD" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 22
+            Case MManager.BinKind.ptAC
                 Para = "*AC" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 23
+            Case MManager.BinKind.ptLD
                 Para = "*LD" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 24
+            Case MManager.BinKind.adrIB
                 Para = "&IB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 25
+            Case MManager.BinKind.adrQB
                 Para = "&QB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 26
+            Case MManager.BinKind.adrMB
                 Para = "&MB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 27
+            Case MManager.BinKind.adrVB
                 Para = "&VB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 28
+            Case MManager.BinKind.adrSB
                 Para = "&SB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 29
+            Case MManager.BinKind.adrSMB
                 Para = "&SMB" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 35
+            Case MManager.BinKind.adrT
                 Para = "&T" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
-            Case 36
+            Case MManager.BinKind.adrC
                 Para = "&C" & (BS(IndexPointer) + BS(IndexPointer + 1) * 256).ToString
         End Select
 
@@ -744,18 +744,17 @@ Module MTransInput
         '进制符号位置
         Dim Sign As Integer
         '进制序数
-        Dim HolosysOrder As String
+        Dim RadixText As String
         '进制S
-        Dim HolosysBase As Integer
+        Dim Radix As Integer
         '进制内容
-        Dim Holosys As String
+        Dim Digits As String
         Dim k As Integer
         Dim j As Integer
 
 
         '转换后的值  
         Dim NewValue As Long = 0
-        Dim FloNewValue As Single = 0
 
         Try
 
@@ -779,16 +778,16 @@ Module MTransInput
             '存在进制符号
             If Sign > 0 Then
                 '序数
-                HolosysOrder = s.Substring(0, Sign)
+                RadixText = s.Substring(0, Sign)
                 '进制
-                HolosysBase = CInt(HolosysOrder)
+                Radix = CInt(RadixText)
                 '进制修饰 不包括进制标识符
-                Holosys = s.Substring(Sign + 1)
+                Digits = s.Substring(Sign + 1)
                 ' Underscores are digit-group separators and are removed before parsing. Example:
                 ' 2#1010_0101 becomes 10100101.
-                Holosys = Holosys.Replace("_", "")
+                Digits = Digits.Replace("_", "")
 
-                Select Case HolosysBase
+                Select Case Radix
                     Case 2
                         '二进制
 
@@ -796,33 +795,33 @@ Module MTransInput
                         If Type = MManager.NumType.TINT OrElse Type = MManager.NumType.TDINT Then                           '检查每一位是否符合二进制要求
 
                             '会影响到符号位为零的情况
-                            For j = 1 To Holosys.Length - 1
-                                If (Holosys.Chars(j) = "0"c OrElse Holosys.Chars(j) = "1"c) Then
+                            For j = 1 To Digits.Length - 1
+                                If (Digits.Chars(j) = "0"c OrElse Digits.Chars(j) = "1"c) Then
 
-                                    NewValue = NewValue * HolosysBase
-                                    NewValue = NewValue + Val(Holosys.Chars(j))
+                                    NewValue = NewValue * Radix
+                                    NewValue = NewValue + Val(Digits.Chars(j))
                                 Else
                                     Throw New Exception("二进制值输入错误，带有无法辨识的字符")
                                 End If
                             Next
                             '计算符号位二进制
 
-                            If Holosys.Chars(0) = "0"c Then
+                            If Digits.Chars(0) = "0"c Then
                                 '正数
-                            ElseIf Holosys.Chars(0) = "1"c Then
+                            ElseIf Digits.Chars(0) = "1"c Then
                                 '负数,禁止输入1#1这样的负数
-                                NewValue = NewValue - (1L << (Holosys.Length - 1))
+                                NewValue = NewValue - (1L << (Digits.Length - 1))
                             End If
 
                         Else
-                            For k = 0 To Holosys.Length - 1
-                                If (Holosys.Chars(k) = "0"c OrElse Holosys.Chars(k) = "1"c) Then
+                            For k = 0 To Digits.Length - 1
+                                If (Digits.Chars(k) = "0"c OrElse Digits.Chars(k) = "1"c) Then
 
                                     ' Most significant digit first. Example: 2#101 gives ((1 * 2 +
                                     ' 0) * 2) + 1 = 5. Too many digits overflow the Long, and the
                                     ' Catch reports that as a failure.
-                                    NewValue = NewValue * HolosysBase
-                                    NewValue = NewValue + Val(Holosys.Chars(k))
+                                    NewValue = NewValue * Radix
+                                    NewValue = NewValue + Val(Digits.Chars(k))
                                 Else
                                     Throw New Exception("二进制值输入错误，带有无法辨识的字符")
                                 End If
@@ -835,14 +834,14 @@ Module MTransInput
                         ' Only uppercase hex digits are accepted. A lowercase or otherwise
                         ' mismatched string leaves s holding '#', so it fails at the decimal
                         ' patterns below.
-                        Holosys = s.Substring(Sign + 1)
-                        Holosys = Holosys.Replace("_", "")
+                        Digits = s.Substring(Sign + 1)
+                        Digits = Digits.Replace("_", "")
 
                         Dim r As Regex
                         '正则匹配 从头到结尾的一个或多个十六进制数
                         r = New Regex("^[0123456789ABCDEF]+$")
-                        If r.Match(Holosys).Success Then
-                            NewValue = CLng("&H" + Holosys)
+                        If r.Match(Digits).Success Then
+                            NewValue = CLng("&H" + Digits)
                             ' Hex for signed types is read as a two's complement bit pattern of
                             ' the type's width. Example: 16#FFFF as TINT gives 65535 - 65536 = -1,
                             ' and 16#80000000 as TDINT gives -2147483648. Values too large even
@@ -881,7 +880,7 @@ NumLabel:
             ' through to the decimal-point check below.
             Select Case Type
                 Case MManager.NumType.TBOOL
-                    If Val(s) >= 0 And Val(s) <= 1 Then
+                    If Val(s) >= 0 And Val(s) <= MManager.MemoRange.ConstantBOOL_To Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TBYTE
@@ -889,7 +888,7 @@ NumLabel:
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TWORD
-                    If Val(s) >= 0 And Val(s) <= 65535 Then
+                    If Val(s) >= 0 And Val(s) <= MManager.MemoRange.ConstantWORD_To Then
                         Return New CheckResult(True, s)
                     End If
                 Case MManager.NumType.TDWORD
@@ -1078,7 +1077,7 @@ NumLabel:
             Dim Cnum As Single = CSng(num)
             ' The check is on the whole "byte.bit" value, so I15.7 passes and I16.0 does not. This
             ' allows bytes 0..15.
-            If Cnum >= 0 And Cnum < 16 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.I_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1106,7 +1105,7 @@ NumLabel:
         r = New Regex("^IB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "IB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.I_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1131,7 +1130,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "IW", "")
             ' The upper bound 14 keeps the two bytes of the word inside IB0..IB15.
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.I_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1157,7 +1156,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "ID", "")
             ' The upper bound 12 keeps all four bytes of the double word inside IB0..IB15.
-            If Val(num) >= 0 And Val(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.I_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1183,7 +1182,7 @@ NumLabel:
         r = New Regex("^&IB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&IB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.I_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1211,7 +1210,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "Q", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..15, with the same whole-value comparison as CheckI.
-            If Cnum >= 0 And Cnum < 16 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.Q_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1236,7 +1235,7 @@ NumLabel:
         r = New Regex("^QB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.Q_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1261,7 +1260,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QW", "")
             ' The upper bound 14 keeps the word inside QB0..QB15.
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.Q_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1286,7 +1285,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "QD", "")
             ' The upper bound 12 keeps the double word inside QB0..QB15.
-            If Val(num) >= 0 And Val(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.Q_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1309,7 +1308,7 @@ NumLabel:
         r = New Regex("^&QB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&QB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.Q_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1337,7 +1336,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "V", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..2559, matching the VB range. V2559.7 still passes.
-            If Cnum >= 0 And Cnum < 2560 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.V_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1363,7 +1362,7 @@ NumLabel:
         r = New Regex("^VB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VB", "")
-            If Val(num) >= 0 And Val(num) <= 2559 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1389,7 +1388,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VW", "")
             ' The upper bound 2558 keeps the word inside VB0..VB2559.
-            If Val(num) >= 0 And Val(num) <= 2558 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1416,7 +1415,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "VD", "")
             ' The upper bound 2556 keeps the four bytes inside VB0..VB2559. Example: VD2556 covers
             ' VB2556..VB2559.
-            If Val(num) >= 0 And Val(num) <= 2556 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1441,7 +1440,7 @@ NumLabel:
         r = New Regex("^&VB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&VB", "")
-            If Val(num) >= 0 And Val(num) <= 2559 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1467,7 +1466,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*VD", "")
             ' The pointer must name a double word, so it uses the same bound as CheckVD.
-            If Val(num) >= 0 And Val(num) <= 2556 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.V_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1491,7 +1490,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "M", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..31, matching the MB range.
-            If Cnum >= 0 And Cnum < 32 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.M_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1517,7 +1516,7 @@ NumLabel:
         r = New Regex("^MB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MB", "")
-            If Val(num) >= 0 And Val(num) <= 31 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.M_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1544,7 +1543,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MW", "")
             ' The upper bound 30 keeps the word inside MB0..MB31.
-            If Val(num) >= 0 And Val(num) <= 30 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.M_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1570,7 +1569,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "MD", "")
             ' The upper bound 28 keeps the double word inside MB0..MB31.
-            If Val(num) >= 0 And Val(num) <= 28 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.M_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1596,7 +1595,7 @@ NumLabel:
         r = New Regex("^&MB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&MB", "")
-            If Val(num) >= 0 And Val(num) <= 31 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.M_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1624,7 +1623,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "S", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..15, matching the SB range.
-            If Cnum >= 0 And Cnum < 16 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.S_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1649,7 +1648,7 @@ NumLabel:
         r = New Regex("^SB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.S_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1675,7 +1674,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SW", "")
             ' The upper bound 14 keeps the word inside SB0..SB15.
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.S_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1702,7 +1701,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SD", "")
             ' The upper bound 12 keeps the double word inside SB0..SB15.
-            If Val(num) >= 0 And Val(num) <= 12 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.S_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1726,7 +1725,7 @@ NumLabel:
         r = New Regex("^&SB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&SB", "")
-            If Val(num) >= 0 And Val(num) <= 15 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.S_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1753,7 +1752,7 @@ NumLabel:
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SM", "")
             Dim Cnum As Single = CSng(num)
             ' Bytes 0..199, matching the SMB range.
-            If Cnum >= 0 And Cnum < 200 Then
+            If Cnum >= 0 And Cnum < MManager.MemoRange.SM_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1777,7 +1776,7 @@ NumLabel:
         r = New Regex("^SMB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMB", "")
-            If Val(num) >= 0 And Val(num) <= 199 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.SM_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1803,7 +1802,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMW", "")
             ' The upper bound 198 keeps the word inside SMB0..SMB199.
-            If Val(num) >= 0 And Val(num) <= 198 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.SM_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1829,7 +1828,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "SMD", "")
             ' The upper bound 196 keeps the double word inside SMB0..SMB199.
-            If Val(num) >= 0 And Val(num) <= 196 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.SM_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1854,7 +1853,7 @@ NumLabel:
         r = New Regex("^&SMB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&SMB", "")
-            If Val(num) >= 0 And Val(num) <= 199 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.SM_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1879,7 +1878,7 @@ NumLabel:
         r = New Regex("^&AIW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&AIW", "")
-            If Val(num) >= 0 And Val(num) <= 23 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AIW_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1904,7 +1903,7 @@ NumLabel:
         r = New Regex("^&AQW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "&AQW", "")
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AQW_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1953,7 +1952,7 @@ NumLabel:
         r = New Regex("^LB\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LB", "")
-            If Val(num) >= 0 And Val(num) <= 4 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.L_BTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -1977,7 +1976,7 @@ NumLabel:
         r = New Regex("^LW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LW", "")
-            If Val(num) >= 0 And Val(num) <= 3 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.L_WTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2002,7 +2001,7 @@ NumLabel:
         r = New Regex("^LD\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "LD", "")
-            If Val(num) >= 0 And Val(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.L_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2026,7 +2025,7 @@ NumLabel:
 
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*LD", "")
-            If Val(num) >= 0 And Val(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.L_DTo Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2050,7 +2049,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AC", "")
             ' Only AC0 is accepted.
-            If Val(num) >= 0 And Val(num) <= 0 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AC_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2077,7 +2076,7 @@ NumLabel:
         r = New Regex("^\*AC\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "\*AC", "")
-            If Val(num) >= 0 And Val(num) <= 0 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AC_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2102,7 +2101,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AIW", "")
             ' AIW numbers 0..23.
-            If Val(num) >= 0 And Val(num) <= 23 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AIW_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2127,7 +2126,7 @@ NumLabel:
         r = New Regex("^AQW\d+$")
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "AQW", "")
-            If Val(num) >= 0 And Val(num) <= 14 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.AQW_To Then
                 Return New CheckResult(True, num)
             End If
         End If
@@ -2153,7 +2152,7 @@ NumLabel:
         If r.Match(s).Success Then
             Dim num As String = Text.RegularExpressions.Regex.Replace(s, "HC", "")
             ' HC numbers 0..1.
-            If Val(num) >= 0 And Val(num) <= 1 Then
+            If Val(num) >= 0 And Val(num) <= MManager.MemoRange.HC_To Then
                 Return New CheckResult(True, num)
             End If
         End If
