@@ -409,8 +409,8 @@ Partial Public Module CmdCC
         ' Rows from here on pass False as the fifth argument, use the group 附属指令 and have an empty
         ' name. SUBRT still takes one constant operand, the subroutine number that CALL refers to.
         CMCollection.Add(New ClassCMD("附属指令", "", 250, "SUBRT", False, "SUBRT", "", "SUBRT", "SUBRT", False, "", "", DrawBaseKind.NULL, "", CompileKind.R, "", "NULL", "", "", 1, "子程序号:", ",Constant,", NumType.TBYTE, IOType.NU, "", "", NumType.TN, IOType.NU, "", "", NumType.TN, IOType.NU, "子程序"), "SUBRT")
-        ' The internal rows from 256 to 265 leave the fourth and sixth arguments empty and have no
-        ' help text. Their keys are the only place their mnemonic appears.
+        ' The internal rows from 256 to 265 have no help text, and all but NETWORK and REMBLOCK
+        ' leave the sixth to eighth arguments empty.
         CMCollection.Add(New ClassCMD("附属指令", "", 256, "MLINK", False, "", "", "", "meltenia", False, "", "", DrawBaseKind.CP, "", CompileKind.S, "", "MLINK", "", "", 0, ":", ",,", NumType.TN, IOType.NU, ":", ",,", NumType.TN, IOType.NU, "", ",,", NumType.TN, IOType.NU, ""), "MLINK")
         ' CTUDTOP, CTUDMID, CTUTOP and CTDTOP are CP rows whose symbol text is "CU" or "CD",
         ' matching the counter inputs named in the CTU, CTD and CTUD help texts.
