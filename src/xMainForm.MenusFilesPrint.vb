@@ -567,7 +567,7 @@ Partial Public Class xMainForm
     ''' symbol table and either the ladder or the text forms, depending on the current mode.
     ''' </summary>
     Private Sub OpenTheFile(ByVal FileName As String)
-        Dim Str As String, TempCollection As Collection
+        Dim Str As String, TempCollection As Collection, OldFile As String = WorkingFile
         Me.Text = "TelraLia-" & FileName
         WorkingFile = FileName
         ErrorManagerHandler("文件打开时间：" & Now().ToString, True)
@@ -599,10 +599,13 @@ Partial Public Class xMainForm
                     TextSetInfo(TempCollection)
                 End If
             Else
-                ' In ladder mode a parse failure loads nothing. In text mode the raw file text
-                ' goes into the main text form so it can be edited.
+                ' In ladder mode a parse failure loads nothing, so the title and WorkingFile go
+                ' back to the program still on screen. In text mode the raw file text goes into
+                ' the main text form so it can be edited.
                 If Emode = EditMode.LadMode Then
                     MsgBox("语句存在错误，无法使用梯形图模式打开文件，请尝试使用指令编辑模式打开文件", MsgBoxStyle.Exclamation)
+                    WorkingFile = OldFile
+                    Me.Text = "TelraLia-" & OldFile
                 ElseIf Emode = EditMode.TextMode Then
                     ErrorManagerHandler("语句存在错误，无法正常表示，请尝试修改", False)
                     MainTextForm.LText.Text = SaveTextBox.Text

@@ -63,11 +63,17 @@ Public Class ProjectFileTests
 
     <Fact>
     Public Sub OpenRefusesABadLineAndKeepsTheProject()
-        Dim Main As xMainForm = StartMain(Data("sample.bap"))
-        Main.OpenFileDialog1.FileName = Data("project-bad.bap")
+        IO.File.Copy(Data("sample.bap"), Temp("kept"), True)
+        IO.File.Copy(Data("project-bad.bap"), Temp("bad"), True)
+        Dim Main As xMainForm = StartMain(Temp("kept"))
+        Main.OpenFileDialog1.FileName = Temp("bad")
         Assert.Equal("是否保存现有工程？|Open|语句存在错误，无法使用梯形图模式打开文件，请尝试使用指令编辑模式打开文件",
                      Answering(Sub() Main.OpenToolStripMenuItem.PerformClick(), Answers(DialogResult.No, DialogResult.OK)))
         Assert.Equal("主程序,子程序1", Names(Main))
+        ' 保存 writes the project on screen to its own file, never into the refused one.
+        Answering(Sub() Main.SaveToolStripMenuItem.PerformClick())
+        Assert.StartsWith("TelraLia-" & Temp("kept"), Main.Text)
+        Assert.Equal(IO.File.ReadAllText(Data("project-bad.bap")), IO.File.ReadAllText(Temp("bad")))
         Main.Dispose()
     End Sub
 
