@@ -399,6 +399,7 @@ Partial Public Class xMainForm
         If dlg.DialogResult = DialogResult.OK Then
             If dlg.SelectedNode IsNot Nothing Then
                 If MsgBox("是否删除" & dlg.SelectedNode.Text & "？", MsgBoxStyle.OkCancel, "删除程序") = MsgBoxResult.Ok Then
+                    If dlg.SelectedNode.Text = WorkingForm.Name Then RefForm("主程序")
                     Select Case Emode
                         Case EditMode.LadMode
                             ' The main program is matched by its node text and can never be

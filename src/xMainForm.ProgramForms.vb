@@ -493,6 +493,9 @@ Partial Public Class xMainForm
         ' The main program cannot be deleted; only the current mode's collection is changed.
         If ManageView.SelectedNode Is Nothing Then Exit Sub
         If MsgBox("是否删除" + Me.ManageView.SelectedNode.Text + "？", MsgBoxStyle.OkCancel, "删除程序") = MsgBoxResult.Ok Then
+            ' The program on screen hands over to the main program before it goes, as no other
+            ' window would become the working one.
+            If ManageView.SelectedNode.Text = WorkingForm.Name Then RefForm("主程序")
             Select Case Emode
                 Case MManager.EditMode.LadMode
                     If ManageView.SelectedNode.Text = "主程序" = False Then

@@ -120,6 +120,9 @@ Public Class ProjectFileTests
         Main.ManageView.SelectedNode = Main.ManageView.Nodes(1)
         Answering(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete)))
         Assert.Equal("主程序", Names(Main))
+        ' The deleted subroutine was on screen: the main program takes over, and drawing works on it.
+        Assert.Equal(Drawing.Color.Yellow, Main.ManageView.Nodes(0).BackColor)
+        Answering(Sub() Main.Draw_Contract_Handler(), Answers(DialogResult.Cancel))
         Main.ManageView.SelectedNode = Main.ManageView.Nodes(0)
         Assert.Equal("是否删除主程序？|不能删除主程序", Answering(Sub() Run(Main, "ManageView_KeyDown", Main.ManageView, New KeyEventArgs(Keys.Delete))))
         Assert.Equal(1, Main.LadFormCollection.Count)
