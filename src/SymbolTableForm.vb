@@ -129,6 +129,13 @@ Public Class SymbolTableForm
     End Sub
 
 
+    Private Sub SymbolTableForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Rows filled in before the grid had a handle, as at a start with a file, are shown under
+        ' Mono only once the grid is bound anew.
+        DataGrid1.DataSource = Nothing
+        DataGrid1.DataSource = SymbolTable
+    End Sub
+
     Private Sub SymbolTableForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'this frame can't close by clicking button
         e.Cancel = True

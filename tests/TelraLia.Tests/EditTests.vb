@@ -257,6 +257,19 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub SymbolTableOfAProjectGivenAtTheStartHasEveryRowAndTheNewRowLine()
+        ' Made anew, as at a start, so the grid has no handle while the file fills the table.
+        xMainForm.SymbolForm = New SymbolTableForm
+        Dim M As xMainForm = StartMain(Data("project-two.bap"))
+        Dim S As SymbolTableForm = xMainForm.SymbolForm
+        M.元件注释表RToolStripMenuItem.PerformClick()
+        S.DataGrid1.CurrentCell = New DataGridCell(2, 0)
+        Assert.Equal(2, S.DataGrid1.CurrentRowIndex)
+        S.Hide()
+        M.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub UndoLeavesTheKeysOnTheLadder()
         Dim M As xMainForm = StartMain()
         Dim L As SubLADForm = M.MainLadForm
