@@ -30,8 +30,8 @@ Partial Public Class StatusGridForm
         MyCombo.Name = "MyComBo"
         MyCombo.Visible = False
         MyCombo.Items.Clear()
-        ' The combo starts hidden. CellChangeHandler shows it over the format cell, and Scroll and
-        ' Click hide it again.
+        ' The combo starts hidden. CellChangeHandler shows it over the format cell, and Scroll, a
+        ' click outside that column and leaving it hide it again.
         StatusGrid.Controls.Add(MyCombo)
     End Sub
 
@@ -201,9 +201,9 @@ Partial Public Class StatusGridForm
 
         If NewCell.ColumnNumber = FormatColNum Then 'show combo
             MyCombo.Visible = False
-            ' Width stays 0 here. The Paint handler widens the combo to the cell once the format
-            ' column is current.
-            MyCombo.Width = 0
+            ' As wide as the cell: under Mono the grid raises no Paint, so the Paint handler alone
+            ' would leave it at width 0.
+            MyCombo.Width = StatusGrid.GetCurrentCellBounds().Width
             MyCombo.Left = StatusGrid.GetCurrentCellBounds().Left
             MyCombo.Top = StatusGrid.GetCurrentCellBounds().Top
             MyCombo.Items.Clear()
@@ -937,6 +937,8 @@ Partial Public Class StatusGridForm
 
     Private Sub StatusGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusGrid.Click
         Try
+            ' A click into the format cell has just shown the drop-down there, so it stays.
+            If StatusGrid.CurrentCell.ColumnNumber = FormatColNum Then Exit Sub
             MyCombo.Visible = False
             MyCombo.Width = 0
         Catch myex As Exception
@@ -945,8 +947,7 @@ Partial Public Class StatusGridForm
 
     Private Sub StatusGrid_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles StatusGrid.Paint
         Try
-            ' Keeps the drop-down as wide as the current format cell. It was left at width 0 when
-            ' positioned.
+            ' Keeps the drop-down as wide as the current format cell.
             If StatusGrid.CurrentCell.ColumnNumber = FormatColNum Then
                 MyCombo.Width = StatusGrid.GetCurrentCellBounds().Width
             End If

@@ -219,6 +219,24 @@ Public Class PlcLinkTests
         Assert.Equal("7", StatusRows()(1))
     End Sub
 
+    <Fact>
+    Public Sub StatusTableFormatDropDownIsAsWideAsItsCellAndStaysOnTheClickThatShowedIt()
+        Link()
+        SetAtDevice("V 10 2 4660")
+        StatusRows("VW10 有符号值", "VD30 有符号值")
+        Main.状态观察表WToolStripMenuItem.PerformClick()
+        Dim G As DataGrid = Main.StatusForm.StatusGrid, C As ComboBox = Main.StatusForm.MyCombo
+        ' A click into the cell: the cell becomes current, then the grid raises Click.
+        G.CurrentCell = New DataGridCell(0, 1)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(G, {EventArgs.Empty})
+        Assert.True(C.Visible)
+        Assert.Equal(G.GetCurrentCellBounds().Width, C.Width)
+        C.Text = "16进制值"
+        G.CurrentCell = New DataGridCell(1, 0)
+        Click(Main.读状态RToolStripMenuItem)
+        Assert.Equal("16#_12_34", StatusRows()(0))
+    End Sub
+
     ''' <summary>The pixels of the status table's second 目前值 cell as they are on the screen (the
     ''' first row is the current one, which reading selects and so repaints anyway).</summary>
     Private Function ShownValue() As String
