@@ -337,6 +337,8 @@ Partial Public Class StatusGridForm
                         tmprow("写入值") = Change2FMT(tmpvalue.BTS, 4, fmtstr)
                         tmprow("目前值") = Change2FMT(tmpnow.BTS, 4, fmtstr)
                 End Select
+                ' An empty 写入值 means "do not write", so it is not made up from the format.
+                If inputstr = "" Then tmprow("写入值") = inputstr
             ' Write value edited: the format is inferred from what was typed and limited to those
             ' the address width allows. Anything else, including 错误类型值 and, outside 4-byte
             ' addresses, 浮点数, falls back to the type's default.

@@ -237,6 +237,20 @@ Public Class PlcLinkTests
         Assert.Equal("16#_12_34", StatusRows()(0))
     End Sub
 
+    <Fact>
+    Public Sub StatusTableFormatCellPassedThroughMakesUpNoWriteValue()
+        Link()
+        SetAtDevice("I 0.0 0 1")
+        StatusRows("I0.0 位", "VW10 有符号值")
+        Main.状态观察表WToolStripMenuItem.PerformClick()
+        Main.StatusForm.StatusGrid.CurrentCell = New DataGridCell(0, 1)
+        Main.StatusForm.StatusGrid.CurrentCell = New DataGridCell(1, 3)
+        Main.StatusForm.STable.Rows(1)("写入值") = "77"
+        Click(Main.写状态WToolStripMenuItem)
+        Assert.Contains("mem V 10 77" & vbLf, StateWith("77"))
+        Assert.Contains("mem I 0 1" & vbLf, State())
+    End Sub
+
     ''' <summary>The pixels of the status table's second 目前值 cell as they are on the screen (the
     ''' first row is the current one, which reading selects and so repaints anyway).</summary>
     Private Function ShownValue() As String
