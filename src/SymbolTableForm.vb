@@ -129,13 +129,6 @@ Public Class SymbolTableForm
     End Sub
 
 
-    Private Sub SymbolTableForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Rows filled in before the grid had a handle, as at a start with a file, are shown under
-        ' Mono only once the grid is bound anew.
-        DataGrid1.DataSource = Nothing
-        DataGrid1.DataSource = SymbolTable
-    End Sub
-
     Private Sub SymbolTableForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'this frame can't close by clicking button
         e.Cancel = True
@@ -157,6 +150,9 @@ Public Class SymbolTableForm
 
     Public Function SetInfo(ByVal InfoPool As Microsoft.VisualBasic.Collection) As Boolean
         'get info from strings
+        ' Unbound while the table is refilled. Bound anew, Mono's grid drops the last table's edit
+        ' box and shows every row, also where it has no handle yet, as at a start with a file.
+        DataGrid1.DataSource = Nothing
         SymbolTable.BeginLoadData()
         Dim flag As Boolean = True
         SymbolTable.Clear()
@@ -177,6 +173,7 @@ Public Class SymbolTableForm
         End While
         ' Duplicate addresses are only detected here, where a ConstraintException is raised.
         SymbolTable.EndLoadData()
+        DataGrid1.DataSource = SymbolTable
         Return True
     End Function
 End Class

@@ -119,7 +119,7 @@ Partial Public Class xMainForm
         SaveTextBox.Width = 0
         SaveTextBox.Hide()
         ' The symbol table is Shared, so a new window would otherwise show the last project's.
-        SymbolForm.SymbolTable.Clear()
+        SymbolForm.SetInfo(New Collection)
         OpenTheFile(FileName)
     End Sub
     Private Sub GetBoxCommandFormInit()     '功能AND等的操作控件窗口的初始化

@@ -270,6 +270,22 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub SymbolTableOpenedOverARowInEditKeepsNoneOfItsText()
+        xMainForm.SymbolForm = New SymbolTableForm
+        Dim M As xMainForm = StartMain(Data("project-two.bap"))
+        Dim S As SymbolTableForm = xMainForm.SymbolForm
+        M.元件注释表RToolStripMenuItem.PerformClick()
+        S.DataGrid1.CurrentCell = New DataGridCell(1, 1)
+        ' Typing goes into the edit box shown over the current cell.
+        S.DataGrid1.Controls.OfType(Of DataGridTextBox).First(Function(B) B.Visible).Text = "Z"
+        M.OpenFileDialog1.FileName = Data("sample.bap")
+        Answering(Sub() M.OpenToolStripMenuItem.PerformClick(), Answers(DialogResult.No, DialogResult.OK))
+        Assert.DoesNotContain(S.DataGrid1.Controls.OfType(Of DataGridTextBox), Function(B) B.Visible AndAlso B.Text = "Z")
+        S.Hide()
+        M.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub UndoLeavesTheKeysOnTheLadder()
         Dim M As xMainForm = StartMain()
         Dim L As SubLADForm = M.MainLadForm
