@@ -163,8 +163,9 @@ Public Class SymbolTableForm
             If tmpsen.CMD.KeyString = "REMBLOCK" Then
                 Dim tmpRow As DataRow = SymbolTable.NewRow()
                 tmpRow.Item(0) = tmpsen(0)
-                tmpRow.Item(1) = tmpsen(1)
-                tmpRow.Item(2) = tmpsen(2)
+                ' Para shows an empty parameter as "????", as the file then holds an empty 名称 or 备注.
+                tmpRow.Item(1) = If(tmpsen(1) = "????", "", tmpsen(1))
+                tmpRow.Item(2) = If(tmpsen(2) = "????", "", tmpsen(2))
                 SymbolTable.Rows.Add(tmpRow)
                 InfoPool.Remove(1)
             Else

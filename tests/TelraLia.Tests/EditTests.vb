@@ -286,6 +286,19 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub SymbolWithAnEmptyCommentIsSavedAndReopenedWithItEmpty()
+        Dim File As String = IO.Path.Combine(IO.Path.GetTempPath, "symbol-empty.bap")
+        Dim M As xMainForm = StartMain()
+        xMainForm.SymbolForm.SymbolTable.Rows.Add("Q0.1", "DUP2", "")
+        M.SaveFileDialog1.FileName = File
+        Answering(Sub() M.SaveAsToolStripMenuItem.PerformClick())
+        M.OpenFileDialog1.FileName = File
+        Answering(Sub() M.OpenToolStripMenuItem.PerformClick(), Answers(DialogResult.No, DialogResult.OK))
+        Assert.Equal("", xMainForm.SymbolForm.SymbolTable.Rows(0)(2))
+        M.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub UndoLeavesTheKeysOnTheLadder()
         Dim M As xMainForm = StartMain()
         Dim L As SubLADForm = M.MainLadForm
