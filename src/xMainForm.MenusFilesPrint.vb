@@ -602,13 +602,17 @@ Partial Public Class xMainForm
             Else
                 ' In ladder mode a parse failure loads nothing, so the title and WorkingFile go
                 ' back to the program still on screen. In text mode the raw file text goes into
-                ' the main text form so it can be edited.
+                ' the main text form so it can be edited, and the last project's subroutines and
+                ' symbols go.
                 If Emode = EditMode.LadMode Then
                     MsgBox("语句存在错误，无法使用梯形图模式打开文件，请尝试使用指令编辑模式打开文件", MsgBoxStyle.Exclamation)
                     WorkingFile = OldFile
                     Me.Text = "TelraLia-" & OldFile
                 ElseIf Emode = EditMode.TextMode Then
                     ErrorManagerHandler("语句存在错误，无法正常表示，请尝试修改", False)
+                    SymbolForm.SetInfo(New Collection)
+                    RefForm("主程序")
+                    TextSetInfo(New Collection)
                     MainTextForm.LText.Text = SaveTextBox.Text
                 End If
             End If

@@ -78,6 +78,19 @@ Public Class ProjectFileTests
     End Sub
 
     <Fact>
+    Public Sub OpenInStatementListModeOfABadFileKeepsOnlyItsText()
+        IO.File.Copy(Data("project-bad.bap"), Temp("bad"), True)
+        Dim Main As xMainForm = StartMain(Data("project-two.bap"))
+        Main.语句模式TToolStripMenuItem.PerformClick()
+        Main.OpenFileDialog1.FileName = Temp("bad")
+        Answering(Sub() Main.OpenToolStripMenuItem.PerformClick(), Answers(DialogResult.No, DialogResult.OK))
+        Assert.Equal("主程序", Names(Main))
+        Answering(Sub() Main.SaveToolStripMenuItem.PerformClick())
+        Assert.Equal(IO.File.ReadAllText(Data("project-bad.bap")).Trim, IO.File.ReadAllText(Temp("bad")).Trim)
+        Main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ExitPromptYesSavesNoDropsCancelKeeps()
         IO.File.Copy(Data("sample.bap"), Temp("exit"), True)
         Dim Before As String = IO.File.ReadAllText(Temp("exit"))
