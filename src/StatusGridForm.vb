@@ -74,6 +74,11 @@ Partial Public Class StatusGridForm
 
         TableStyle.AllowSorting = False
         StatusGrid.TableStyles.Add(TableStyle)
+        ' Under Mono the Tab that moves on also reaches the edit box just left, as a typed character.
+        ' The box would count as edited and write its text into the next row that enters its column.
+        For Each Col As DataGridTextBoxColumn In TableStyle.GridColumnStyles
+            AddHandler Col.TextBox.KeyPress, Sub(Box, Key) If Key.KeyChar = ControlChars.Tab Then CType(Box, DataGridTextBox).IsInEditOrNavigateMode = True
+        Next
     End Sub
 
     ''' <summary>

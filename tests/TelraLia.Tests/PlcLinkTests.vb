@@ -251,6 +251,23 @@ Public Class PlcLinkTests
         Assert.Contains("mem I 0 1" & vbLf, State())
     End Sub
 
+    <Fact>
+    Public Sub StatusTableTabbedAcrossARowLeavesTheNextRowsAddress()
+        Link()
+        SetAtDevice("V 10 2 4660")
+        StatusRows("I0.0 位", "VW10 有符号值")
+        Main.状态观察表WToolStripMenuItem.PerformClick()
+        Dim G As DataGrid = Main.StatusForm.StatusGrid
+        G.CurrentCell = New DataGridCell(0, 0)
+        G.CurrentCell = New DataGridCell(0, 1)
+        ' Under Mono the Tab's character reaches the 地址 edit box after the grid has moved on.
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(CType(G.TableStyles(0).GridColumnStyles(0), DataGridTextBoxColumn).TextBox, {New KeyPressEventArgs(ControlChars.Tab)})
+        G.CurrentCell = New DataGridCell(0, 3)
+        G.CurrentCell = New DataGridCell(1, 0)
+        Click(Main.读状态RToolStripMenuItem)
+        Assert.Equal({"OFF", "4660"}, StatusRows())
+    End Sub
+
     ''' <summary>The pixels of the status table's second 目前值 cell as they are on the screen (the
     ''' first row is the current one, which reading selects and so repaints anyway).</summary>
     Private Function ShownValue() As String
