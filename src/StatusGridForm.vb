@@ -33,6 +33,10 @@ Partial Public Class StatusGridForm
         ' The combo starts hidden. CellChangeHandler shows it over the format cell, and Scroll, a
         ' click outside that column and leaving it hide it again.
         StatusGrid.Controls.Add(MyCombo)
+        ' Mono's DataGrid raises no Scroll, so a move of either of its scroll bars hides it as well.
+        For Each Bar As String In {"VertScrollBar", "HorizScrollBar"}
+            AddHandler CType(GetType(DataGrid).GetProperty(Bar, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(StatusGrid, Nothing), ScrollBar).ValueChanged, AddressOf StatusGrid_Scroll
+        Next
     End Sub
 
     Private Sub StatusGridForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -268,6 +268,18 @@ Public Class PlcLinkTests
         Assert.Equal({"OFF", "4660"}, StatusRows())
     End Sub
 
+    <Fact>
+    Public Sub StatusTableFormatDropDownIsHiddenByAScroll()
+        Link()
+        StatusRows(Enumerable.Range(0, 40).Select(Function(I) "VW" & 2 * I & " 有符号值").ToArray)
+        Main.状态观察表WToolStripMenuItem.PerformClick()
+        Dim G As DataGrid = Main.StatusForm.StatusGrid
+        G.CurrentCell = New DataGridCell(0, 1)
+        Assert.True(Main.StatusForm.MyCombo.Visible)
+        GetType(Control).GetMethod("OnMouseWheel", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(G, {New MouseEventArgs(MouseButtons.None, 0, 10, 10, -120)})
+        Assert.False(Main.StatusForm.MyCombo.Visible)
+    End Sub
+
     ''' <summary>The pixels of the status table's second 目前值 cell as they are on the screen (the
     ''' first row is the current one, which reading selects and so repaints anyway).</summary>
     Private Function ShownValue() As String
