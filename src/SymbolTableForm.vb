@@ -172,9 +172,9 @@ Public Class SymbolTableForm
                 flag = False
             End If
         End While
+        DataGrid1.DataSource = SymbolTable
         ' Duplicate addresses are only detected here, where a ConstraintException is raised.
         SymbolTable.EndLoadData()
-        DataGrid1.DataSource = SymbolTable
         Return True
     End Function
 End Class
